@@ -8,6 +8,10 @@ Public Enum TraceLevelEnum
     [Error] = 2
     Information = 3
     Full = 4
+    Warning = [Error]
+    Info = Information
+    Verbose = Full
+    Verbose4 = Full
 End Enum
 
 Public Class Tracer
