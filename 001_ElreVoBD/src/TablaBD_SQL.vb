@@ -630,6 +630,15 @@ Public Class TablaBD_SQL
         End Set
     End Property
 
+    Protected Property _Campo(ByVal Nombre As String) As Object
+        Get
+            Return Campo(Nombre)
+        End Get
+        Set(ByVal Value As Object)
+            Campo(Nombre) = Value
+        End Set
+    End Property
+
     Public Property CampoPorNombre(ByVal Nombre As String) As Object
         Get
             Return Fila(Nombre)

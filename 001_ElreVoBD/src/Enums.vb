@@ -1,0 +1,10 @@
+Namespace Global.ElreVo.Enums
+
+    ' Resultado de GuardarModificaciones.
+    Public Enum Modificacion
+        Ok
+        ErrorConcurrencia
+        RegistroCorrecto = Ok
+    End Enum
+
+End Namespace
