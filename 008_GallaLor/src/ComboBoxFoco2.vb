@@ -12,6 +12,8 @@ Public Class ComboBoxFoco2
         Todo = 0
         Numeros = 1
         Digitos = 2
+        Todos = Todo
+        Normal = Todo
     End Enum
     Public Enum TipoEtiqueta
         Ninguna
@@ -24,6 +26,7 @@ Public Class ComboBoxFoco2
         Shift
         Alt
         Control
+        Ninguna = Ninguno
     End Enum
 
     Dim pColorFoco As System.Drawing.Color = System.Drawing.Color.Yellow

@@ -62,6 +62,8 @@ Public Class TextBoxFoco2
         Digitos = 2
         Fechas = 3
         Horas = 4
+        Todos = Todo
+        Normal = Todo
     End Enum
 
     Public Enum eModificadores
@@ -69,6 +71,7 @@ Public Class TextBoxFoco2
         Shift = 1
         Alt = 2
         Control = 3
+        Ninguna = Ninguno
     End Enum
 
     Public Property SustituirComillaAlta() As String
