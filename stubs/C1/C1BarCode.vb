@@ -48,7 +48,16 @@ Namespace C1.Win.C1BarCode
                     .Format = fmt,
                     .Options = New EncodingOptions With {.Height = BarHeight, .Margin = 2, .PureBarcode = True}
                 }
-                Dim bars As Bitmap = w.Write(content)
+                Dim bars As Bitmap
+                Try
+                    bars = w.Write(content)
+                Catch ex As ArgumentException
+                    ' Text the chosen code cannot carry gives a blank image.
+                    bars = New Bitmap(100, BarHeight)
+                    Using g As Graphics = Graphics.FromImage(bars)
+                        g.Clear(Color.White)
+                    End Using
+                End Try
                 If Not ShowText Then Return bars
                 Using f As New Font(FontFamily.GenericSansSerif, 10, FontStyle.Regular, GraphicsUnit.Pixel)
                     Dim img As New Bitmap(bars.Width, bars.Height + f.Height + 2)
