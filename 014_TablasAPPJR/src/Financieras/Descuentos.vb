@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Namespace Financieras
+Namespace Global.FormsBase.Financieras
 Public Class Descuentos
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Namespace Financieras
+Namespace Global.FormsBase.Financieras
 ''' <summary>
 ''' Rounding, plus peseta/euro conversion at the fixed rate of 166.386 pesetas per euro.
 ''' </summary>

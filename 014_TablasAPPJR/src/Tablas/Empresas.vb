@@ -193,6 +193,11 @@ Namespace Tablas
                 Campo("Factura_Logo") = TablaBD_SQL.Archivo2Bytes(Valor)
             End Set
         End Property
+        Public ReadOnly Property SVF_Logo() As Image
+            Get
+                Return Factura_Logo
+            End Get
+        End Property
 
         ''' <summary>
         ''' A null column reads as "00001", which callers receive as the default store code even

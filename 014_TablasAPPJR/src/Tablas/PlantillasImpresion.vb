@@ -451,7 +451,7 @@ Public Class PlantillasImpresion
     ''' whatever ConsultaSQL returns for that query.
     ''' </summary>
     Public Function SeleccionarPar(ByVal Plantilla As String, ByVal Tipo As String) As Boolean
-        Dim sb As New Text.StringBuilder
+        Dim sb As New System.Text.StringBuilder
 
         sb.Append("Select * from ")
         sb.Append(ObtenerNombreTabla)

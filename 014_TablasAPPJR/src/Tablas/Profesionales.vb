@@ -260,7 +260,7 @@ Namespace Tablas
         ''' is quoted.
         ''' </summary>
         Public Shared Function SQL_Listado(ByVal Campo As String, ByVal Texto As String, ByVal BuscarLike As Boolean) As String
-            Dim str As New Text.StringBuilder()
+            Dim str As New System.Text.StringBuilder()
 
             str.Append(SQL_Listado())
 
@@ -326,7 +326,7 @@ Namespace Tablas
             ' Returns full Profesionales rows found through the link table, not the link rows.
             ' Unlike SQL_Listado this does not filter on Eliminado, so deleted professionals still
             ' linked to the agenda are included.
-            Dim str As New Text.StringBuilder
+            Dim str As New System.Text.StringBuilder
 
             str.Append("Select * from ")
             str.Append(Me.ObtenerNombreTabla)
@@ -447,7 +447,7 @@ Namespace Tablas
         End Function
 
         Public Function SeleccionarProfesionales(ByVal Agenda As Integer) As Boolean
-            Dim str As New Text.StringBuilder
+            Dim str As New System.Text.StringBuilder
 
             str.Append("Select * from ")
             str.Append(Me.ObtenerNombreTabla)
@@ -487,7 +487,7 @@ Namespace Tablas
         ''' pair exists.
         ''' </summary>
         Public Function SeleccionarPar(ByVal Profesional As String, ByVal Agenda As Integer) As Boolean
-            Dim str As New Text.StringBuilder
+            Dim str As New System.Text.StringBuilder
 
             str.Append("Select * from ")
             str.Append(Me.ObtenerNombreTabla)
@@ -505,7 +505,7 @@ Namespace Tablas
         ''' </summary>
         Public Sub EliminarPar(ByVal Profesional As String, ByVal Agenda As Integer)
             'Elimina un par Profesional-Agenda
-            Dim str As New Text.StringBuilder
+            Dim str As New System.Text.StringBuilder
 
             str.Append("Delete  from ")
             str.Append(Me.ObtenerNombreTabla)
@@ -540,7 +540,7 @@ Namespace Tablas
         Public Function ProfesionalesAgenda(ByVal CodAgenda As Integer) As Boolean
             ' Same rows as SeleccionarProfesionales, but sorted by Orden for display. Sorting uses
             ' the stored column, so NULLs are placed where the database puts them, not as 0.
-            Dim str As New Text.StringBuilder
+            Dim str As New System.Text.StringBuilder
 
             str.Append("Select * from ")
             str.Append(Me.ObtenerNombreTabla)

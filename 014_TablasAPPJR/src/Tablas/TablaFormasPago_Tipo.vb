@@ -292,6 +292,11 @@ Public Class FormasPago
         End Get
 
     End Property
+    Public ReadOnly Property Plazo(ByVal Numero As Integer) As Integer
+        Get
+            Return Plazo_Dias(Numero)
+        End Get
+    End Property
     ''' <summary>
     ''' Same naming rule as Plazo_Dias. Plazo_Porcentaje(2) reads Plazo2_Porcentaje.
     ''' </summary>

@@ -181,12 +181,10 @@ Public Class Impuestos
         '%IVA
         Me.CuotaIVA = CDec(Me.Base * TipoIVA) / Impuestos.nBase
         Me.CuotaIVA = Monedas.Redondear(Me.CuotaIVA, Me.Decimales)
-        If Me.Base < 0 Then Me.CuotaIVA = Me.CuotaIVA * -1
 
         '%RE
         Me.CuotaRE = CDec(Me.Base * TipoRE) / Impuestos.nBase
         Me.CuotaRE = Monedas.Redondear(Me.CuotaRE, Me.Decimales)
-        If Me.Base < 0 Then Me.CuotaRE = Me.CuotaRE * -1
 
         ' Retention is only charged when AplicarRetencion is True. Otherwise CuotaRetencion is
         ' reset to 0.
@@ -207,11 +205,9 @@ Public Class Impuestos
         Me.Base = BaseImp
         Me.CuotaIVA = CDec(Me.Base * TipoIVA) / Impuestos.nBase
         Me.CuotaIVA = Monedas.Redondear(Me.CuotaIVA, Me.Decimales)
-        If Me.Base < 0 Then Me.CuotaIVA = Me.CuotaIVA * -1
 
         Me.CuotaRE = CDec(Me.Base * TipoRE) / Impuestos.nBase
         Me.CuotaRE = Monedas.Redondear(Me.CuotaRE, Me.Decimales)
-        If Me.Base < 0 Then Me.CuotaRE = Me.CuotaRE * -1
 
         If Me.AplicarRetencion = True Then
             Me.pCuotaRET = CDec(Me.Base * Me.TipoRetencion) / Impuestos.nBase

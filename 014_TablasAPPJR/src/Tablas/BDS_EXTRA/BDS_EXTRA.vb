@@ -403,6 +403,7 @@ End Class
 ''' </summary>
 Public Class ArchivosInformes
     Inherits ElreVo.BD.TablaBD_SQL
+    Private pRuta As String
 
     Public Sub New(ByVal RutaINI As String)
         MyBase.New("ArchivosInformes", ElreVo.BD.FuncionesBD.ConexionINF)
@@ -491,6 +492,7 @@ End Class
 ''' </summary>
 Public Class ArchivosPruebas
     Inherits ElreVo.BD.TablaBD_SQL
+    Private pRuta As String
 
     Public Sub New()
         MyBase.New("ArchivosPruebas", ElreVo.BD.FuncionesBD.ConexionPRU)

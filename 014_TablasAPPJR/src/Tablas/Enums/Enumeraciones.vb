@@ -41,6 +41,10 @@ Namespace Tablas.Enums
 		OPOS
 		PuertoDedicado
 		USBPosiflexCR
+		IMPRESORA = ImpresoraPS
+		USB = OPOS
+		PUERTO_SERIE = PuertoDedicado
+		USB_CAJONPOSIFLEXCR = USBPosiflexCR
 	End Enum
 	Public Enum DocumentoFinalizarVisita
 		Ninguno
@@ -74,6 +78,7 @@ Namespace Tablas.Enums
 	End Enum
 	Public Enum ImpresoraTickets_Emulacion
 		ESC_POS
+		ESCPOS = ESC_POS
 		STAR
 	End Enum
 
