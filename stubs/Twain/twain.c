@@ -10,7 +10,8 @@
  * image information of a small colour page, its native transfer (a packed DIB) or file transfer
  * (a BMP file, the one format it offers), and the end of the transfer. Structures are the TWAIN
  * specification's, two-byte packed. A failed call leaves a condition code that DAT_STATUS reads.
- * Handles are plain pointers, so GlobalLock returns the handle itself.
+ * Each application that opens the manager gets its own session. Handles are plain pointers, so
+ * GlobalLock returns the handle itself.
  */
 #include <stdint.h>
 #include <stdio.h>
@@ -28,6 +29,7 @@
 /* condition codes */
 #define CC_SUCCESS 0
 #define CC_NODS 3
+#define CC_MAXCONNECTIONS 4
 #define CC_BADPROTOCOL 9
 #define CC_BADVALUE 10
 #define CC_SEQERROR 11
@@ -121,13 +123,27 @@ static const TW_IDENTITY scanner = {
     "Clinic suite", "Stand-in", "stand-in scanner"
 };
 
-static int dsm_open, ds_open, ds_enabled;
-static uint16_t last_cc, pending_event, pages;
-static int16_t xfer_count = -1;
-static uint16_t xfer_mech = TWSX_NATIVE, file_format = TWFF_BMP, indicators = 1, border = 0;
-static char custom_data[256];
-static uint32_t custom_len;
-static char setup_file[256] = "TWAIN.TMP";
+/* One session per application that opened the manager, found by the Id the manager gave it. */
+struct session {
+    uint32_t app;
+    int ds_open, ds_enabled;
+    uint16_t pending_event, pages;
+    int16_t xfer_count;
+    uint16_t xfer_mech, file_format, indicators, border;
+    char custom_data[256];
+    uint32_t custom_len;
+    char setup_file[256];
+};
+#define MAX_SESSIONS 64
+static struct session sessions[MAX_SESSIONS];
+static uint32_t next_app = 1;
+static uint16_t last_cc;
+
+static struct session *find(uint32_t app)
+{
+    for (int i = 0; app && i < MAX_SESSIONS; i++) if (sessions[i].app == app) return &sessions[i];
+    return NULL;
+}
 
 static uint16_t fail(uint16_t cc) { last_cc = cc; return RC_FAILURE; }
 
@@ -171,23 +187,23 @@ static void *enumeration(const uint16_t *items, uint32_t n, uint32_t current)
     return c;
 }
 
-static uint16_t capability(uint16_t msg, TW_CAPABILITY *cap)
+static uint16_t capability(struct session *s, uint16_t msg, TW_CAPABILITY *cap)
 {
     static const uint16_t mechs[] = {TWSX_NATIVE, TWSX_FILE}, formats[] = {TWFF_BMP};
     uint16_t type; int32_t value; int settable = 1;
     switch (cap->Cap) {
-    case CAP_XFERCOUNT: type = TWTY_INT16; value = xfer_count; break;
-    case ICAP_XFERMECH: type = TWTY_UINT16; value = xfer_mech; break;
-    case ICAP_IMAGEFILEFORMAT: type = TWTY_UINT16; value = file_format; break;
-    case CAP_INDICATORS: type = TWTY_BOOL; value = indicators; break;
-    case ICAP_AUTOMATICBORDERDETECTION: type = TWTY_BOOL; value = border; break;
+    case CAP_XFERCOUNT: type = TWTY_INT16; value = s->xfer_count; break;
+    case ICAP_XFERMECH: type = TWTY_UINT16; value = s->xfer_mech; break;
+    case ICAP_IMAGEFILEFORMAT: type = TWTY_UINT16; value = s->file_format; break;
+    case CAP_INDICATORS: type = TWTY_BOOL; value = s->indicators; break;
+    case ICAP_AUTOMATICBORDERDETECTION: type = TWTY_BOOL; value = s->border; break;
     case CAP_UICONTROLLABLE: case CAP_DEVICEONLINE: case CAP_ENABLEDSUIONLY: case CAP_CUSTOMDSDATA:
         type = TWTY_BOOL; value = 1; settable = 0; break;
     default: return fail(CC_CAPUNSUPPORTED);
     }
     switch (msg) {
     case MSG_GET:
-        if (cap->Cap == ICAP_XFERMECH) { cap->ConType = TWON_ENUMERATION; cap->hContainer = enumeration(mechs, 2, xfer_mech); return RC_SUCCESS; }
+        if (cap->Cap == ICAP_XFERMECH) { cap->ConType = TWON_ENUMERATION; cap->hContainer = enumeration(mechs, 2, s->xfer_mech); return RC_SUCCESS; }
         if (cap->Cap == ICAP_IMAGEFILEFORMAT) { cap->ConType = TWON_ENUMERATION; cap->hContainer = enumeration(formats, 1, 0); return RC_SUCCESS; }
         /* fall through: the other capabilities have a single value */
         __attribute__((fallthrough));
@@ -197,15 +213,15 @@ static uint16_t capability(uint16_t msg, TW_CAPABILITY *cap)
         cap->ConType = TWON_ONEVALUE; cap->hContainer = one_value(TWTY_INT32, settable ? 31 : 29); return RC_SUCCESS;
     case MSG_SET: {
         if (!settable) return fail(CC_CAPBADOPERATION);
-        if (ds_enabled) return fail(CC_SEQERROR);
+        if (s->ds_enabled) return fail(CC_SEQERROR);
         if (cap->ConType != TWON_ONEVALUE || !cap->hContainer) return fail(CC_BADVALUE);
         int32_t v; memcpy(&v, (unsigned char *)cap->hContainer + 2, 4);
         switch (cap->Cap) {
-        case CAP_XFERCOUNT: if ((int16_t)v == 0) return fail(CC_BADVALUE); xfer_count = (int16_t)v; break;
-        case ICAP_XFERMECH: if ((uint16_t)v != TWSX_NATIVE && (uint16_t)v != TWSX_FILE) return fail(CC_BADVALUE); xfer_mech = (uint16_t)v; break;
-        case ICAP_IMAGEFILEFORMAT: if ((uint16_t)v != TWFF_BMP) return fail(CC_BADVALUE); file_format = (uint16_t)v; break;
-        case CAP_INDICATORS: indicators = (uint16_t)v != 0; break;
-        case ICAP_AUTOMATICBORDERDETECTION: border = (uint16_t)v != 0; break;
+        case CAP_XFERCOUNT: if ((int16_t)v == 0) return fail(CC_BADVALUE); s->xfer_count = (int16_t)v; break;
+        case ICAP_XFERMECH: if ((uint16_t)v != TWSX_NATIVE && (uint16_t)v != TWSX_FILE) return fail(CC_BADVALUE); s->xfer_mech = (uint16_t)v; break;
+        case ICAP_IMAGEFILEFORMAT: if ((uint16_t)v != TWFF_BMP) return fail(CC_BADVALUE); s->file_format = (uint16_t)v; break;
+        case CAP_INDICATORS: s->indicators = (uint16_t)v != 0; break;
+        case ICAP_AUTOMATICBORDERDETECTION: s->border = (uint16_t)v != 0; break;
         }
         return RC_SUCCESS;
     }
@@ -232,31 +248,39 @@ static uint16_t write_bmp(const char *name)
 
 static uint16_t control(TW_IDENTITY *origin, uint16_t dat, uint16_t msg, void *data)
 {
+    struct session *s = find(origin->Id);
     switch (dat) {
     case DAT_PARENT:
         if (msg == MSG_OPENDSM) {
-            if (dsm_open) return fail(CC_SEQERROR);
-            dsm_open = 1; origin->Id = 100; return RC_SUCCESS;
+            if (find(origin->Id)) return fail(CC_SEQERROR);
+            struct session *n = NULL;
+            for (int i = 0; i < MAX_SESSIONS && !n; i++) if (!sessions[i].app) n = &sessions[i];
+            if (!n) return fail(CC_MAXCONNECTIONS);
+            memset(n, 0, sizeof *n);
+            n->app = origin->Id = next_app++;
+            n->xfer_count = -1; n->xfer_mech = TWSX_NATIVE; n->file_format = TWFF_BMP; n->indicators = 1;
+            strcpy(n->setup_file, "TWAIN.TMP");
+            return RC_SUCCESS;
         }
         if (msg == MSG_CLOSEDSM) {
-            if (!dsm_open || ds_open) return fail(CC_SEQERROR);
-            dsm_open = 0; return RC_SUCCESS;
+            if (!s || s->ds_open) return fail(CC_SEQERROR);
+            s->app = 0; return RC_SUCCESS;
         }
         break;
     case DAT_IDENTITY: {
         TW_IDENTITY *id = data;
-        if (!dsm_open) return fail(CC_SEQERROR);
+        if (!s) return fail(CC_SEQERROR);
         switch (msg) {
         case MSG_GETDEFAULT: case MSG_USERSELECT: *id = scanner; return RC_SUCCESS;
         case MSG_GETFIRST: *id = scanner; return RC_SUCCESS;
         case MSG_GETNEXT: last_cc = CC_NODS; return RC_ENDOFLIST;
         case MSG_OPENDS:
-            if (ds_open) return fail(CC_SEQERROR);
+            if (s->ds_open) return fail(CC_SEQERROR);
             if (id->ProductName[0] && strncmp(id->ProductName, scanner.ProductName, 34) != 0) return fail(CC_NODS);
-            *id = scanner; ds_open = 1; return RC_SUCCESS;
+            *id = scanner; s->ds_open = 1; return RC_SUCCESS;
         case MSG_CLOSEDS:
-            if (!ds_open || ds_enabled) return fail(CC_SEQERROR);
-            ds_open = 0; pages = 0; pending_event = MSG_NULL; return RC_SUCCESS;
+            if (!s->ds_open || s->ds_enabled) return fail(CC_SEQERROR);
+            s->ds_open = 0; s->pages = 0; s->pending_event = MSG_NULL; return RC_SUCCESS;
         }
         break;
     }
@@ -264,61 +288,61 @@ static uint16_t control(TW_IDENTITY *origin, uint16_t dat, uint16_t msg, void *d
         if (msg == MSG_GET) { ((TW_STATUS *)data)->ConditionCode = last_cc; last_cc = CC_SUCCESS; return RC_SUCCESS; }
         break;
     }
-    if (!ds_open) return fail(CC_SEQERROR);
+    if (!s || !s->ds_open) return fail(CC_SEQERROR);
     switch (dat) {
     case DAT_CAPABILITY:
-        return capability(msg, data);
+        return capability(s, msg, data);
     case DAT_CUSTOMDSDATA: {
         TW_CUSTOMDSDATA *cd = data;
         if (msg == MSG_GET) {
-            char *copy = calloc(1, custom_len + 1);
-            memcpy(copy, custom_data, custom_len);
-            cd->hData = copy; cd->InfoLength = custom_len; return RC_SUCCESS;
+            char *copy = calloc(1, s->custom_len + 1);
+            memcpy(copy, s->custom_data, s->custom_len);
+            cd->hData = copy; cd->InfoLength = s->custom_len; return RC_SUCCESS;
         }
         if (msg == MSG_SET) {
-            if (cd->InfoLength > sizeof custom_data) return fail(CC_BADVALUE);
-            memcpy(custom_data, cd->hData, cd->InfoLength); custom_len = cd->InfoLength; return RC_SUCCESS;
+            if (cd->InfoLength > sizeof s->custom_data) return fail(CC_BADVALUE);
+            memcpy(s->custom_data, cd->hData, cd->InfoLength); s->custom_len = cd->InfoLength; return RC_SUCCESS;
         }
         break;
     }
     case DAT_USERINTERFACE:
         if (msg == MSG_ENABLEDS || msg == MSG_ENABLEDSUIONLY) {
-            if (ds_enabled) return fail(CC_SEQERROR);
-            ds_enabled = 1;
-            pending_event = msg == MSG_ENABLEDS ? MSG_XFERREADY : MSG_CLOSEDSOK;
-            pages = msg == MSG_ENABLEDS ? 1 : 0;
+            if (s->ds_enabled) return fail(CC_SEQERROR);
+            s->ds_enabled = 1;
+            s->pending_event = msg == MSG_ENABLEDS ? MSG_XFERREADY : MSG_CLOSEDSOK;
+            s->pages = msg == MSG_ENABLEDS ? 1 : 0;
             return RC_SUCCESS;
         }
         if (msg == MSG_DISABLEDS) {
-            if (!ds_enabled) return fail(CC_SEQERROR);
-            ds_enabled = 0; pending_event = MSG_NULL; return RC_SUCCESS;
+            if (!s->ds_enabled) return fail(CC_SEQERROR);
+            s->ds_enabled = 0; s->pending_event = MSG_NULL; return RC_SUCCESS;
         }
         break;
     case DAT_EVENT:
         if (msg == MSG_PROCESSEVENT) {
             TW_EVENT *ev = data;
             ev->TWMessage = MSG_NULL;
-            if (!ds_enabled || pending_event == MSG_NULL) return RC_NOTDSEVENT;
-            ev->TWMessage = pending_event; pending_event = MSG_NULL;
+            if (!s->ds_enabled || s->pending_event == MSG_NULL) return RC_NOTDSEVENT;
+            ev->TWMessage = s->pending_event; s->pending_event = MSG_NULL;
             return RC_DSEVENT;
         }
         break;
     case DAT_PENDINGXFERS: {
         TW_PENDINGXFERS *px = data;
-        if (msg == MSG_ENDXFER) { if (pages > 0) pages--; }
-        else if (msg == MSG_RESET) pages = 0;
+        if (msg == MSG_ENDXFER) { if (s->pages > 0) s->pages--; }
+        else if (msg == MSG_RESET) s->pages = 0;
         else if (msg != MSG_GET && msg != MSG_STOPFEEDER) break;
-        px->Count = pages; px->EOJ = 0; return RC_SUCCESS;
+        px->Count = s->pages; px->EOJ = 0; return RC_SUCCESS;
     }
     case DAT_SETUPFILEXFER: {
         TW_SETUPFILEXFER *sf = data;
         if (msg == MSG_SET) {
             if (sf->Format != TWFF_BMP) return fail(CC_BADVALUE);
-            memcpy(setup_file, sf->FileName, sizeof setup_file); setup_file[255] = 0;
-            backslashes_to_slashes(setup_file); return RC_SUCCESS;
+            memcpy(s->setup_file, sf->FileName, sizeof s->setup_file); s->setup_file[255] = 0;
+            backslashes_to_slashes(s->setup_file); return RC_SUCCESS;
         }
         if (msg == MSG_GET || msg == MSG_GETDEFAULT || msg == MSG_RESET) {
-            memcpy(sf->FileName, setup_file, sizeof sf->FileName); sf->Format = TWFF_BMP; sf->VRefNum = 0;
+            memcpy(sf->FileName, s->setup_file, sizeof sf->FileName); sf->Format = TWFF_BMP; sf->VRefNum = 0;
             return RC_SUCCESS;
         }
         break;
@@ -327,9 +351,9 @@ static uint16_t control(TW_IDENTITY *origin, uint16_t dat, uint16_t msg, void *d
     return fail(CC_BADPROTOCOL);
 }
 
-static uint16_t image(uint16_t dat, uint16_t msg, void *data)
+static uint16_t image(struct session *s, uint16_t dat, uint16_t msg, void *data)
 {
-    if (!ds_open || !ds_enabled || pages == 0 || pending_event != MSG_NULL) return fail(CC_SEQERROR);
+    if (!s || !s->ds_open || !s->ds_enabled || s->pages == 0 || s->pending_event != MSG_NULL) return fail(CC_SEQERROR);
     if (msg != MSG_GET) return fail(CC_BADPROTOCOL);
     switch (dat) {
     case DAT_IMAGEINFO: {
@@ -348,7 +372,7 @@ static uint16_t image(uint16_t dat, uint16_t msg, void *data)
         return RC_XFERDONE;
     }
     case DAT_IMAGEFILEXFER:
-        return write_bmp(setup_file);
+        return write_bmp(s->setup_file);
     }
     return fail(CC_BADPROTOCOL);
 }
@@ -357,7 +381,7 @@ uint16_t DSM_Entry(TW_IDENTITY *origin, TW_IDENTITY *dest, uint32_t dg, uint16_t
 {
     (void)dest;
     if (dg == DG_CONTROL) return control(origin, dat, msg, data);
-    if (dg == DG_IMAGE) return image(dat, msg, data);
+    if (dg == DG_IMAGE) return image(find(origin->Id), dat, msg, data);
     return fail(CC_BADPROTOCOL);
 }
 
