@@ -128,7 +128,7 @@ Public Class Session
             Dim p = after("NOT NULL constraint failed:").Split("."c)
             Return Tuple.Create(515, "Cannot insert the value NULL into column '" & p.Last() & "', table '" & p(0) & "'; column does not allow nulls. INSERT fails.")
         End If
-        If m.Contains("already exists") Then Return Tuple.Create(2714, "There is already an object named '" & m.Split("'"c, """"c).ElementAtOrDefault(1) & "' in the database.")
+        If m.Contains("already exists") Then Return Tuple.Create(2714, "There is already an object named '" & Text.RegularExpressions.Regex.Match(m, "(\S+) already exists").Groups(1).Value.Trim(""""c) & "' in the database.")
         If m.Contains("syntax error") OrElse m.Contains("incomplete input") Then Return Tuple.Create(102, "Incorrect syntax: " & m)
         If m.Contains("no such function:") Then Return Tuple.Create(195, "'" & after("no such function:") & "' is not a recognized built-in function name.")
         If m.Contains("ambiguous column name:") Then Return Tuple.Create(209, "Ambiguous column name '" & after("ambiguous column name:") & "'.")

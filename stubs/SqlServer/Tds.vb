@@ -90,6 +90,7 @@ Public Class TdsWriter
             If Tds72 Then I32(0) Else U16(0)
             Dim flags = If(c.Nullable, 1, 0) Or If(c.Updateable, 8, 0) Or If(c.Identity, &H10, 0) Or If(c.BaseTable Is Nothing, &H20, 0)
             U16(flags)
+            If Fixed(c) <> 0 Then B(Fixed(c)) : BVar(c.Name) : Continue For
             B(c.Type)
             Select Case c.Type
                 Case &H6A : B(c.Len) : B(c.Prec) : B(c.Scale)
@@ -130,8 +131,33 @@ Public Class TdsWriter
         Next
     End Sub
 
+    ' A NOT NULL column of a nullable type goes as the fixed-length type (no length bytes), as the client expects.
+    Private Shared Function Fixed(c As ColInfo) As Integer
+        If c.Nullable Then Return 0
+        Select Case c.Type
+            Case &H26 : Return If(c.Len = 1, &H30, If(c.Len = 2, &H34, If(c.Len = 4, &H38, &H7F)))
+            Case &H68 : Return &H32
+            Case &H6D : Return If(c.Len = 4, &H3B, &H3E)
+            Case &H6E : Return &H3C
+            Case &H6F : Return &H3D
+        End Select
+        Return 0
+    End Function
+
     Private Sub Value(c As ColInfo, v As Object)
         Dim isNull = v Is Nothing OrElse TypeOf v Is DBNull
+        If Fixed(c) <> 0 Then
+            If isNull Then Throw New TsqlError(515, "Column '" & c.Name & "' holds NULL but does not allow nulls.")
+            Dim at = Buf.Position
+            Value(New ColInfo With {.Type = c.Type, .Len = c.Len, .Name = c.Name}, v)
+            Dim e = Buf.Position
+            ' drop the length byte just written
+            Dim raw(CInt(e - at) - 2) As Byte
+            Array.Copy(Buf.GetBuffer(), CInt(at) + 1, raw, 0, raw.Length)
+            Buf.SetLength(at)
+            Bytes(raw)
+            Return
+        End If
         Try
             Select Case c.Type
                 Case &H26
@@ -238,6 +264,7 @@ Public Class TdsConnection
     Private PacketSize As Integer = 4096
     Private Tds72 As Boolean = True
     Private S As Session
+    Private Shared ReadOnly Trace As Boolean = Environment.GetEnvironmentVariable("SQLSTANDIN_TRACE") = "1"
     Private W As TdsWriter
 
     Public Sub New(c As TcpClient)
@@ -308,6 +335,7 @@ Public Class TdsConnection
                 W.EnvResetAck()
             End If
             S.SetWriter(W)
+            If Trace Then Console.Error.WriteLine("<< type " & type & " status " & status & ": " & If(type = 1, Encoding.Unicode.GetString(msg, SkipHeaders(msg), msg.Length - SkipHeaders(msg)), BitConverter.ToString(msg, 0, Math.Min(msg.Length, 400))))
             Select Case type
                 Case 1 : S.Execute(Encoding.Unicode.GetString(msg, SkipHeaders(msg), msg.Length - SkipHeaders(msg)), Nothing)
                 Case 3 : Rpc(msg)
@@ -315,6 +343,7 @@ Public Class TdsConnection
                 Case 14 : W.Done(&HFD, 0, 0, 0)
                 Case Else : W.ErrorToken(50000, 16, "TDS message type " & type & " is not supported by the stand-in.") : W.Done(&HFD, 2, 0, 0)
             End Select
+            If Trace Then Console.Error.WriteLine(">> " & BitConverter.ToString(W.Buf.ToArray()))
             Send(W.Buf.ToArray())
         Loop
     End Sub
