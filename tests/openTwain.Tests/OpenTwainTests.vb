@@ -63,6 +63,17 @@ Public Class OpenTwainTests
     End Sub
 
     <Fact>
+    Public Sub L5_PrepareToCatchSettings_EndsWhenTheSourceAcceptsItsSettings()
+        Dim tw As New Twain(False)
+        Dim aceptado As Boolean
+        AddHandler tw.CloseDsOkEvent, Sub() aceptado = True
+        Assert.True(tw.PrepareToCatchSettings(Escaner, False))
+        Bombear(Function() aceptado)
+        Assert.True(aceptado)
+        Assert.Equal(2S, tw.TwState)
+    End Sub
+
+    <Fact>
     Public Sub L5_SetSource_ReadsTheSourceCapabilities()
         Dim tw As New Twain(False)
         Assert.True(tw.SetSource(Escaner))
