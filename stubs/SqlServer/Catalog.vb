@@ -115,6 +115,10 @@ Public Module Catalog
         If ro Then cs.Mode = SqliteOpenMode.ReadOnly
         Dim c As New SqliteConnection(cs.ToString())
         c.Open()
+        ' "x" is always a name (as [x] in T-SQL), never a string: SQLITE_DBCONFIG_DQS_DML / _DDL off
+        Dim r As Integer
+        SQLitePCL.raw.sqlite3_db_config(c.Handle, 1013, 0, r)
+        SQLitePCL.raw.sqlite3_db_config(c.Handle, 1014, 0, r)
         AddFunctions(c)
         Return c
     End Function

@@ -116,9 +116,9 @@ Public Class Session
         Dim m = ex.Message
         Dim i = m.IndexOf("SQLite Error ")
         If m.Contains("': ") Then m = m.Substring(m.IndexOf("': ") + 3)
-        Dim after = Function(k As String) m.Substring(m.IndexOf(k) + k.Length).Trim().TrimEnd("."c)
+        Dim after = Function(k As String) m.Substring(m.IndexOf(k) + k.Length).Trim().TrimEnd("."c, "'"c)
         If m.Contains("no such table:") Then Return Tuple.Create(208, "Invalid object name '" & after("no such table:").Replace("main.", "") & "'.")
-        If m.Contains("no such column:") Then Return Tuple.Create(207, "Invalid column name '" & after("no such column:") & "'.")
+        If m.Contains("no such column:") Then Return Tuple.Create(207, "Invalid column name '" & after("no such column:").Split(" "c)(0).Trim(""""c) & "'.")
         If m.Contains("has no column named") Then Return Tuple.Create(207, "Invalid column name '" & after("has no column named") & "'.")
         If m.Contains("UNIQUE constraint failed:") Then
             Dim t = after("UNIQUE constraint failed:").Split("."c)(0)
@@ -376,6 +376,8 @@ Public Class Session
                 Dim infos As New Dictionary(Of String, Dictionary(Of String, String()))(StringComparer.OrdinalIgnoreCase)
                 For i = 0 To r.FieldCount - 1
                     Dim c As New ColInfo With {.Name = r.GetName(i)}
+                    ' an expression without an alias has no name, as in SQL Server
+                    If c.Name.IndexOfAny("( )+-*/',|".ToCharArray()) >= 0 AndAlso sch.Rows(i)("BaseColumnName") Is DBNull.Value Then c.Name = ""
                     Dim row = sch.Rows(i)
                     Dim bt = TryCast(row("BaseTableName"), String), bc = TryCast(row("BaseColumnName"), String)
                     If Not String.IsNullOrEmpty(bt) AndAlso Not String.IsNullOrEmpty(bc) Then

@@ -91,6 +91,13 @@ Public Module Sql
                 End While
                 i += 1
                 r.Add(New Tok(TK.Str, sb.ToString()))
+            ElseIf c = "0"c AndAlso i + 1 < n AndAlso (s(i + 1) = "x"c OrElse s(i + 1) = "X"c) Then
+                Dim st = i + 2
+                i += 2
+                While i < n AndAlso Uri.IsHexDigit(s(i)) : i += 1 : End While
+                Dim hex = s.Substring(st, i - st)
+                If hex.Length Mod 2 = 1 Then hex = "0" & hex
+                r.Add(New Tok(TK.Num, "X'" & hex & "'"))
             ElseIf Char.IsDigit(c) OrElse (c = "."c AndAlso i + 1 < n AndAlso Char.IsDigit(s(i + 1))) Then
                 Dim st = i
                 While i < n AndAlso (Char.IsDigit(s(i)) OrElse s(i) = "."c) : i += 1 : End While
@@ -212,6 +219,12 @@ Public Module Sql
     Public Function ToDate(o As Object) As DateTime?
         If o Is Nothing OrElse TypeOf o Is DBNull Then Return Nothing
         If TypeOf o Is DateTime Then Return CType(o, DateTime)
+        If TypeOf o Is Byte() AndAlso CType(o, Byte()).Length = 8 Then
+            Dim b = CType(o, Byte())
+            Dim days = (CInt(b(0)) << 24) Or (CInt(b(1)) << 16) Or (CInt(b(2)) << 8) Or b(3)
+            Dim ticks = (CLng(b(4)) << 24) Or (CLng(b(5)) << 16) Or (CLng(b(6)) << 8) Or b(7)
+            Return Base1900.AddDays(days).AddMilliseconds(Math.Round(ticks / 0.3))
+        End If
         If TypeOf o Is String Then
             Dim d As DateTime
             Dim s = CStr(o).Trim()
@@ -268,6 +281,8 @@ Public Module Sql
         InlineFunctions(t, c)
         RewriteFunctions(t)
         For Each k In t
+            ' T-SQL has no TRUE/FALSE literals: they are column names there
+            If k.Kind = TK.Word AndAlso (k.IsWord("TRUE") OrElse k.IsWord("FALSE")) Then k.Kind = TK.QIdent
             If k.Kind = TK.Str AndAlso IsDateLiteral(k.Text) Then k.Text = Canon(ToDate(k.Text).Value)
             If k.Kind = TK.Var AndAlso k.Text.StartsWith("@@") Then
                 Select Case k.Up()

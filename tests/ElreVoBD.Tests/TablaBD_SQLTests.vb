@@ -24,7 +24,8 @@ End Class
 Public Class TablaBD_SQLTests
     Implements IDisposable
 
-    Private Const Servidor As String = "127.0.0.1"
+    ' SQLSERVER_ADDRESS (e.g. "127.0.0.1,14330") points the tests at another stand-in than the one on port 1433.
+    Private Shared ReadOnly Servidor As String = If(Environment.GetEnvironmentVariable("SQLSERVER_ADDRESS"), "127.0.0.1")
     Private ReadOnly Bd As String = "ElreVo_T" & Guid.NewGuid().ToString("N").Substring(0, 10)
 
     Public Sub New()
