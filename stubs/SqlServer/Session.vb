@@ -405,7 +405,12 @@ Public Class Session
         For i = 0 To cols.Count - 1
             If cols(i).Type = 0 Then Infer(cols(i), rows, i)
         Next
-        If W IsNot Nothing AndAlso cols.Count > 0 Then W.Result(cols, rows, Browse)
+        If W IsNot Nothing AndAlso cols.Count > 0 Then
+            ' written aside first, so a value that fails to convert leaves no half result before the error
+            Dim aside As New TdsWriter With {.Tds72 = W.Tds72}
+            aside.Result(cols, rows, Browse)
+            W.Bytes(aside.Buf.ToArray())
+        End If
         Done(rows.Count, True, rpc, &HC1)
     End Sub
 
@@ -468,7 +473,7 @@ Public Class Session
         ElseIf kinds.Contains(GetType(Double)) Then
             c.Type = &H6D : c.Len = 8
         ElseIf kinds.Count = 0 Then
-            c.Type = &H26 : c.Len = 4
+            c.Type = &HE7 : c.Len = 8000
         Else
             c.Type = &H26 : c.Len = If(big, 8, 4)
         End If
