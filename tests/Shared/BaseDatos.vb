@@ -2,7 +2,7 @@
 ' a fresh copy of the six databases, restored through the SQL Server stand-in (stubs/SqlServer, 127.0.0.1) from
 ' the .BAK files the build writes beside InicializarBases.exe, with 001's shared connections pointed at the copy.
 ' As an xunit IClassFixture each test class gets its own copy under unique names (a test that wants its own makes
-' New BaseDatos in its constructor); New(True) restores under the real names (IFISIO, ...), for code that names its
+' New BaseDatos in its constructor); BaseDatos.ConNombresReales() restores under the real names (IFISIO, ...), for code that names its
 ' database itself. The connections are Shared, so database test classes join <Collection("BaseDatos")>, which runs
 ' them one at a time.
 Imports System.Data.SqlClient
@@ -16,7 +16,8 @@ End Class
 Public Class BaseDatos
     Implements IDisposable
 
-    Public Const Servidor As String = "127.0.0.1"
+    ' SQLSERVER_ADDRESS (e.g. "127.0.0.1,14330") points at another stand-in than the one on port 1433.
+    Public Shared ReadOnly Servidor As String = If(Environment.GetEnvironmentVariable("SQLSERVER_ADDRESS"), "127.0.0.1")
     Public Shared ReadOnly Bases() As String = {"IFISIO", "IFISIO_ER", "IFISIO_GRAFICOS", "IFISIO_INFORMES", "IFISIO_ACL", "IFISIO_PRUEBAS"}
 
     ' "" under the real names, else a suffix unique to this copy.
@@ -27,7 +28,12 @@ Public Class BaseDatos
         Me.New(False)
     End Sub
 
-    Public Sub New(ByVal nombresReales As Boolean)
+    ' A copy under the real names (IFISIO, ...).
+    Public Shared Function ConNombresReales() As BaseDatos
+        Return New BaseDatos(True)
+    End Function
+
+    Private Sub New(ByVal nombresReales As Boolean)
         Sufijo = If(nombresReales, "", "_T" & Guid.NewGuid().ToString("N").Substring(0, 10))
         Directory.CreateDirectory(CarpetaDatos)
         For Each b As String In Bases
