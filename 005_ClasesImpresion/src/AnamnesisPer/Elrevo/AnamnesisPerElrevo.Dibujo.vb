@@ -22,21 +22,20 @@ Partial Public Class Anamnesis
     End Sub
 
     ''' <summary>
-    ''' Draws the current question of HISTA at PosY, its answer wrapped across Ancho below it and
-    ''' its notes, and moves PosY below them. A question that does not fit above YFin is not drawn
+    ''' Draws the current question of HISTA at PosY with its one-letter answer at the right edge and
+    ''' its notes wrapped across Ancho below, and moves PosY below them. A question that does not fit above YFin is not drawn
     ''' here: PosY is moved past YFin, so the page ends and the same question starts the next page.
     ''' One taller than a whole page is drawn cut at YFin.
     ''' </summary>
     Private Sub ImprimirPregunta(ByVal G As Graphics)
         Dim AltoPregunta As Single = Me.FuenteTextosN.GetHeight(G)
-        Dim AltoRespuesta As Single = AltoParrafo(G, Me.HISTA.Respuesta, Me.FuenteTextos, Ancho)
-        Dim AltoNotas As Single = AltoParrafo(G, Me.HISTA.Anotaciones, Me.FuenteTextos, Ancho)
-        If PosY + AltoPregunta + AltoRespuesta + AltoNotas > YFin AndAlso PosY > YIni Then
+        Dim AltoNotas As Single = AltoParrafo(G, Me.HISTA.Anotaciones, Me.FuenteTextos, Ancho - 5)
+        If PosY + AltoPregunta + AltoNotas > YFin AndAlso PosY > YIni Then
             PosY = YFin + 1
             Return
         End If
+        Linea(G, Me.HISTA.Respuesta, Me.FuenteTextosN, PosX1, PosY, Ancho, StringAlignment.Far)
         Dim Y As Single = Linea(G, Me.HISTA.TextoPregunta, Me.FuenteTextosN, PosX1, PosY, Ancho, StringAlignment.Near)
-        Y += Parrafo(G, Me.HISTA.Respuesta, Me.FuenteTextos, PosX1 + 5, Y, Ancho - 5, YFin - Y)
         Y += Parrafo(G, Me.HISTA.Anotaciones, Me.FuenteTextos, PosX1 + 5, Y, Ancho - 5, YFin - Y)
         PosY = Math.Min(YFin, CInt(Math.Ceiling(Y)) + 2)
     End Sub
