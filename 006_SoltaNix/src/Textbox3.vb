@@ -7,6 +7,10 @@ Public Class Textbox3
         Digitos
         Fechas
         Horas
+        Caracteres
+        Entero
+        Letras
+        SoloTexto
     End Enum
 #End Region
 #Region "'Variables"
@@ -84,6 +88,26 @@ Public Class Textbox3
                 End If
             Case TiposEntrada.Digitos
                 If Not Char.IsDigit(e.KeyChar) Then
+                    e.Handled = True
+                End If
+            Case TiposEntrada.Entero
+                ' A whole number: digits, and a minus only into an empty box.
+                If Not (Char.IsDigit(e.KeyChar) OrElse (e.KeyChar = "-" AndAlso Me.Text.Length = 0)) Then
+                    e.Handled = True
+                End If
+            Case TiposEntrada.Caracteres
+                ' Letters and digits, no signs or spaces (codes such as "ESP" or "0034").
+                If Not Char.IsLetterOrDigit(e.KeyChar) Then
+                    e.Handled = True
+                End If
+            Case TiposEntrada.Letras
+                ' Letters and the spaces between words.
+                If Not (Char.IsLetter(e.KeyChar) OrElse e.KeyChar = " ") Then
+                    e.Handled = True
+                End If
+            Case TiposEntrada.SoloTexto
+                ' Any text but digits.
+                If Char.IsDigit(e.KeyChar) Then
                     e.Handled = True
                 End If
         End Select
