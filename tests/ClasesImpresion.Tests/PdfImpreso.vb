@@ -38,12 +38,12 @@ Module PdfImpreso
         emp.BuscarPorCP("01")
         emp.ModificarRegistro()
         emp.NombreComercial = "Clinica Sol" : emp.RazonSocial = "Sol Fisioterapia SL" : emp.CIF = "B12345678"
-        emp.Direccion = "Calle Mayor 1" : emp.CodigoPostal = "46001" : emp.Telefono1 = "961000000"
-        emp.TextoLOPD = "Sus datos se tratan conforme a la ley."
+        emp.Direccion = "Calle Mayor 1" : emp.CodigoPostal = "46001" : emp.Poblacion = "46001" : emp.Telefono1 = "961000000"
+        emp.TextoLOPD = "Sus datos se tratan conforme a la ley." : emp.Factura_Logo = New Bitmap(8, 4)
         emp.AñadirModificaciones() : emp.GuardarModificaciones()
         Nueva(New Provincias(), "CodProvincia", "46", "Descripcion", "Valencia")
         Nueva(New Poblaciones(), "CodPoblacion", "46001", "CodProvincia", "46", "Poblacion", "Valencia", "CodigoPostal", "46001")
-        Nueva(New Clientes(), "CodCliente", "PAC0000001", "Nombre", "Ana", "Apellidos", "Gil Soler", "DNI", "12345678Z",
+        Nueva(New Clientes(), "CodCliente", "PAC0000001", "Nombre", "Ana", "Apellidos", "Gil Soler", "RazonSocial", "Ana Gil Soler", "DNI", "12345678Z",
               "Direccion", "Plaza Nueva 3", "Poblacion", "46001", "CodigoPostal", "46001", "FechaAlta", Date.Today)
     End Sub
 End Module
