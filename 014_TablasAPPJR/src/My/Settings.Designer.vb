@@ -38,6 +38,15 @@ Namespace My
 				Return defaultInstance
 			End Get
 		End Property
+
+		<Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+		 Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+		 Global.System.Configuration.DefaultSettingValueAttribute("https://api.mensatek.com/v4/enviar.php")>  _
+		Public ReadOnly Property URLMensatek() As String
+			Get
+				Return CType(Me("URLMensatek"),String)
+			End Get
+		End Property
 	End Class
 End Namespace
 

@@ -249,7 +249,7 @@ Namespace Tablas
         Http.QueryString.Add("Report", CuentasMensajes.BoolA01(Mensaje.InformeEntrega))
         Http.QueryString.Add("Descuento", CuentasMensajes.BoolA01(Mensaje.UsarDescuento))
 
-        Dim url As String = "https://api.mensatek.com/v4/enviar.php"
+        Dim url As String = My.Settings.URLMensatek
         Dim response As IO.Stream = Http.OpenRead(url)
         Dim sr As IO.StreamReader = New IO.StreamReader(response)
 
