@@ -101,5 +101,6 @@ Public Class CampañasTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Bd.Dispose()
+        Directory.Delete(Carpeta, True)
     End Sub
 End Class
