@@ -89,7 +89,7 @@ Public Class Accesos
             Return CInt(Convert.ToString(Campo("TipoAcceso")))
         End Get
         Set(ByVal Value As Tablas.Enums.TipoAcceso)
-            Campo("TipoAcceso") = Value.ToString
+            Campo("TipoAcceso") = CInt(Value)
         End Set
     End Property
     Public Property Autorizado() As Boolean
