@@ -13,10 +13,16 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             Items.Changed = AddressOf ShowItems
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             Controls.Add(_strip)
         End Sub
 
-        Public ReadOnly Property Items As New SubItemsCollection
+        Public ReadOnly Property Items As New ItemCollection(Of BaseItem)
+        Protected Overrides ReadOnly Property DefaultSize As Size
+            Get
+                Return New Size(200, 25)
+            End Get
+        End Property
         Public Property Style As eDotNetBarStyle
         Public Property AntiAlias As Boolean
         Public Property ShowToolTips As Boolean

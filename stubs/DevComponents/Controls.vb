@@ -36,14 +36,19 @@ End Namespace
 
 Namespace DevComponents.DotNetBar.Controls
 
-    ''' <summary>The caption of a TextBoxX's own button (ButtonCustom, ButtonCustom2).</summary>
+    ''' <summary>A TextBoxX's own button (ButtonCustom, ButtonCustom2), put inside the box once shown.</summary>
     Public Class InputButtonSettings
         Friend ReadOnly Button As New Button With {.Dock = DockStyle.Right, .Width = 22, .Visible = False, .Cursor = Cursors.Default}
+        Private ReadOnly _owner As Control
+        Friend Sub New(owner As Control)
+            _owner = owner
+        End Sub
         Public Property Visible As Boolean
             Get
                 Return Button.Visible
             End Get
             Set(value As Boolean)
+                If value AndAlso Button.Parent Is Nothing Then _owner.Controls.Add(Button)
                 Button.Visible = value
             End Set
         End Property
@@ -80,14 +85,14 @@ Namespace DevComponents.DotNetBar.Controls
         Public Event ButtonCustom2Click As EventHandler
 
         Public Sub New()
-            Controls.Add(ButtonCustom2.Button)
-            Controls.Add(ButtonCustom.Button)
+            ButtonCustom = New InputButtonSettings(Me)
+            ButtonCustom2 = New InputButtonSettings(Me)
             AddHandler ButtonCustom.Button.Click, Sub(s, e) RaiseEvent ButtonCustomClick(Me, e)
             AddHandler ButtonCustom2.Button.Click, Sub(s, e) RaiseEvent ButtonCustom2Click(Me, e)
         End Sub
 
-        Public ReadOnly Property ButtonCustom As New InputButtonSettings
-        Public ReadOnly Property ButtonCustom2 As New InputButtonSettings
+        Public ReadOnly Property ButtonCustom As InputButtonSettings
+        Public ReadOnly Property ButtonCustom2 As InputButtonSettings
         Public ReadOnly Property Border As New ElementStyle
         Public Property FocusHighlightEnabled As Boolean
         Public Property WatermarkText As String = ""

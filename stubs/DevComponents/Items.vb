@@ -7,21 +7,21 @@ Imports System.ComponentModel
 Namespace DevComponents.DotNetBar
 
     ''' <summary>A list of items that tells its owner when it changes.</summary>
-    Public Class SubItemsCollection
-        Inherits Collection(Of BaseItem)
+    Public Class ItemCollection(Of T As BaseItem)
+        Inherits Collection(Of T)
         Friend Changed As Action
 
-        Public Sub AddRange(newItems As BaseItem())
+        Public Sub AddRange(newItems As T())
             For Each i In newItems
                 Items.Add(i)
             Next
             Changed?.Invoke()
         End Sub
-        Protected Overrides Sub InsertItem(index As Integer, item As BaseItem)
+        Protected Overrides Sub InsertItem(index As Integer, item As T)
             MyBase.InsertItem(index, item)
             Changed?.Invoke()
         End Sub
-        Protected Overrides Sub SetItem(index As Integer, item As BaseItem)
+        Protected Overrides Sub SetItem(index As Integer, item As T)
             MyBase.SetItem(index, item)
             Changed?.Invoke()
         End Sub
@@ -50,7 +50,7 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Public Property Name As String = ""
-        Public ReadOnly Property SubItems As New SubItemsCollection
+        Public ReadOnly Property SubItems As New ItemCollection(Of BaseItem)
         Public Property BeginGroup As Boolean
         Public Property Cursor As Cursor
         Public Property ForeColor As Color

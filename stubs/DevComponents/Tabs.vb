@@ -68,10 +68,11 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             Tabs.Changed = AddressOf TabsChanged
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
             Controls.Add(_strip)
         End Sub
 
-        Public ReadOnly Property Tabs As New SubItemsCollection
+        Public ReadOnly Property Tabs As New ItemCollection(Of TabItem)
         Public Property Style As eTabStripStyle
         Public Property TabLayoutType As eTabLayoutType
         Public Property AntiAlias As Boolean
@@ -102,7 +103,7 @@ Namespace DevComponents.DotNetBar
         Public Property SelectedTab As TabItem
             Get
                 If _selected < 0 OrElse _selected >= Tabs.Count Then Return Nothing
-                Return DirectCast(Tabs(_selected), TabItem)
+                Return Tabs(_selected)
             End Get
             Set(value As TabItem)
                 SelectedTabIndex = Tabs.IndexOf(value)
@@ -144,7 +145,7 @@ Namespace DevComponents.DotNetBar
         ''' <summary>Shows the selected tab's panel and hides the others'.</summary>
         Friend Sub ShowSelected()
             For i = 0 To Tabs.Count - 1
-                Dim t = DirectCast(Tabs(i), TabItem)
+                Dim t = Tabs(i)
                 If t.View IsNot Nothing Then DirectCast(t.View, ToolStripButton).Checked = (i = _selected)
                 If t.AttachedControl IsNot Nothing Then
                     t.AttachedControl.Visible = (i = _selected)
