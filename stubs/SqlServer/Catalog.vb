@@ -1,6 +1,7 @@
 ' Stand-in for Microsoft SQL Server: the catalogue of databases (master.sqlite in the data folder),
 ' SQLite connections with the T-SQL functions, backup and restore as copies of a database's SQLite file.
 Imports System.Globalization
+Imports System.Text.RegularExpressions
 
 Public Module Catalog
     Public DataDir As String
@@ -103,8 +104,10 @@ Public Module Catalog
                     Throw New TsqlError(3241, "The media family on device '" & bak & "' is incorrectly formed. SQL Server cannot process this media family.")
                 End Try
             End Using
-            Using d = OpenFile(dest)
+            Using d = OpenFile(dest), ri = d.CreateCommand()
                 s.BackupDatabase(d)
+                ri.CommandText = "REINDEX NOCASE" ' keys ordered by this server's collation
+                ri.ExecuteNonQuery()
             End Using
         End Using
         Register(If(current Is Nothing, name, DbName(name)), dest)
@@ -206,7 +209,56 @@ Public Module Catalog
         End Select
     End Function
 
+    ' Text compares as SQL Server's default collation (Modern_Spanish_CI_AS): case folded for every letter
+    ' (ñ = Ñ, á = Á), accents kept, trailing blanks ignored; LIKE the same, with [set], [^set] and ESCAPE.
+    Private ReadOnly Es As CompareInfo = CultureInfo.GetCultureInfo("es-ES").CompareInfo
+
+    Public Function CompareCI(a As String, b As String) As Integer
+        Return Es.Compare(a.TrimEnd(" "c), b.TrimEnd(" "c), CompareOptions.IgnoreCase)
+    End Function
+
+    Public Function LikeRegex(p As String, esc As String) As String
+        Dim sb As New StringBuilder("^")
+        Dim i = 0
+        While i < p.Length
+            Dim ch = p(i)
+            If esc IsNot Nothing AndAlso esc.Length = 1 AndAlso ch = esc(0) AndAlso i + 1 < p.Length Then
+                i += 1 : sb.Append(Regex.Escape(p(i)))
+            ElseIf ch = "%"c Then
+                sb.Append(".*")
+            ElseIf ch = "_"c Then
+                sb.Append("."c)
+            ElseIf ch = "["c AndAlso p.IndexOf("]"c, i + 1) > i + 1 Then
+                Dim e = p.IndexOf("]"c, i + 1)
+                Dim body = p.Substring(i + 1, e - i - 1)
+                Dim neg = body.StartsWith("^") AndAlso body.Length > 1
+                If neg Then body = body.Substring(1)
+                sb.Append(If(neg, "[^", "[")).Append(Regex.Replace(body, "[\\\[\]\^]", "\$0")).Append("]"c)
+                i = e
+            Else
+                sb.Append(Regex.Escape(ch))
+            End If
+            i += 1
+        End While
+        Return sb.Append("$"c).ToString()
+    End Function
+
+    Private Function TsqlLike(args As Object()) As Object
+        If IsNull(args(0)) OrElse IsNull(args(1)) Then Return Nothing
+        Dim esc = If(args.Length > 2 AndAlso Not IsNull(args(2)), CStr(args(2)), Nothing)
+        Try
+            Return If(Regex.IsMatch(TrimNum(args(1)), LikeRegex(TrimNum(args(0)), esc), RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant Or RegexOptions.Singleline), 1L, 0L)
+        Catch ex As ArgumentException
+            Return 0L ' a [z-a] range matches nothing
+        End Try
+    End Function
+
     Private Sub AddFunctions(c As SqliteConnection)
+        c.CreateCollation("NOCASE", AddressOf CompareCI)
+        c.CreateFunction("like", Function(p As Object, v As Object) TsqlLike({p, v}), True)
+        c.CreateFunction("like", Function(p As Object, v As Object, e As Object) TsqlLike({p, v, e}), True)
+        c.CreateFunction("upper", Function(a As Object) If(IsNull(a), Nothing, CObj(TrimNum(a).ToUpperInvariant())), True)
+        c.CreateFunction("lower", Function(a As Object) If(IsNull(a), Nothing, CObj(TrimNum(a).ToLowerInvariant())), True)
         c.CreateFunction("tsql_getdate", Function() Canon(DateTime.Now), False)
         c.CreateFunction("tsql_newid", Function() Guid.NewGuid().ToString().ToUpperInvariant(), False)
         c.CreateFunction("year", Function(a As Object) If(IsNull(a), Nothing, CObj(CLng(ToDate(a).Value.Year))), True)

@@ -52,6 +52,7 @@ Public Class Session
     Private Sub LoadCatalog()
         C.Functions = New Dictionary(Of String, String())(StringComparer.OrdinalIgnoreCase)
         C.TextCols = New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        C.Tables = New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         Dim numCols As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         Using cmd = Conn.CreateCommand()
             cmd.CommandText = "SELECT m.name, p.name, p.type FROM sqlite_master m, pragma_table_info(m.name) p WHERE m.type IN ('table','view')"
@@ -59,7 +60,7 @@ Public Class Session
                 While r.Read()
                     Dim ty = If(r.IsDBNull(2), "", r.GetString(2)).ToLowerInvariant()
                     If ty.Contains("char") OrElse ty.Contains("text") Then C.TextCols.Add(r.GetString(1)) Else numCols.Add(r.GetString(1))
-                    If r.GetString(0) = "__tsql_functions" Then Continue While
+                    C.Tables.Add(r.GetString(0))
                 End While
             End Using
             C.TextCols.ExceptWith(numCols)
@@ -393,6 +394,7 @@ Public Class Session
                     End If
                     cols.Add(c)
                 Next
+                ExprTypes(cols, infos)
                 If Not FmtOnly Then
                     While r.Read()
                         Dim v(r.FieldCount - 1) As Object
@@ -403,7 +405,7 @@ Public Class Session
             End Using
         End Using
         For i = 0 To cols.Count - 1
-            If cols(i).Type = 0 Then Infer(cols(i), rows, i)
+            If cols(i).Type = 0 OrElse Not Fits(cols(i), rows, i) Then Infer(cols(i), rows, i)
         Next
         If W IsNot Nothing AndAlso cols.Count > 0 Then
             ' written aside first, so a value that fails to convert leaves no half result before the error
@@ -413,6 +415,52 @@ Public Class Session
         End If
         Done(rows.Count, True, rpc, &HC1)
     End Sub
+
+    ' Expression columns typed from the select list as SQL Server would (SUM of money is money), matched by
+    ' position, or by alias when the list has a *.
+    Private Sub ExprTypes(cols As List(Of ColInfo), infos As Dictionary(Of String, Dictionary(Of String, String())))
+        Dim t = C.LastToks
+        If t Is Nothing OrElse t.Count = 0 OrElse Not t(0).IsWord("SELECT") Then Return
+        Dim refs = t.Where(Function(k) k.IsName() AndAlso C.Tables.Contains(k.Text)).Select(Function(k) k.Text).Distinct(StringComparer.OrdinalIgnoreCase).ToList()
+        For Each tb In refs
+            If Not infos.ContainsKey(tb) Then infos(tb) = Columns(tb)
+        Next
+        Dim col = Function(q As String, n As String) As String
+                      For Each tb In If(q IsNot Nothing AndAlso infos.ContainsKey(q), {q}.ToList(), refs)
+                          Dim ci As String() = Nothing
+                          If infos(tb).TryGetValue(n, ci) Then Return ci(0)
+                      Next
+                      Return Nothing
+                  End Function
+        Dim items = SelectItems(t, 0)
+        If items.Count > 0 AndAlso (items(0)(0).IsWord("DISTINCT") OrElse items(0)(0).IsWord("ALL")) Then items(0).RemoveAt(0)
+        Dim star = items.Any(Function(it) it.Last().IsSym("*"))
+        For n = 0 To items.Count - 1
+            Dim it = items(n), e = it.Count - 1, al As String = Nothing
+            If it.Count > 2 AndAlso it(e - 1).IsWord("AS") Then
+                al = it(e).Text : e -= 2
+            ElseIf it.Count > 1 AndAlso it(e).IsName() AndAlso Not it(e - 1).IsSym(".") AndAlso (it(e - 1).IsName() OrElse it(e - 1).IsSym(")") OrElse it(e - 1).Kind = TK.Num) Then
+                al = it(e).Text : e -= 1
+            End If
+            Dim c = If(star, cols.FirstOrDefault(Function(x) al IsNot Nothing AndAlso x.Name.Equals(al, StringComparison.OrdinalIgnoreCase)), If(n < cols.Count, cols(n), Nothing))
+            If c Is Nothing OrElse c.Type <> 0 Then Continue For
+            Dim ty = ExprType(it, 0, e, col)
+            If ty IsNot Nothing Then FromDecl(c, ty)
+        Next
+    End Sub
+
+    ' Whether the values fetched suit the type the column was given.
+    Private Shared Function Fits(c As ColInfo, rows As List(Of Object()), i As Integer) As Boolean
+        For Each r In rows
+            Dim v = r(i)
+            If v Is Nothing OrElse TypeOf v Is DBNull Then Continue For
+            Select Case c.Type
+                Case &H26, &H68, &H6D, &H6E, &H6A : If Not (TypeOf v Is Long OrElse TypeOf v Is Double) Then Return False
+                Case &H6F : If Not (TypeOf v Is String AndAlso CanonDate.IsMatch(CStr(v))) Then Return False
+            End Select
+        Next
+        Return True
+    End Function
 
     Public Shared Function FromDecl(c As ColInfo, decl As String) As Boolean
         Dim d = decl.ToLowerInvariant().Trim()

@@ -253,6 +253,8 @@ Public Module Sql
         Public Functions As Dictionary(Of String, String())   ' name -> {params..., body}
         Public TextCols As HashSet(Of String)
         Public LastCount As Long
+        Public Tables As HashSet(Of String)
+        Public LastToks As List(Of Tok)                      ' the last statement translated
     End Class
 
     Private Function Name(t As Tok) As Tok
@@ -297,8 +299,10 @@ Public Module Sql
         SelectLists(t)
         Pivot(t)
         NumericCompare(t)
+        CollateLiterals(t)
         If t.Count > 1 AndAlso t(0).IsWord("DELETE") AndAlso Not t(1).IsWord("FROM") Then t.Insert(1, New Tok(TK.Word, "FROM"))
         If t.Count > 1 AndAlso t(0).IsWord("INSERT") AndAlso Not t(1).IsWord("INTO") Then t.Insert(1, New Tok(TK.Word, "INTO"))
+        c.LastToks = t
         Return Emit(t)
     End Function
 
@@ -485,6 +489,11 @@ Public Module Sql
 
     ' Output names of a select list (after alias rewriting).
     Private Function SelectNames(t As List(Of Tok), selAt As Integer) As List(Of String)
+        Return SelectItems(t, selAt).Select(Function(it) it(it.Count - 1).Text).ToList()
+    End Function
+
+    ' Items of the select list that starts at selAt.
+    Public Function SelectItems(t As List(Of Tok), selAt As Integer) As List(Of List(Of Tok))
         Dim d = 0, e = t.Count
         For k = selAt + 1 To t.Count - 1
             If t(k).IsSym("(") Then d += 1
@@ -494,13 +503,89 @@ Public Module Sql
             End If
             If d = 0 AndAlso t(k).IsWord("FROM") Then e = k : Exit For
         Next
-        Dim res As New List(Of String)
-        For Each it In SplitArgs(t, selAt + 1, e)
-            If it.Count = 0 Then Continue For
-            Dim last = it(it.Count - 1)
-            res.Add(last.Text)
+        Return SplitArgs(t, selAt + 1, e).Where(Function(it) it.Count > 0).ToList()
+    End Function
+
+    ' ---- types of expression columns, as SQL Server gives them -------------------------------
+    Private ReadOnly Ranks As String() = {"bit", "tinyint", "smallint", "int", "bigint", "smallmoney", "money", "decimal", "real", "float", "datetime"}
+    Private ReadOnly IntFuncs As New HashSet(Of String)({"COUNT", "YEAR", "MONTH", "DAY", "TSQL_LEN", "TSQL_DATEDIFF", "TSQL_DATEPART", "TSQL_CHARINDEX", "LENGTH"})
+
+    Private Function Rank(decl As String) As Integer
+        Dim b = decl.Split("("c)(0).Trim().ToLowerInvariant()
+        If b = "numeric" Then b = "decimal"
+        If b = "integer" Then b = "int"
+        If b.StartsWith("date") OrElse b = "smalldatetime" Then b = "datetime"
+        Return Array.IndexOf(Ranks, b)
+    End Function
+
+    Private Function ScaleOf(decl As String) As Integer
+        Dim m = Regex.Match(decl, ",\s*(\d+)")
+        Return If(m.Success, Integer.Parse(m.Groups(1).Value), If(decl.EndsWith("money"), 4, 0))
+    End Function
+
+    ' Result of x op y: the operand of higher precedence; a decimal keeps a scale for its digits.
+    Private Function Combine(x As String, y As String, op As String) As String
+        If x Is Nothing Then Return y
+        Dim r = If(Rank(y) > Rank(x), y, x)
+        If Rank(r) <> Rank("decimal") Then Return r
+        Dim s1 = ScaleOf(x), s2 = ScaleOf(y)
+        Dim sc = If(op = "*", s1 + s2, If(op = "/", Math.Max(6, Math.Max(s1, s2)), Math.Max(s1, s2)))
+        Return "decimal(38," & Math.Min(18, sc) & ")"
+    End Function
+
+    ' Declared type of expression t(a..b) after translation (col gives a column's), or Nothing when unknown.
+    Public Function ExprType(t As List(Of Tok), a As Integer, b As Integer, col As Func(Of String, String, String)) As String
+        While a < b AndAlso t(a).IsSym("(") AndAlso Match(t, a) = b
+            a += 1 : b -= 1
+        End While
+        If a > b Then Return Nothing
+        If a = b Then
+            Dim x = t(a).Text
+            If t(a).Kind = TK.Num AndAlso Not x.StartsWith("X") Then Return If(x.ToLowerInvariant().Contains("e"), "float", If(x.Contains("."), "decimal(38," & (x.Length - x.IndexOf("."c) - 1) & ")", "int"))
+            Return If(t(a).IsName(), col(Nothing, x), Nothing)
+        End If
+        If b = a + 2 AndAlso t(a).IsName() AndAlso t(a + 1).IsSym(".") AndAlso t(b).IsName() Then Return col(t(a).Text, t(b).Text)
+        ' arithmetic at depth 0 (a sign right after an operator belongs to its operand)
+        Dim ops As New List(Of Integer), d = 0
+        For j = a To b
+            If t(j).IsSym("(") Then d += 1
+            If t(j).IsSym(")") Then d -= 1
+            If d = 0 AndAlso j > a AndAlso t(j).Kind = TK.Sym AndAlso "+-*/%".Contains(t(j).Text) AndAlso Not (ops.Count > 0 AndAlso ops.Last() = j - 1) Then ops.Add(j)
         Next
-        Return res
+        If ops.Count > 0 Then
+            Dim res As String = Nothing, st = a
+            ops.Add(b + 1)
+            For n = 0 To ops.Count - 1
+                Dim ty = ExprType(t, st, ops(n) - 1, col)
+                If ty Is Nothing OrElse Rank(ty) < 0 Then Return Nothing
+                res = Combine(res, ty, If(n > 0, t(ops(n - 1)).Text, ""))
+                st = ops(n) + 1
+            Next
+            Return res
+        End If
+        If t(a).IsSym("-") OrElse t(a).IsSym("+") Then Return ExprType(t, a + 1, b, col)
+        If t(a).Kind <> TK.Word OrElse Not t(a + 1).IsSym("(") OrElse Match(t, a + 1) <> b Then Return Nothing
+        Dim f = t(a).Up()
+        If IntFuncs.Contains(f) Then Return "int"
+        Dim args = SplitArgs(t, a + 2, b)
+        Dim arg = Function(k As Integer) As String
+                      If k >= args.Count OrElse args(k).Count = 0 Then Return Nothing
+                      Dim s0 = If(args(k)(0).IsWord("DISTINCT") OrElse args(k)(0).IsWord("ALL"), 1, 0)
+                      Return ExprType(args(k), s0, args(k).Count - 1, col)
+                  End Function
+        Select Case f
+            Case "TSQL_GETDATE", "TSQL_DATEADD" : Return "datetime"
+            Case "TSQL_CONVERT" : Return If(t(a + 2).Kind = TK.Str, t(a + 2).Text, Nothing)
+            Case "MAX", "MIN", "ABS", "ROUND", "FLOOR", "CEILING" : Return arg(0)
+            Case "IFNULL" : Return If(arg(0), arg(1))
+            Case "SUM", "AVG"
+                Dim x = arg(0)
+                If x Is Nothing OrElse Rank(x) < 0 Then Return Nothing
+                If Rank(x) < Rank("int") Then Return "int"
+                If Rank(x) = Rank("decimal") Then Return "decimal(38," & If(f = "AVG", Math.Max(6, ScaleOf(x)), ScaleOf(x)) & ")"
+                Return x
+        End Select
+        Return Nothing
     End Function
 
     Private Sub Pivot(t As List(Of Tok))
@@ -545,10 +630,22 @@ Public Module Sql
         Next
     End Sub
 
+    Private ReadOnly Cmp As String() = {"=", "<>", "!=", "<", ">", "<=", ">="}
+
+    Private Function IsCmp(t As List(Of Tok), i As Integer) As Boolean
+        Return i >= 0 AndAlso i < t.Count AndAlso t(i).Kind = TK.Sym AndAlso Cmp.Contains(t(i).Text)
+    End Function
+
+    ' A text literal compared with an expression takes the CI collation (SQLite would compare binary).
+    Private Sub CollateLiterals(t As List(Of Tok))
+        For i = t.Count - 1 To 0 Step -1
+            If t(i).Kind = TK.Str AndAlso (IsCmp(t, i - 1) OrElse IsCmp(t, i + 1)) Then t.Insert(i + 1, New Tok(TK.Word, "COLLATE NOCASE"))
+        Next
+    End Sub
+
     Private Sub NumericCompare(t As List(Of Tok))
-        Dim cmp = {"=", "<>", "!=", "<", ">", "<=", ">="}
         For i = 2 To t.Count - 1
-            If t(i).Kind <> TK.Str OrElse Not cmp.Contains(t(i - 1).Text) OrElse t(i - 1).Kind <> TK.Sym Then Continue For
+            If t(i).Kind <> TK.Str OrElse Not IsCmp(t, i - 1) Then Continue For
             If Not Double.TryParse(t(i).Text, NumberStyles.Float, Inv, Nothing) Then Continue For
             If t(i - 2).IsSym(")") Then
                 Dim o = MatchBack(t, i - 2)

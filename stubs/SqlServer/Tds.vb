@@ -162,7 +162,7 @@ Public Class TdsWriter
             Select Case c.Type
                 Case &H26
                     If isNull Then B(0) : Return
-                    Dim l = CLng(Math.Round(Convert.ToDouble(v, Inv)))
+                    Dim l = CLng(Math.Truncate(Convert.ToDouble(v, Inv)))
                     B(c.Len)
                     Select Case c.Len
                         Case 1 : B(CInt(l))
@@ -180,7 +180,7 @@ Public Class TdsWriter
                 Case &H6E
                     If isNull Then B(0) : Return
                     Dim m = CLng(Math.Round(Convert.ToDecimal(v, Inv) * 10000D))
-                    B(8) : I32(CInt(m >> 32)) : I32(CInt(m And &HFFFFFFFFL))
+                    B(8) : I32(CInt(m >> 32)) : Bytes(BitConverter.GetBytes(CUInt(m And &HFFFFFFFFL)))
                 Case &H6A
                     If isNull Then B(0) : Return
                     Dim d = Math.Round(Convert.ToDecimal(v, Inv), c.Scale)
