@@ -69,7 +69,9 @@ Public Class Usuarios_Permisos
 		Dim NoUsuarios As New Usuarios_Grupos_Permisos
 		Dim GrUsuarios As New Usuarios_Grupos
 
-		GrUsuarios.BuscarPorCP(Me.CodUsuario)
+		Dim Cuenta As New Usuarios_Cuentas
+		Cuenta.BuscarPorCP(Me.CodUsuario)
+		GrUsuarios.BuscarPorCP(Cuenta.GrupoUsuarios)
 		MoverPrimero()
 		Do While Not(EOF)
 			If NoUsuarios.BuscarPar(GrUsuarios.CodGrupoUsuarios, Me.CodPermiso) Then
