@@ -45,6 +45,10 @@ Public Class TfrmVisorImagenes
         pb1.SizeMode = PictureBoxSizeMode.AutoSize
         pformCargado = True
     End Sub
+    Private Sub pb1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' Where the drag starts; pb1_MouseMove pans by the distance from here.
+        Me.m_PanStartPoint = New Point(e.X, e.Y)
+    End Sub
     Private Sub pb1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         ' Detect if the mouse button and is down.
         If e.Button = Windows.Forms.MouseButtons.Left Then

@@ -91,7 +91,9 @@ Public Class frmServidoresSQLServer
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
-        Dim ColResult As Collection = e.Result
+        ' A search that failed (no network, or no server listing in this runtime) is reported and lists nothing.
+        Dim ColResult As Collection = If(e.Error Is Nothing, e.Result, New Collection)
+        If e.Error IsNot Nothing Then Dialogo.Aviso(Me.Text, e.Error.Message)
         Dim i As Integer
 
         ' VB Collection is 1-based.

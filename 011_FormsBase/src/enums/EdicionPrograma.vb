@@ -7,5 +7,6 @@ Namespace enums
         PROFESIONAL
         PREMIUM
         MULTIEMPRESA
+        EMPRESA = PREMIUM ' the name 007 gives PREMIUM, the top edition a serial carries
     End Enum
 End Namespace
