@@ -53,17 +53,20 @@ Public Class Session
         C.Functions = New Dictionary(Of String, String())(StringComparer.OrdinalIgnoreCase)
         C.TextCols = New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         C.Tables = New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
-        Dim numCols As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        Dim numCols As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase), others As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        C.IntCols = New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         Using cmd = Conn.CreateCommand()
             cmd.CommandText = "SELECT m.name, p.name, p.type FROM sqlite_master m, pragma_table_info(m.name) p WHERE m.type IN ('table','view')"
             Using r = cmd.ExecuteReader()
                 While r.Read()
                     Dim ty = If(r.IsDBNull(2), "", r.GetString(2)).ToLowerInvariant()
                     If ty.Contains("char") OrElse ty.Contains("text") Then C.TextCols.Add(r.GetString(1)) Else numCols.Add(r.GetString(1))
+                    If ty.Split("("c)(0).EndsWith("int") Then C.IntCols.Add(r.GetString(1)) Else others.Add(r.GetString(1))
                     C.Tables.Add(r.GetString(0))
                 End While
             End Using
             C.TextCols.ExceptWith(numCols)
+            C.IntCols.ExceptWith(others)
             cmd.CommandText = "SELECT name, params, body FROM __tsql_functions"
             Try
                 Using r = cmd.ExecuteReader()
@@ -131,6 +134,8 @@ Public Class Session
         End If
         If m.Contains("already exists") Then Return Tuple.Create(2714, "There is already an object named '" & Text.RegularExpressions.Regex.Match(m, "(\S+) already exists").Groups(1).Value.Trim(""""c) & "' in the database.")
         If m.Contains("syntax error") OrElse m.Contains("incomplete input") Then Return Tuple.Create(102, "Incorrect syntax: " & m)
+        Dim conv = Text.RegularExpressions.Regex.Match(m, "(Conversion failed.*?)'?\.?$")
+        If conv.Success Then Return Tuple.Create(If(conv.Value.Contains("date and/or time"), 241, 245), conv.Groups(1).Value)
         If m.Contains("no such function:") Then Return Tuple.Create(195, "'" & after("no such function:") & "' is not a recognized built-in function name.")
         If m.Contains("ambiguous column name:") Then Return Tuple.Create(209, "Ambiguous column name '" & after("ambiguous column name:") & "'.")
         Return Tuple.Create(50000, m)
@@ -433,15 +438,10 @@ Public Class Session
                       Return Nothing
                   End Function
         Dim items = SelectItems(t, 0)
-        If items.Count > 0 AndAlso (items(0)(0).IsWord("DISTINCT") OrElse items(0)(0).IsWord("ALL")) Then items(0).RemoveAt(0)
         Dim star = items.Any(Function(it) it.Last().IsSym("*"))
         For n = 0 To items.Count - 1
-            Dim it = items(n), e = it.Count - 1, al As String = Nothing
-            If it.Count > 2 AndAlso it(e - 1).IsWord("AS") Then
-                al = it(e).Text : e -= 2
-            ElseIf it.Count > 1 AndAlso it(e).IsName() AndAlso Not it(e - 1).IsSym(".") AndAlso (it(e - 1).IsName() OrElse it(e - 1).IsSym(")") OrElse it(e - 1).Kind = TK.Num) Then
-                al = it(e).Text : e -= 1
-            End If
+            Dim it = items(n), al As String = Nothing
+            Dim e = ItemEnd(it, al)
             Dim c = If(star, cols.FirstOrDefault(Function(x) al IsNot Nothing AndAlso x.Name.Equals(al, StringComparison.OrdinalIgnoreCase)), If(n < cols.Count, cols(n), Nothing))
             If c Is Nothing OrElse c.Type <> 0 Then Continue For
             Dim ty = ExprType(it, 0, e, col)

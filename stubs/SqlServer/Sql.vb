@@ -253,7 +253,7 @@ Public Module Sql
         Public Functions As Dictionary(Of String, String())   ' name -> {params..., body}
         Public TextCols As HashSet(Of String)
         Public LastCount As Long
-        Public Tables As HashSet(Of String)
+        Public Tables As HashSet(Of String), IntCols As HashSet(Of String)
         Public LastToks As List(Of Tok)                      ' the last statement translated
     End Class
 
@@ -298,7 +298,7 @@ Public Module Sql
         Concat(t, c)
         SelectLists(t)
         Pivot(t)
-        NumericCompare(t)
+        NumericCompare(t, c)
         CollateLiterals(t)
         If t.Count > 1 AndAlso t(0).IsWord("DELETE") AndAlso Not t(1).IsWord("FROM") Then t.Insert(1, New Tok(TK.Word, "FROM"))
         If t.Count > 1 AndAlso t(0).IsWord("INSERT") AndAlso Not t(1).IsWord("INTO") Then t.Insert(1, New Tok(TK.Word, "INTO"))
@@ -503,7 +503,20 @@ Public Module Sql
             End If
             If d = 0 AndAlso t(k).IsWord("FROM") Then e = k : Exit For
         Next
-        Return SplitArgs(t, selAt + 1, e).Where(Function(it) it.Count > 0).ToList()
+        Dim st = selAt + 1
+        If st < e AndAlso (t(st).IsWord("DISTINCT") OrElse t(st).IsWord("ALL")) Then st += 1
+        Return SplitArgs(t, st, e).Where(Function(it) it.Count > 0).ToList()
+    End Function
+
+    ' Last token of a select item's expression; al gets its alias (AS x, or a bare name after it).
+    Public Function ItemEnd(it As List(Of Tok), ByRef al As String) As Integer
+        Dim e = it.Count - 1
+        If it.Count > 2 AndAlso it(e - 1).IsWord("AS") Then
+            al = it(e).Text : e -= 2
+        ElseIf it.Count > 1 AndAlso it(e).IsName() AndAlso Not it(e - 1).IsSym(".") AndAlso (it(e - 1).IsName() OrElse it(e - 1).IsSym(")") OrElse it(e - 1).Kind = TK.Num) Then
+            al = it(e).Text : e -= 1
+        End If
+        Return e
     End Function
 
     ' ---- types of expression columns, as SQL Server gives them -------------------------------
@@ -564,6 +577,10 @@ Public Module Sql
             Return res
         End If
         If t(a).IsSym("-") OrElse t(a).IsSym("+") Then Return ExprType(t, a + 1, b, col)
+        If t(a).IsWord("SELECT") Then
+            Dim it = SelectItems(t.GetRange(a, b - a + 1), 0)(0)
+            Return ExprType(it, 0, ItemEnd(it, Nothing), col)
+        End If
         If t(a).Kind <> TK.Word OrElse Not t(a + 1).IsSym("(") OrElse Match(t, a + 1) <> b Then Return Nothing
         Dim f = t(a).Up()
         If IntFuncs.Contains(f) Then Return "int"
@@ -643,10 +660,14 @@ Public Module Sql
         Next
     End Sub
 
-    Private Sub NumericCompare(t As List(Of Tok))
+    Private Sub NumericCompare(t As List(Of Tok), c As Ctx)
         For i = 2 To t.Count - 1
             If t(i).Kind <> TK.Str OrElse Not IsCmp(t, i - 1) Then Continue For
-            If Not Double.TryParse(t(i).Text, NumberStyles.Float, Inv, Nothing) Then Continue For
+            If Not Double.TryParse(t(i).Text, NumberStyles.Float, Inv, Nothing) Then
+                ' an int column against text that is no number: SQL Server converts it ('' is 0) or fails
+                If t(i - 2).IsName() AndAlso c.IntCols IsNot Nothing AndAlso c.IntCols.Contains(t(i - 2).Text) Then t(i) = New Tok(TK.Word, If(t(i).Text.Trim() = "", "0", "tsql_convert('int', " & t(i).ToString() & ")"))
+                Continue For
+            End If
             If t(i - 2).IsSym(")") Then
                 Dim o = MatchBack(t, i - 2)
                 If o > 0 AndAlso t(o - 1).Kind = TK.Word AndAlso NumFuncs.Contains(t(o - 1).Up()) Then t(i).Kind = TK.Num
