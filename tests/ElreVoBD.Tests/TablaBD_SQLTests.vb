@@ -108,17 +108,20 @@ Public Class TablaBD_SQLTests
 
     <Fact>
     Public Sub L1_ConsultaConIsNullSubstringYFechas()
-        NuevoCliente("PAC0000001", "Ana", New Date(2024, 1, 31, 18, 0, 0))
+        NuevoCliente("PAC0000001", "Ángela", New Date(2024, 1, 31, 18, 0, 0))
         NuevoCliente("MUT0000002", Nothing, New Date(2024, 1, 15))
-        NuevoCliente("PAC0000003", "Eva", New Date(2024, 2, 1))
+        NuevoCliente("PAC0000003", "Éva", New Date(2024, 2, 1))
         Dim q As New TablaPrueba("Clientes")
         Assert.True(q.ConsultaSQL("Select Texto=IsNull(Nombre,'?')+' / '+SubString(CodCliente,1,3), Month(FechaAlta) as Mes from clientes " &
                                   "where FechaAlta between '20240101' and '20240131 23:59:59' and Year(FechaAlta)='2024' order by codcliente"))
         Dim filas = q.ObtenerDataTable().Rows
         Assert.Equal(2, filas.Count)
         Assert.Equal("? / MUT", filas(0)("Texto"))
-        Assert.Equal("Ana / PAC", filas(1)("Texto"))
+        Assert.Equal("Ángela / PAC", filas(1)("Texto"))
         Assert.Equal(1, Convert.ToInt32(filas(1)("Mes")))
+        ' text compares fold case beyond ASCII (Á/á, É/é); a SUM of money comes back as money
+        Assert.True(q.ConsultaSQL("Select Total=Sum(Importe) from clientes where Nombre like 'áNG%' or Nombre='éva'"))
+        Assert.Equal(25D, Assert.IsType(Of Decimal)(q.ObtenerDataTable().Rows(0)("Total")))
     End Sub
 
     <Fact>
