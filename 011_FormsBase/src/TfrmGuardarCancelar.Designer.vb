@@ -92,6 +92,6 @@ Partial Class TfrmGuardarCancelar
     Friend WithEvents PanelInferior As System.Windows.Forms.Panel
     Friend WithEvents bGuardar As DevComponents.DotNetBar.ButtonX
     Friend WithEvents bCancelar As DevComponents.DotNetBar.ButtonX
-    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
-    Friend WithEvents SuperValidator1 As DevComponents.DotNetBar.Validator.SuperValidator
+    Protected Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Protected Friend WithEvents SuperValidator1 As DevComponents.DotNetBar.Validator.SuperValidator
 End Class
