@@ -300,6 +300,7 @@ Public Module Sql
         Pivot(t)
         NumericCompare(t, c)
         CollateLiterals(t)
+        CollateOrder(t, c)
         If t.Count > 1 AndAlso t(0).IsWord("DELETE") AndAlso Not t(1).IsWord("FROM") Then t.Insert(1, New Tok(TK.Word, "FROM"))
         If t.Count > 1 AndAlso t(0).IsWord("INSERT") AndAlso Not t(1).IsWord("INTO") Then t.Insert(1, New Tok(TK.Word, "INTO"))
         c.LastToks = t
@@ -657,6 +658,31 @@ Public Module Sql
     Private Sub CollateLiterals(t As List(Of Tok))
         For i = t.Count - 1 To 0 Step -1
             If t(i).Kind = TK.Str AndAlso (IsCmp(t, i - 1) OrElse IsCmp(t, i + 1)) Then t.Insert(i + 1, New Tok(TK.Word, "COLLATE NOCASE"))
+        Next
+    End Sub
+
+    ' ORDER BY / GROUP BY items other than text columns (expressions, aliases) sort and group as CI text too.
+    Private Sub CollateOrder(t As List(Of Tok), c As Ctx)
+        Dim stops = {"LIMIT", "HAVING", "ORDER", "UNION", "EXCEPT", "INTERSECT", "ASC", "DESC"}
+        For i = t.Count - 2 To 0 Step -1
+            If Not ((t(i).IsWord("ORDER") OrElse t(i).IsWord("GROUP")) AndAlso t(i + 1).IsWord("BY")) Then Continue For
+            Dim st = i + 2, j = st, d = 0
+            While j <= t.Count
+                Dim k = If(j < t.Count, t(j), Nothing)
+                If k IsNot Nothing AndAlso k.IsSym("(") Then d += 1
+                If k IsNot Nothing AndAlso k.IsSym(")") Then d -= 1
+                If k Is Nothing OrElse d < 0 OrElse (d = 0 AndAlso (k.IsSym(",") OrElse k.IsSym(";") OrElse (k.Kind = TK.Word AndAlso stops.Contains(k.Up())))) Then
+                    Dim n = j - st, last = t(j - 1)
+                    Dim textCol = (n = 1 OrElse (n = 3 AndAlso t(st + 1).IsSym("."))) AndAlso last.IsName() AndAlso c.TextCols IsNot Nothing AndAlso c.TextCols.Contains(last.Text)
+                    If n > 0 AndAlso Not textCol AndAlso Not (n = 1 AndAlso last.Kind = TK.Num) AndAlso Not t.Skip(st).Take(n).Any(Function(x) x.Text.StartsWith("COLLATE")) Then
+                        t.Insert(j, New Tok(TK.Word, "COLLATE NOCASE")) : j += 1
+                    End If
+                    If k Is Nothing OrElse d < 0 OrElse Not (k.IsSym(",") OrElse k.IsWord("ASC") OrElse k.IsWord("DESC")) Then Exit While
+                    If Not k.IsSym(",") Then j += 1 : If j >= t.Count OrElse Not t(j).IsSym(",") Then Exit While
+                    st = j + 1
+                End If
+                j += 1
+            End While
         Next
     End Sub
 
