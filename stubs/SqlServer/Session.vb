@@ -430,13 +430,28 @@ Public Class Session
         For Each tb In refs
             If Not infos.ContainsKey(tb) Then infos(tb) = Columns(tb)
         Next
-        Dim col = Function(q As String, n As String) As String
-                      For Each tb In If(q IsNot Nothing AndAlso infos.ContainsKey(q), {q}.ToList(), refs)
-                          Dim ci As String() = Nothing
-                          If infos(tb).TryGetValue(n, ci) Then Return ci(0)
+        Dim depth = 0
+        Dim col As Func(Of String, String, String) = Nothing
+        col = Function(q As String, n As String) As String
+                  For Each tb In If(q IsNot Nothing AndAlso infos.ContainsKey(q), {q}.ToList(), refs)
+                      Dim ci As String() = Nothing
+                      If infos(tb).TryGetValue(n, ci) Then Return ci(0)
+                  Next
+                  ' a column of a derived table: the item of a subquery that has that alias
+                  If depth > 8 Then Return Nothing
+                  For s = 1 To t.Count - 1
+                      If Not t(s).IsWord("SELECT") Then Continue For
+                      For Each it In SelectItems(t, s)
+                          Dim al As String = Nothing, e = ItemEnd(it, al)
+                          If al Is Nothing OrElse Not al.Equals(n, StringComparison.OrdinalIgnoreCase) Then Continue For
+                          depth += 1
+                          Dim ty = ExprType(it, 0, e, col)
+                          depth -= 1
+                          Return ty
                       Next
-                      Return Nothing
-                  End Function
+                  Next
+                  Return Nothing
+              End Function
         Dim items = SelectItems(t, 0)
         Dim star = items.Any(Function(it) it.Last().IsSym("*"))
         For n = 0 To items.Count - 1
@@ -446,6 +461,10 @@ Public Class Session
             If c Is Nothing OrElse c.Type <> 0 Then Continue For
             Dim ty = ExprType(it, 0, e, col)
             If ty IsNot Nothing Then FromDecl(c, ty)
+        Next
+        For Each x In cols.Where(Function(k) star AndAlso k.Type = 0 AndAlso k.Name <> "")
+            Dim ty = col(Nothing, x.Name)
+            If ty IsNot Nothing Then FromDecl(x, ty)
         Next
     End Sub
 

@@ -578,6 +578,11 @@ Public Module Sql
             Return res
         End If
         If t(a).IsSym("-") OrElse t(a).IsSym("+") Then Return ExprType(t, a + 1, b, col)
+        If t(a).IsWord("CASE") Then
+            Dim th = t.FindIndex(a, b - a + 1, Function(x) x.IsWord("THEN"))
+            Dim en = If(th < 0, -1, t.FindIndex(th, b - th + 1, Function(x) x.IsWord("WHEN") OrElse x.IsWord("ELSE") OrElse x.IsWord("END")))
+            Return If(en < 0, Nothing, ExprType(t, th + 1, en - 1, col))
+        End If
         If t(a).IsWord("SELECT") Then
             Dim it = SelectItems(t.GetRange(a, b - a + 1), 0)(0)
             Return ExprType(it, 0, ItemEnd(it, Nothing), col)
@@ -641,7 +646,7 @@ Public Module Sql
             sb.Append(" FROM ( ").Append(Emit(sub_)).Append(" ) ").Append(alias1.ToString())
             If others.Count > 0 Then sb.Append(" GROUP BY ").Append(String.Join(", ", others.Select(Function(o) """" & o & """")))
             sb.Append(" ) ").Append(alias2.ToString())
-            Dim rep = New List(Of Tok) From {New Tok(TK.Word, sb.ToString())}
+            Dim rep = Tokenize(sb.ToString())
             t.RemoveRange(q, Math.Min(after, t.Count - 1) - q + 1)
             t.InsertRange(q, rep)
             Return
