@@ -212,15 +212,9 @@ Public Class Impuestos
     Public Function CalculaSobreBase() As Decimal
         CuotaIVA = Base * TipoIVA / 100
         CuotaIVA = Monedas.Redondear(CuotaIVA, Decimales)
-        If Base < 0 Then
-            CuotaIVA = CuotaIVA 'tipo 285
-        End If
 
         CuotaRE = Base * TipoRE / 100
         CuotaRE = Monedas.Redondear(CuotaRE, Decimales)
-        If Base < 0 Then
-            CuotaRE = CuotaRE * -1 'tipo 228
-        End If
 
         ' Withholding is charged only when AplicarRetencion is set; it is exposed through
         ' CuotaRetencion and subtracted from the total.
@@ -239,15 +233,9 @@ Public Class Impuestos
         Base = BaseImp
         CuotaIVA = Base * TipoIVA / 100
         CuotaIVA = Monedas.Redondear(CuotaIVA, Decimales)
-        If Base < 0 Then
-            CuotaIVA = CuotaIVA * -1
-        End If
 
         CuotaRE = Base * TipoRE / 100
         CuotaRE = Monedas.Redondear(CuotaRE, Decimales)
-        If Base < 0 Then
-            CuotaRE = CuotaRE * -1
-        End If
 
         If AplicarRetencion Then
             pCuotaRET = Base * TipoRetencion / 100

@@ -63,7 +63,8 @@ Public Class NumLetra
 
         Dim Nume As String = Numero.ToString
         Dim Pos As Integer = Nume.IndexOf(",")
-        DecimalesA = Nume.Substring(Pos + 1)
+        ' Cents are two digits: 12,5 is twelve euros and fifty cents.
+        DecimalesA = Nume.Substring(Pos + 1).PadRight(2, "0"c)
         EnterosAL = Nume.Substring(0, Pos)
         EnterosA = Convert.ToInt32(EnterosAL)
         DecimalesE = Convert.ToInt32(DecimalesA)

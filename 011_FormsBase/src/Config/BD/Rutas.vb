@@ -17,6 +17,7 @@ Public Class Rutas
             Me.Terminal = CInt(lector.ReadLine)
             Me.OKTerminal = True
         End If
+        lector.Close()
         Return True
 
     End Function
@@ -34,6 +35,7 @@ Public Class Rutas
             Me.Terminal = CInt(lector.ReadLine)
             Me.OKTerminal = True
         End If
+        lector.Close()
         Return True
 
     End Function

@@ -702,7 +702,7 @@ Namespace JR.Config
                 Return Pepe
             End Get
             Set(value As Boolean)
-                My.Computer.Registry.SetValue(Clave, ValorServidor, value, Microsoft.Win32.RegistryValueKind.String)
+                My.Computer.Registry.SetValue(Clave, ValorServidor, value.ToString, Microsoft.Win32.RegistryValueKind.String)
             End Set
         End Property
 
