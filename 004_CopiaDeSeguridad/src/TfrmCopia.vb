@@ -149,7 +149,7 @@ Public Class TfrmCopia
         Me.CopiarBases()
 
         'Comprimimos el archivo
-        Dim Archivos() As String = IO.Directory.GetFiles(My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData, "*.bak")
+        Dim Archivos() As String = IO.Directory.GetFiles(My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData, "*.BAK")
 
         Application.DoEvents()
 
