@@ -44,7 +44,7 @@ Public Class TfrmNumeroSerie
         Try
             FuncionesBD.ConectarBD(RutaBD, "IFISIO", "sa", "<DB_PASSWORD>", FuncionesBD.ConexionSQL, False)
 
-            FuncionesBD.ConectarBD("sql1.registro-licencias.example", "IFISIO", "IFISIO5", "<REMOTE_DB_PASSWORD>", FuncionesBD.ConexConfSQL, False)
+            FuncionesBD.ConectarBD(My.Settings.ServidorRegistro, "IFISIO", "IFISIO5", "<REMOTE_DB_PASSWORD>", FuncionesBD.ConexConfSQL, False)
 
             Dim tabla As New TablasAPP.JR.Tablas.Remoto.IFISIO5_Registro
             If tabla.SeleccionarNumeroSerie(txtNumeroSerie.Text) Then

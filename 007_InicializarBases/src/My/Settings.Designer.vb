@@ -43,6 +43,19 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        '''<summary>
+        '''  The remote licence registry that TfrmNumeroSerie asks (the shipped program names sql1.registro-licencias.example).
+        '''  It points at a closed port on this machine, so no run reaches the remote host.
+        '''</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("127.0.0.1,1")>  _
+        Public ReadOnly Property ServidorRegistro() As String
+            Get
+                Return CType(Me("ServidorRegistro"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
