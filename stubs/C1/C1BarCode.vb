@@ -6,17 +6,9 @@ Imports ZXing.Common
 Namespace C1.Win.C1BarCode
 
     Public Enum CodeTypeEnum
-        None
-        Ansi39
         Code128
         Ansi39x
-        Code128A
-        Code128B
         Code128C
-        Code93
-        Codabar
-        Ean13
-        Ean8
     End Enum
 
     Public Class C1BarCode
@@ -24,7 +16,7 @@ Namespace C1.Win.C1BarCode
 
         Public Property CodeType As CodeTypeEnum = CodeTypeEnum.Code128
         Public Property ShowText As Boolean
-        Public Property BarHeight As Integer = 60
+        Private Const BarHeight As Integer = 60
 
         ''' <summary>A barcode of the current Text (Nothing when Text is empty), with Text written
         ''' under the bars when ShowText is set.</summary>
@@ -33,17 +25,11 @@ Namespace C1.Win.C1BarCode
                 If String.IsNullOrEmpty(Text) Then Return Nothing
                 Dim fmt As BarcodeFormat
                 Dim content As String = Text
-                Select Case CodeType
-                    Case CodeTypeEnum.Ansi39
-                        fmt = BarcodeFormat.CODE_39 : content = content.ToUpperInvariant()
-                    Case CodeTypeEnum.Ansi39x
-                        fmt = BarcodeFormat.CODE_39 : content = FullAscii39(content)
-                    Case CodeTypeEnum.Code93 : fmt = BarcodeFormat.CODE_93
-                    Case CodeTypeEnum.Codabar : fmt = BarcodeFormat.CODABAR
-                    Case CodeTypeEnum.Ean13 : fmt = BarcodeFormat.EAN_13
-                    Case CodeTypeEnum.Ean8 : fmt = BarcodeFormat.EAN_8
-                    Case Else : fmt = BarcodeFormat.CODE_128
-                End Select
+                If CodeType = CodeTypeEnum.Ansi39x Then
+                    fmt = BarcodeFormat.CODE_39 : content = FullAscii39(content)
+                Else
+                    fmt = BarcodeFormat.CODE_128
+                End If
                 Dim w As New BarcodeWriter With {
                     .Format = fmt,
                     .Options = New EncodingOptions With {.Height = BarHeight, .Margin = 2, .PureBarcode = True}
@@ -99,17 +85,6 @@ Namespace C1.Win.C1BarCode
             Next
             Return sb.ToString()
         End Function
-
-        Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            MyBase.OnPaint(e)
-            Dim img As Image = Image
-            If img IsNot Nothing Then e.Graphics.DrawImage(img, ClientRectangle)
-        End Sub
-
-        Protected Overrides Sub OnTextChanged(e As EventArgs)
-            MyBase.OnTextChanged(e)
-            Invalidate()
-        End Sub
     End Class
 
 End Namespace

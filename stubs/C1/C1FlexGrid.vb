@@ -9,13 +9,8 @@ Imports System.Text.RegularExpressions
 Namespace C1.Win.C1FlexGrid
 
     Public Enum AggregateEnum
-        None
         Clear
         Sum
-        Count
-        Average
-        Max
-        Min
     End Enum
     Public Enum SubtotalPositionEnum
         AboveData
@@ -23,40 +18,20 @@ Namespace C1.Win.C1FlexGrid
     End Enum
     Public Enum FocusRectEnum
         None
-        Light
-        Heavy
-        Solid
-        Raised
-        Inset
     End Enum
     Public Enum KeyActionEnum
-        None
-        MoveDown
         MoveAcross
-        MoveAcrossOut
     End Enum
     Public Enum SelectionModeEnum
-        [Default]
-        Cell
-        CellRange
         Row
-        RowRange
-        Column
-        ColumnRange
-        ListBox
     End Enum
     Public Enum ShowButtonsEnum
         WithFocus
         WhenEditing
-        Always
         None
     End Enum
     Public Enum VisualStyle
-        Custom
         System
-        Office2007Blue
-        Office2007Silver
-        Office2007Black
     End Enum
 
     ''' <summary>One grid column; a bound column reads its DataTable column named Name.</summary>
@@ -132,11 +107,8 @@ Namespace C1.Win.C1FlexGrid
         Friend Values As New Dictionary(Of Column, Object)
         Friend IsNode As Boolean
         Friend Level As Integer
-        Public Property Visible As Boolean = True
-        Public Property DataType As Type
-        Public Property Format As String = ""
 
-        Public ReadOnly Property Index As Integer
+        Private ReadOnly Property Index As Integer
             Get
                 Return Grid.RowList.IndexOf(Me)
             End Get
@@ -223,11 +195,8 @@ Namespace C1.Win.C1FlexGrid
                 Return Grid.ColList(i)
             End Get
         End Property
-        Public Function IndexOf(name As String) As Integer
+        Private Function IndexOf(name As String) As Integer
             Return Grid.ColList.FindIndex(Function(c) String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase))
-        End Function
-        Public Function Contains(name As String) As Boolean
-            Return IndexOf(name) >= 0
         End Function
     End Class
 
@@ -242,7 +211,6 @@ Namespace C1.Win.C1FlexGrid
     Public Class CellStyle
         Private ReadOnly _apply As Action(Of CellStyle)
         Private _back As Color = Color.Empty
-        Private _fore As Color = Color.Empty
         Friend Sub New(apply As Action(Of CellStyle))
             _apply = apply
         End Sub
@@ -252,14 +220,6 @@ Namespace C1.Win.C1FlexGrid
             End Get
             Set(value As Color)
                 _back = value : _apply(Me)
-            End Set
-        End Property
-        Public Property ForeColor As Color
-            Get
-                Return _fore
-            End Get
-            Set(value As Color)
-                _fore = value : _apply(Me)
             End Set
         End Property
     End Class
@@ -273,7 +233,6 @@ Namespace C1.Win.C1FlexGrid
         End Sub
         Private Shared Sub ApplyTo(target As DataGridViewCellStyle, s As CellStyle)
             If s.BackColor.A = 255 Then target.BackColor = s.BackColor
-            If s.ForeColor.A = 255 Then target.ForeColor = s.ForeColor
         End Sub
     End Class
 
@@ -483,7 +442,7 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Function GetData(row As Integer, col As Integer) As Object
+        Private Function GetData(row As Integer, col As Integer) As Object
             Dim c As Column = ColList(col)
             If row < _rows.Fixed Then Return c.Caption
             Dim r As Row = RowList(row)
@@ -496,7 +455,7 @@ Namespace C1.Win.C1FlexGrid
             Return If(TypeOf v Is DBNull, Nothing, v)
         End Function
 
-        Public Sub SetData(row As Integer, col As Integer, value As Object)
+        Private Sub SetData(row As Integer, col As Integer, value As Object)
             Dim c As Column = ColList(col)
             If row < _rows.Fixed Then
                 c.Caption = CStr(value)
@@ -534,8 +493,8 @@ Namespace C1.Win.C1FlexGrid
             End If
         End Sub
 
-        ''' <summary>Adds the aggregate of column totalOn over the data rows into the subtotal row of
-        ''' this level (groupOn -1: one grand total over the whole grid), above or below the data as
+        ''' <summary>Adds the sum of column totalOn over the data rows into the subtotal row of this
+        ''' level (groupOn -1: one grand total over the whole grid), above or below the data as
         ''' SubtotalPosition says.</summary>
         Public Sub Subtotal(aggregate As AggregateEnum, level As Integer, groupOn As Integer, totalOn As Integer, caption As String)
             If aggregate = AggregateEnum.Clear Then Subtotal(aggregate) : Return
@@ -554,19 +513,7 @@ Namespace C1.Win.C1FlexGrid
                 Dim v As Object = GetData(i, totalOn)
                 If v IsNot Nothing AndAlso IsNumeric(v) Then vals.Add(Convert.ToDecimal(v))
             Next
-            Dim total As Object
-            Select Case aggregate
-                Case AggregateEnum.Count : total = vals.Count
-                Case AggregateEnum.Average : total = If(vals.Count = 0, 0D, vals.Average())
-                Case AggregateEnum.Max : total = If(vals.Count = 0, 0D, vals.Max())
-                Case AggregateEnum.Min : total = If(vals.Count = 0, 0D, vals.Min())
-                Case Else : total = vals.Sum()
-            End Select
-            node.Values(ColList(totalOn)) = total
-            If Not String.IsNullOrEmpty(caption) Then
-                Dim first = ColList.Skip(_cols.Fixed).FirstOrDefault(Function(c) c.Visible)
-                If first IsNot Nothing AndAlso first IsNot ColList(totalOn) Then node.Values(first) = caption
-            End If
+            node.Values(ColList(totalOn)) = vals.Sum()
             SyncView()
         End Sub
 #End Region
@@ -687,10 +634,7 @@ End Namespace
 
 Namespace C1.Win.C1FlexGrid.Util.BaseControls
     Public Enum BorderStyleEnum
-        None
         FixedSingle
-        Fixed3D
-        Light3D
         XpThemes
         Flat
     End Enum

@@ -5,7 +5,6 @@ Namespace C1.Win.C1FlexGrid.Classic
 
     Public Enum EditableSettings
         flexEDNone
-        flexEDKbd
         flexEDKbdMouse
     End Enum
 
@@ -38,22 +37,9 @@ Namespace C1.Win.C1FlexGrid.Classic
                 MyBase.Cols.Fixed = value
             End Set
         End Property
-        Public Property FixedRows As Integer
-            Get
-                Return MyBase.Rows.Fixed
-            End Get
-            Set(value As Integer)
-                MyBase.Rows.Fixed = value
-            End Set
-        End Property
         Public ReadOnly Property ColumnCollection As ColumnCollection
             Get
                 Return MyBase.Cols
-            End Get
-        End Property
-        Public ReadOnly Property RowCollection As RowCollection
-            Get
-                Return MyBase.Rows
             End Get
         End Property
 

@@ -13,12 +13,6 @@ Namespace C1.C1Zip
             _entries = New C1ZipEntryCollection(Me)
         End Sub
 
-        Public ReadOnly Property FileName As String
-            Get
-                Return _path
-            End Get
-        End Property
-
         ''' <summary>Starts a new, empty archive at path (an existing file is replaced).</summary>
         Public Sub Create(path As String)
             If File.Exists(path) Then File.Delete(path)
@@ -53,21 +47,14 @@ Namespace C1.C1Zip
 
     Public Class C1ZipEntry
         Public ReadOnly Property FileName As String
-        Public ReadOnly Property SizeUncompressed As Long
-        Public ReadOnly Property SizeCompressed As Long
-        Public ReadOnly Property [Date] As Date
         Public ReadOnly Property Attributes As FileAttributes
         Friend Sub New(e As ZipArchiveEntry)
             FileName = e.FullName
-            SizeUncompressed = e.Length
-            SizeCompressed = e.CompressedLength
-            [Date] = e.LastWriteTime.LocalDateTime
             Attributes = If(e.FullName.EndsWith("/") OrElse e.FullName.EndsWith("\"), FileAttributes.Directory, FileAttributes.Archive)
         End Sub
     End Class
 
     Public Class C1ZipEntryCollection
-        Implements IEnumerable
         Private ReadOnly _zip As C1ZipFile
         Friend Sub New(zip As C1ZipFile)
             _zip = zip
@@ -103,10 +90,6 @@ Namespace C1.C1Zip
             End Using
         End Sub
 
-        Public Sub Add(fileName As String)
-            Add(fileName, 0)
-        End Sub
-
         ''' <summary>Writes entry index to the file destFileName (a folder entry makes the folder).</summary>
         Public Sub Extract(index As Integer, destFileName As String)
             Using z = _zip.OpenArchive(ZipArchiveMode.Read)
@@ -120,10 +103,6 @@ Namespace C1.C1Zip
                 End If
             End Using
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Snapshot().GetEnumerator()
-        End Function
     End Class
 
 End Namespace

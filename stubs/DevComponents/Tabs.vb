@@ -7,12 +7,6 @@ Namespace DevComponents.DotNetBar
 
     Public Class TabStripTabChangedEventArgs
         Inherits EventArgs
-        Public ReadOnly Property OldTab As TabItem
-        Public ReadOnly Property NewTab As TabItem
-        Public Sub New(oldTab As TabItem, newTab As TabItem)
-            Me.OldTab = oldTab
-            Me.NewTab = newTab
-        End Sub
     End Class
 
     Public Class TabItem
@@ -93,10 +87,9 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(value As Integer)
                 If value = _selected Then Return
-                Dim oldTab = SelectedTab
                 _selected = value
                 ShowSelected()
-                RaiseEvent SelectedTabChanged(Me, New TabStripTabChangedEventArgs(oldTab, SelectedTab))
+                RaiseEvent SelectedTabChanged(Me, New TabStripTabChangedEventArgs())
             End Set
         End Property
 

@@ -47,11 +47,6 @@ Namespace DevComponents.DotNetBar.Validator
         Public Sub SetValidator1(control As Control, validator As ValidatorBase)
             If validator Is Nothing Then _rules.Remove(control) Else _rules(control) = validator
         End Sub
-        Public Function GetValidator1(control As Control) As ValidatorBase
-            Dim v As ValidatorBase = Nothing
-            _rules.TryGetValue(control, v)
-            Return v
-        End Function
 
         ''' <summary>Checks every control; flags each failing one with its message and clears the rest.</summary>
         Public Function Validate() As Boolean

@@ -17,16 +17,6 @@ End Class
 
 Public Enum DisplayTextMode
     Normal
-    Blink
-    Reverse
-    BlinkReverse
-End Enum
-
-Public Enum ControlState
-    Closed
-    Idle
-    Busy
-    [Error]
 End Enum
 
 Public Class PosControlException
@@ -86,10 +76,6 @@ Public Class PosExplorer
         Return New DeviceCollection(list)
     End Function
 
-    Public Function GetDevices() As DeviceCollection
-        Return New DeviceCollection(GetDevices(DeviceType.LineDisplay).Concat(GetDevices(DeviceType.CashDrawer)).ToList())
-    End Function
-
     Public Function CreateInstance(device As DeviceInfo) As PosCommon
         Select Case device.Type
             Case DeviceType.LineDisplay : Return New LineDisplay(device)
@@ -105,27 +91,27 @@ Public MustInherit Class PosCommon
     Private Shared ReadOnly Claims As New Dictionary(Of String, PosCommon)(StringComparer.OrdinalIgnoreCase)
     Protected ReadOnly Device As DeviceInfo
     Private _enabled As Boolean
+    Private _open As Boolean
 
     Protected Sub New(device As DeviceInfo)
         Me.Device = device
     End Sub
 
-    Public ReadOnly Property DeviceName As String
+    Private ReadOnly Property DeviceName As String
         Get
             Return Device.LogicalNames(0)
         End Get
     End Property
-    Public Property State As ControlState = ControlState.Closed
 
     Public Sub Open()
-        If State <> ControlState.Closed Then Throw New PosControlException("The device is already open.")
+        If _open Then Throw New PosControlException("The device is already open.")
         If Not File.Exists(Device.DeviceFile) Then Throw New PosControlException("The device is not installed.")
-        State = ControlState.Idle
+        _open = True
     End Sub
 
     ''' <summary>Takes the device for this instance, waiting up to timeout ms (-1: for ever) for another holder to release it.</summary>
     Public Sub Claim(timeout As Integer)
-        If State = ControlState.Closed Then Throw New PosControlException("The device is not open.")
+        If Not _open Then Throw New PosControlException("The device is not open.")
         Dim limit As Date = Date.Now.AddMilliseconds(If(timeout < 0, Integer.MaxValue, timeout))
         Do
             SyncLock Claims
@@ -140,7 +126,7 @@ Public MustInherit Class PosCommon
         Loop
     End Sub
 
-    Public ReadOnly Property Claimed As Boolean
+    Private ReadOnly Property Claimed As Boolean
         Get
             SyncLock Claims
                 Dim holder As PosCommon = Nothing
@@ -158,7 +144,7 @@ Public MustInherit Class PosCommon
 
     Public Sub Close()
         Release()
-        State = ControlState.Closed
+        _open = False
     End Sub
 
     Public Property DeviceEnabled As Boolean
@@ -203,7 +189,7 @@ Public Class LineDisplay
     End Property
 
     ''' <summary>The text each row shows now (trailing blanks dropped).</summary>
-    Public ReadOnly Property RowText(row As Integer) As String
+    Private ReadOnly Property RowText(row As Integer) As String
         Get
             Return New String(_rows(row)).TrimEnd()
         End Get
@@ -237,16 +223,12 @@ Public Class LineDisplay
         Show()
     End Sub
 
-    Public Sub DisplayText(data As String)
-        DisplayText(data, DisplayTextMode.Normal)
-    End Sub
-
     Private Sub Show()
         File.WriteAllLines(Device.DeviceFile & ".shown", Enumerable.Range(0, Rows).Select(Function(i) RowText(i)))
     End Sub
 End Class
 
-''' <summary>A cash drawer: OpenDrawer opens it and logs the opening; WaitForDrawerClose closes it.</summary>
+''' <summary>A cash drawer: OpenDrawer opens it and logs the opening.</summary>
 Public Class CashDrawer
     Inherits PosCommon
 
@@ -255,17 +237,10 @@ Public Class CashDrawer
     End Sub
 
     Public Property DrawerOpened As Boolean
-    Public ReadOnly Property CapStatus As Boolean = True
 
     Public Sub OpenDrawer()
         MustBeEnabled()
         DrawerOpened = True
         File.AppendAllText(Device.DeviceFile & ".log", Date.Now.ToString("s") & " open" & vbLf)
-    End Sub
-
-    Public Sub WaitForDrawerClose(beepTimeout As Integer, beepFrequency As Integer, beepDuration As Integer, beepDelay As Integer)
-        MustBeEnabled()
-        If DrawerOpened Then File.AppendAllText(Device.DeviceFile & ".log", Date.Now.ToString("s") & " closed" & vbLf)
-        DrawerOpened = False
     End Sub
 End Class

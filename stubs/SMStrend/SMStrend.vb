@@ -8,15 +8,12 @@ Imports System.Text
 Imports System.Globalization
 
 Public Enum SMSType
-    GOLD
     GOLD_PLUS
-    SILVER
 End Enum
 
 ''' <summary>A number as "+" country code and national number, e.g. "+34" and "600111222".</summary>
 Public Class PhoneNumber
-    Public ReadOnly Property International As String
-    Public ReadOnly Property CountryCode As String
+    Friend ReadOnly International As String
     ''' <summary>The national number, without the "+" country code.</summary>
     Public ReadOnly Property Number As String
 
@@ -28,9 +25,7 @@ Public Class PhoneNumber
             Throw New ArgumentException("Invalid phone number '" & text & "': use +<country code><number>.")
         End If
         International = t
-        Dim n As Integer = CountryCodeLength(t.Substring(1))
-        CountryCode = t.Substring(0, n + 1)
-        Number = t.Substring(n + 1)
+        Number = t.Substring(CountryCodeLength(t.Substring(1)) + 1)
     End Sub
 
     ''' <summary>Length of the country code at the start of digits (the ITU codes are prefix-free:
@@ -42,16 +37,12 @@ Public Class PhoneNumber
                                      60, 61, 62, 63, 64, 65, 66, 81, 82, 84, 86, 90, 91, 92, 93, 94, 95, 98}
         Return If(twoDigit.Contains(two), 2, 3)
     End Function
-
-    Public Overrides Function ToString() As String
-        Return International
-    End Function
 End Class
 
 Public Class SMS
     Friend ReadOnly Recipients As New List(Of PhoneNumber)
     Public Property SMSSender As String = ""
-    Public Property TypeOfSMS As SMSType = SMSType.GOLD
+    Public Property TypeOfSMS As SMSType
     Public Property Message As String = ""
     Public Property OrderId As String = ""
     ''' <summary>When the SMS is to be delivered; setImmediate() means now.</summary>
@@ -68,11 +59,9 @@ Public Class SMS
 End Class
 
 Public Class SendResult
-    Public ReadOnly Property OrderId As String
     ''' <summary>How many recipients the gateway took.</summary>
     Public ReadOnly Property CountSentSMS As Integer
-    Friend Sub New(orderId As String, count As Integer)
-        Me.OrderId = orderId
+    Friend Sub New(count As Integer)
         CountSentSMS = count
     End Sub
 End Class
@@ -85,11 +74,9 @@ Public Class MessageStatus
     End Enum
     Public ReadOnly Property Recipient As PhoneNumber
     Public ReadOnly Property Status As SMSStatus
-    Public ReadOnly Property DeliveryDate As Date
-    Friend Sub New(recipient As PhoneNumber, status As SMSStatus, deliveryDate As Date)
+    Friend Sub New(recipient As PhoneNumber, status As SMSStatus)
         Me.Recipient = recipient
         Me.Status = status
-        Me.DeliveryDate = deliveryDate
     End Sub
 End Class
 
@@ -118,7 +105,7 @@ Public Class SMSCHTTPConnection
     ''' <summary>Records one line per recipient (time sent, delivery time or "now", type, sender,
     ''' number, text); returns how many recipients were taken (0 with no recipient or no text).</summary>
     Public Function sendSMS(sms As SMS) As SendResult
-        If sms.Recipients.Count = 0 OrElse String.IsNullOrEmpty(sms.Message) Then Return New SendResult(sms.OrderId, 0)
+        If sms.Recipients.Count = 0 OrElse String.IsNullOrEmpty(sms.Message) Then Return New SendResult(0)
         Directory.CreateDirectory(AccountFolder())
         Dim sb As New StringBuilder
         Dim fecha As String = If(sms.ScheduledDelivery = Date.MinValue, "now", sms.ScheduledDelivery.ToString("o", CultureInfo.InvariantCulture))
@@ -128,7 +115,7 @@ Public Class SMSCHTTPConnection
               .Append(r.International).Append(vbTab).Append(Clean(sms.Message)).Append(vbLf)
         Next
         File.AppendAllText(OrderFile(sms.OrderId), sb.ToString(), New UTF8Encoding(False))
-        Return New SendResult(sms.OrderId, sms.Recipients.Count)
+        Return New SendResult(sms.Recipients.Count)
     End Function
 
     ''' <summary>One status per recorded recipient of the order: SCHEDULED until its delivery time,
@@ -152,7 +139,7 @@ Public Class SMSCHTTPConnection
             Else
                 st = MessageStatus.SMSStatus.DELIVERED
             End If
-            result.Add(New MessageStatus(numero, st, due))
+            result.Add(New MessageStatus(numero, st))
         Next
         Return result
     End Function

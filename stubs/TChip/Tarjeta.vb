@@ -10,7 +10,7 @@ Imports System.Text
 
 Public Class Tarjeta
 
-    Public Const Capacidad As Integer = 256
+    Private Const Capacidad As Integer = 256
     Private Const IntentosMaximos As Integer = 3
     Private Shared ReadOnly Latin1 As Encoding = Encoding.GetEncoding(28591)
 
@@ -32,7 +32,7 @@ Public Class Tarjeta
         _lector = carpetaLector
     End Sub
 
-    Public ReadOnly Property FicheroTarjeta As String
+    Private ReadOnly Property FicheroTarjeta As String
         Get
             Return Path.Combine(_lector, "tarjeta.txt")
         End Get
