@@ -8,17 +8,9 @@ Imports ElreVo.Enums
 ' A table object as the suite's table classes make them (014 derives from TablaBD_SQL the same way).
 Public Class TablaPrueba
     Inherits TablaBD_SQL
-    Public Sub New(ByVal tabla As String, Optional ByVal con As SqlConnection = Nothing)
-        MyBase.New(tabla, If(con, FuncionesBD.ConexionSQL))
+    Public Sub New(ByVal tabla As String)
+        MyBase.New(tabla, FuncionesBD.ConexionSQL)
     End Sub
-    Public Property Dato(ByVal c As String) As Object
-        Get
-            Return Campo(c)
-        End Get
-        Set(ByVal v As Object)
-            Campo(c) = v
-        End Set
-    End Property
 End Class
 
 Public Class TablaBD_SQLTests
@@ -51,8 +43,8 @@ Public Class TablaBD_SQLTests
     Private Function NuevoCliente(ByVal cod As String, ByVal nombre As String, ByVal alta As Date) As TablaPrueba
         Dim t As New TablaPrueba("Clientes")
         t.NuevoRegistro()
-        t.Dato("CodCliente") = cod : t.Dato("Nombre") = nombre : t.Dato("FechaAlta") = alta
-        t.Dato("Importe") = 12.5D : t.Dato("Bloqueado") = False
+        t.CampoPorNombre("CodCliente") = cod : t.CampoPorNombre("Nombre") = nombre : t.CampoPorNombre("FechaAlta") = alta
+        t.CampoPorNombre("Importe") = 12.5D : t.CampoPorNombre("Bloqueado") = False
         t.AñadirRegistro()
         t.GuardarNuevos()
         Return t
@@ -64,14 +56,14 @@ Public Class TablaBD_SQLTests
         Assert.Equal("CodCliente", t.ObtenerClavePrimaria)
         NuevoCliente("PAC0000001", "Ana", New Date(2024, 1, 5, 10, 30, 15))
         Assert.True(t.BuscarPorCP("pac0000001"))
-        Assert.Equal(New Date(2024, 1, 5, 10, 30, 15), t.Dato("FechaAlta"))
+        Assert.Equal(New Date(2024, 1, 5, 10, 30, 15), t.CampoPorNombre("FechaAlta"))
         t.ModificarRegistro()
-        t.Dato("Nombre") = "Ana María" : t.Dato("Importe") = 13.25D
+        t.CampoPorNombre("Nombre") = "Ana María" : t.CampoPorNombre("Importe") = 13.25D
         Assert.Equal(Modificacion.Ok, t.GuardarModificaciones())
         Dim otra As New TablaPrueba("Clientes")
         Assert.True(otra.BuscarPorCP("PAC0000001"))
-        Assert.Equal("Ana María", otra.Dato("Nombre"))
-        Assert.Equal(13.25D, CDec(otra.Dato("Importe")))
+        Assert.Equal("Ana María", otra.CampoPorNombre("Nombre"))
+        Assert.Equal(13.25D, CDec(otra.CampoPorNombre("Importe")))
         otra.Eliminar()
         Assert.False(t.BuscarPorCP("PAC0000001"))
     End Sub
@@ -81,9 +73,9 @@ Public Class TablaBD_SQLTests
         NuevoCliente("PAC0000001", "Ana", Date.Today)
         Dim a As New TablaPrueba("Clientes"), b As New TablaPrueba("Clientes")
         a.BuscarPorCP("PAC0000001") : b.BuscarPorCP("PAC0000001")
-        a.ModificarRegistro() : a.Dato("Nombre") = "Primero"
+        a.ModificarRegistro() : a.CampoPorNombre("Nombre") = "Primero"
         Assert.Equal(Modificacion.Ok, a.GuardarModificaciones())
-        b.ModificarRegistro() : b.Dato("Nombre") = "Segundo"
+        b.ModificarRegistro() : b.CampoPorNombre("Nombre") = "Segundo"
         Assert.Equal(Modificacion.ErrorConcurrencia, b.GuardarModificaciones())
     End Sub
 
@@ -98,7 +90,7 @@ Public Class TablaBD_SQLTests
         Assert.Equal(1, l.SiguienteLinea("0000000009"))
         For Each n In {1, 2}
             l.NuevoRegistro()
-            l.Dato("CodCliente") = "0000000009" : l.Dato("Linea") = n
+            l.CampoPorNombre("CodCliente") = "0000000009" : l.CampoPorNombre("Linea") = n
             l.AñadirRegistro()
         Next
         l.GuardarNuevos()
