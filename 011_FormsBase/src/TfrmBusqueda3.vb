@@ -84,9 +84,7 @@ Public Class TfrmBusqueda3
         Me.AsignarIdioma = Globales.IdiomaAPP
         Me.Text = Traductor.ObtenerCadena("BusquedaDe") & " " & Traductor.ObtenerCadena(NombreTabla)
         CONFIG = New JR.Config.Formularios(Application.LocalUserAppDataPath & "\Busqueda" & NombreTabla)
-        If NombreConex Is Nothing Then
-            Datos = New TablaBD_SQL(FuncionesBD.ConexionSQL, SQL)
-        End If
+        Datos = New TablaBD_SQL(If(NombreConex, FuncionesBD.ConexionSQL), SQL)
         pCampo = Campo
         pTexto = Texto
 

@@ -17,7 +17,7 @@ Public Class TfrmBusquedaPais
 
 
     ''' <summary>
-    ''' Datos and the grid are set up only when no connection is passed.
+    ''' Reads the countries through the connection given, or the shared one when none is.
     ''' </summary>
     Public Sub New(Optional ByVal NombreConex As SqlClient.SqlConnection = Nothing)
         MyBase.New()
@@ -27,10 +27,8 @@ Public Class TfrmBusquedaPais
 
         ' Zero means the structure is read with no row limit.
         MAXRegistros = 0
-        If NombreConex Is Nothing Then
-            Datos = New BD.TablaBD_SQL(BD.FuncionesBD.ConexionSQL, TablasAPP.JR.Tablas.Paises.SQL_Listado)
-            RecuperaConfiguracion()
-        End If
+        Datos = New BD.TablaBD_SQL(If(NombreConex, BD.FuncionesBD.ConexionSQL), TablasAPP.JR.Tablas.Paises.SQL_Listado)
+        RecuperaConfiguracion()
 
 
 

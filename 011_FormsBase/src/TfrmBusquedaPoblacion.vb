@@ -26,11 +26,8 @@ Public Class TfrmBusquedaPoblacion
             comProvincia.SelectedIndex = 1
         End If
 
-        If NombreConex Is Nothing Then
-            ' Datos is built only when no connection is passed. The cast needs a Provincia as the
-            ' selected item.
-            Datos = New TablaBD_SQL(FuncionesBD.ConexionSQL, TablasAPP.JR.Tablas.Poblaciones.SQL_ListadoBusqueda(CType(Me.comProvincia.SelectedItem, TablasAPP.JR.Registros.Provincia).CodProvincia))
-        End If
+        ' The cast needs a Provincia as the selected item.
+        Datos = New TablaBD_SQL(If(NombreConex, FuncionesBD.ConexionSQL), TablasAPP.JR.Tablas.Poblaciones.SQL_ListadoBusqueda(CType(Me.comProvincia.SelectedItem, TablasAPP.JR.Registros.Provincia).CodProvincia))
 
     End Sub
 

@@ -25,12 +25,8 @@ Public Class TfrmBusquedaPoblacion_ant
         InitializeComponent()
         ' Agregue cualquier inicialización después de la llamada a InitializeComponent().
         MAXRegistros = 0
-        ' When a connection is passed, no table is loaded here and RecuperaConfiguracion does not
-        ' run.
-        If NombreConex Is Nothing Then
-            Datos = New ElreVo.BD.TablaBD_SQL(ElreVo.BD.FuncionesBD.ConexionSQL, TablasAPP.JR.Tablas.Poblaciones.SQL_ListadoBusqueda(""))
-            RecuperaConfiguracion()
-        End If
+        Datos = New ElreVo.BD.TablaBD_SQL(If(NombreConex, ElreVo.BD.FuncionesBD.ConexionSQL), TablasAPP.JR.Tablas.Poblaciones.SQL_ListadoBusqueda(""))
+        RecuperaConfiguracion()
     End Sub
 
 

@@ -104,10 +104,7 @@ Public Class TfrmBusquedaProd
         Me.Text = "Busqueda de " & NombreTabla
         CONFIG = New Formularios(Application.LocalUserAppDataPath & "\Busqueda" & NombreTabla)
         pSQLINI = SQL
-        If NombreConex Is Nothing Then
-
-            Datos = New TablaBD_SQL(ConexionSQL, SQL)
-        End If
+        Datos = New TablaBD_SQL(If(NombreConex, ConexionSQL), SQL)
         pCampo = Campo
         pTexto = Texto
 

@@ -35,10 +35,8 @@ Public Class TfrmBusquedaProvincia
         InitializeComponent()
         MAXRegistros = 0
         ' Agregue aquí cualquier inicialización después de la llamada a InitializeComponent().
-        If NombreConex Is Nothing Then
-            Datos = New TablaBD_SQL(ConexionSQL, TablasAPP.JR.Tablas.Provincias.SQL_Listado)
-            RecuperaConfiguracion()
-        End If
+        Datos = New TablaBD_SQL(If(NombreConex, ConexionSQL), TablasAPP.JR.Tablas.Provincias.SQL_Listado)
+        RecuperaConfiguracion()
     End Sub
 
 

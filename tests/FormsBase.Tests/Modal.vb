@@ -8,24 +8,28 @@ Imports FormsBase
 ' window that becomes visible. A window still open after 20 s is closed, so a test fails instead of hanging.
 Public Module Modal
     Public Sub AlAbrir(ParamArray acciones() As Action(Of Form))
-        Esperar(New Queue(Of Action(Of Form))(acciones), New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)()), Now.AddSeconds(20))
+        Dim antes As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Esperar(New Queue(Of Action(Of Form))(acciones), New HashSet(Of Form)(antes), antes, Now.AddSeconds(20))
     End Sub
 
-    ' One timer per window, started before the action runs, so a window the action opens is answered too.
-    Private Sub Esperar(cola As Queue(Of Action(Of Form)), vistos As HashSet(Of Form), limite As Date)
-        If cola.Count = 0 Then Return
+    ' One timer per window, started before the action runs, so a window the action opens is answered too; the
+    ' last one watches until the windows close.
+    Private Sub Esperar(cola As Queue(Of Action(Of Form)), vistos As HashSet(Of Form), antes As HashSet(Of Form), limite As Date)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick,
             Sub()
-                Dim nuevos = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso Not vistos.Contains(f)).ToList()
-                If Now > limite Then
+                Dim abiertas = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso Not antes.Contains(f)).ToList()
+                Dim nuevos = abiertas.Where(Function(f) Not vistos.Contains(f)).ToList()
+                If cola.Count = 0 AndAlso abiertas.Count = 0 Then
                     t.Stop()
-                    nuevos.ForEach(Sub(f) f.Close())
-                ElseIf nuevos.Count > 0 Then
+                ElseIf Now > limite Then
+                    t.Stop()
+                    abiertas.AsEnumerable().Reverse().ToList().ForEach(Sub(f) f.Close())
+                ElseIf cola.Count > 0 AndAlso nuevos.Count > 0 Then
                     t.Stop()
                     vistos.Add(nuevos.First())
                     Dim accion = cola.Dequeue()
-                    Esperar(cola, vistos, limite)
+                    Esperar(cola, vistos, antes, limite)
                     accion(nuevos.First())
                 End If
             End Sub

@@ -1,0 +1,84 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports ElreVo.BD
+Imports FormsBase
+Imports TablasAPP.JR.Tablas
+
+' L18: each search dialog lists its table, filters as the user types and returns the chosen row's code.
+<Collection("BaseDatos")>
+Public Class BusquedasTests
+    Inherits ConIdioma
+    Implements IClassFixture(Of BaseDatos)
+
+    Public Sub New()
+        If New Provincias().BuscarPorCP("46") Then Return
+        For Each p In {({"46", "Valencia"}), ({"03", "Alicante"}), ({"12", "Castellón"})}
+            Nueva(New Provincias(), "CodProvincia", p(0), "Descripcion", p(1), "Letras", p(1).Substring(0, 1))
+        Next
+        Nueva(New Paises(), "CodPais", "00001", "Nombre", "España", "Letras", "ES")
+        Nueva(New Paises(), "CodPais", "00002", "Nombre", "Portugal", "Letras", "PT")
+    End Sub
+
+    Private Shared Sub Nueva(tabla As TablaBD_SQL, ParamArray valores() As Object)
+        tabla.NuevoRegistro()
+        For i As Integer = 0 To valores.Length - 1 Step 2
+            tabla.CampoPorNombre(CStr(valores(i))) = valores(i + 1)
+        Next
+        tabla.AñadirRegistro()
+        tabla.GuardarNuevos()
+    End Sub
+
+    ' Raises a key on the window as the keyboard would (KeyPreview hands it to the form first).
+    Private Shared Sub Tecla(f As Control, k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
+    End Sub
+
+    ' Types filtro into the box, notes the rows listed, moves to row fila and accepts with F5. (Enter and
+    ' double-click in the grid send F5 through SendKeys, which reaches only the active window: under Xvfb with
+    ' no window manager there is none, so those two paths are not driven here.)
+    Private Shared Function Elegir(caja As String, filtro As String, fila As Integer, filas As List(Of Integer)) As Action(Of Form)
+        Return Sub(f)
+                   Ctl(Of TextBox)(f, caja).Text = filtro
+                   Dim rejilla = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "Rejilla")
+                   filas.Add(rejilla.Rows.Count - 1)
+                   If rejilla.Rows.Count > fila Then rejilla.Row = fila
+                   Tecla(f, Keys.F5)
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub L18_SearchDialogs_ListFilterAndReturnTheChosenCode()
+        Dim filas As New List(Of Integer)
+        AlAbrir(Elegir("txtDescripcion", "", 1, filas), Elegir("txtDescripcion", "al", 2, filas))
+        Dim prov As New TfrmBusquedaProvincia
+        Assert.Equal(DialogResult.OK, prov.ShowDialog())
+        Dim elegido As String = prov.Codigo
+        ' The connection given is the one used.
+        Dim otra As New TfrmBusquedaProvincia(New SqlConnection(FuncionesBD.ConexionSQL.ConnectionString))
+        Assert.Equal(DialogResult.OK, otra.ShowDialog())
+        Assert.Equal({3, 2}, filas)
+        Assert.Contains(elegido, {"46", "03", "12"})
+        Assert.Equal("46", otra.Codigo)
+
+        filas.Clear()
+        Dim avisos As New List(Of String)
+        ' An empty result is refused with a notice; the dialog stays open for another filter.
+        AlAbrir(Sub(f)
+                    Elegir("txtDescripcion", "zz", 1, filas)(f)
+                    Elegir("txtDescripcion", "Port", 1, filas)(f)
+                End Sub, Boton("bAceptar", avisos))
+        Dim pais As New TfrmBusquedaPais
+        Assert.Equal(DialogResult.OK, pais.ShowDialog())
+        Assert.Equal({0, 1}, filas)
+        Assert.Single(avisos)
+        Assert.Equal("00002", pais.Codigo)
+
+        filas.Clear()
+        AlAbrir(Elegir("txtTexto", "0", 1, filas))
+        Dim cualquiera As New TfrmBusqueda3("Provincias")
+        Assert.Equal(DialogResult.OK, cualquiera.ShowDialog())
+        Assert.Equal({1}, filas)
+        Assert.Equal("03", cualquiera.Codigo)
+    End Sub
+End Class
