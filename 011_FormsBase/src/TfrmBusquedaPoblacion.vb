@@ -77,7 +77,7 @@ Public Class TfrmBusquedaPoblacion
             ' Assumes a row is selected whenever the grid has rows. MultiSelect is off, so there
             ' is at most one.
             Dim pIndice As Integer = Me.Rejilla.SelectedRows(0).Index
-            Codigo = Me.Rejilla("codPoblacion", pIndice).Value.ToString
+            Codigo = Me.Rejilla("CodPoblacion", pIndice).Value.ToString
             ' Setting DialogResult closes the modal dialog. Codigo, read through Identificador,
             ' stays Nothing on cancel.
             Me.DialogResult = System.Windows.Forms.DialogResult.OK

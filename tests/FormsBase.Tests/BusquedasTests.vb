@@ -18,6 +18,9 @@ Public Class BusquedasTests
         Next
         Nueva(New Paises(), "CodPais", "00001", "Nombre", "España", "Letras", "ES")
         Nueva(New Paises(), "CodPais", "00002", "Nombre", "Portugal", "Letras", "PT")
+        For Each p In {({"0000001", "Gandia", "46", "46700"}), ({"0000002", "Valencia", "46", "46001"}), ({"0000003", "Alicante", "03", "03001"})}
+            Nueva(New Poblaciones(), "CodPoblacion", p(0), "Poblacion", p(1), "CodProvincia", p(2), "CodigoPostal", p(3))
+        Next
     End Sub
 
     Private Shared Sub Nueva(tabla As TablaBD_SQL, ParamArray valores() As Object)
@@ -80,5 +83,20 @@ Public Class BusquedasTests
         Assert.Equal(DialogResult.OK, cualquiera.ShowDialog())
         Assert.Equal({1}, filas)
         Assert.Equal("03", cualquiera.Codigo)
+
+        ' Towns of the province given; filtered by postcode.
+        filas.Clear()
+        AlAbrir(Sub(f)
+                    Dim rejilla = Ctl(Of DataGridView)(f, "Rejilla")
+                    filas.Add(rejilla.Rows.Count)
+                    Ctl(Of TextBox)(f, "txtCodigoPostal").Text = "467"
+                    filas.Add(rejilla.Rows.Count)
+                    rejilla.Rows(0).Selected = True
+                    Tecla(f, Keys.F5)
+                End Sub)
+        Dim pob As New TfrmBusquedaPoblacion(Nothing, "46")
+        Assert.Equal(DialogResult.OK, pob.ShowDialog())
+        Assert.Equal({2, 1}, filas)
+        Assert.Equal("0000001", pob.Identificador)
     End Sub
 End Class
