@@ -36,20 +36,6 @@ Public Module Modal
         t.Start()
     End Sub
 
-    ' Runs accion once condicion holds (checked on the UI thread every 100 ms, for at most 10 s).
-    Public Sub Cuando(condicion As Func(Of Boolean), accion As Action)
-        Dim limite As Date = Now.AddSeconds(10)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick,
-            Sub()
-                If condicion() OrElse Now > limite Then
-                    t.Stop()
-                    accion()
-                End If
-            End Sub
-        t.Start()
-    End Sub
-
     ' The control named nombre anywhere in the window.
     Public Function Ctl(Of T As Control)(f As Control, nombre As String) As T
         Return DirectCast(f.Controls.Find(nombre, True).First(), T)
