@@ -46,4 +46,16 @@ Public Class DialogoTests
         Assert.Equal(DialogResult.Yes, Dialogo.PreguntaSI("P", "?"))
         Assert.Equal({"bNo", "bSi"}, porDefecto)
     End Sub
+
+    <Fact>
+    Public Sub L4_L17_Aviso_ShowsItsCaptionInTheApplicationsLanguage()
+        Dim boton As String = ""
+        Globales.IdiomaAPP = "Catala"
+        AlAbrir(Sub(f)
+                    boton = Ctl(Of Control)(f, "bAceptar").Text
+                    Pulsar(f, "bAceptar")
+                End Sub)
+        Dialogo.Aviso("Avís", "sense paper")
+        Assert.Equal("Llegit", boton)
+    End Sub
 End Class
