@@ -23,15 +23,6 @@ Public Class BusquedasTests
         Next
     End Sub
 
-    Private Shared Sub Nueva(tabla As TablaBD_SQL, ParamArray valores() As Object)
-        tabla.NuevoRegistro()
-        For i As Integer = 0 To valores.Length - 1 Step 2
-            tabla.CampoPorNombre(CStr(valores(i))) = valores(i + 1)
-        Next
-        tabla.AñadirRegistro()
-        tabla.GuardarNuevos()
-    End Sub
-
     ' Raises a key on the window as the keyboard would (KeyPreview hands it to the form first).
     Private Shared Sub Tecla(f As Control, k As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})

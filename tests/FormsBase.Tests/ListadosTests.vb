@@ -11,15 +11,6 @@ Public Class ListadosTests
     Inherits ConIdioma
     Implements IClassFixture(Of BaseDatos)
 
-    Private Shared Sub Nueva(tabla As TablaBD_SQL, ParamArray valores() As Object)
-        tabla.NuevoRegistro()
-        For i As Integer = 0 To valores.Length - 1 Step 2
-            tabla.CampoPorNombre(CStr(valores(i))) = valores(i + 1)
-        Next
-        tabla.AñadirRegistro()
-        tabla.GuardarNuevos()
-    End Sub
-
     <Fact>
     Public Sub L20_ListingEditor_SavesTitlesVisibilitySumsAndColours_ReadsThemBack()
         Nueva(New ConfigListados_CAB(), "IdListado", "VENTAS", "CodUsuario", "", "Apaisado", False, "Titulo", "Ventas")

@@ -13,13 +13,6 @@ Public Class CampañasTests
     Private ReadOnly Bd As New BaseDatos()
     Private ReadOnly Carpeta As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "L42_" & Guid.NewGuid().ToString("N"))).FullName
 
-    ' A new row through the table class's own NuevoRegistro/GuardarNuevos, with the named columns set (name, value pairs).
-    Private Shared Sub Nueva(tabla As ElreVo.BD.TablaBD_SQL, ParamArray v() As Object)
-        tabla.NuevoRegistro()
-        For i As Integer = 0 To v.Length - 1 Step 2 : tabla.CampoPorNombre(CStr(v(i))) = v(i + 1) : Next
-        tabla.AñadirRegistro() : tabla.GuardarNuevos()
-    End Sub
-
     Private Shared Sub CuentaCorreo(puerto As Integer)
         Nueva(New CuentasCorreoElectronico(), "CodCuenta", 1, "Descripcion", "Clínica", "DireccionCorreo", "clinica@example.com",
               "Usuario", "clinica", "Contrasenya", "x", "ServidorSMTP", "127.0.0.1", "AutenticacionSMTP", False, "PuertoSMTP", puerto)
