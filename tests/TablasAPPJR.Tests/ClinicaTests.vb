@@ -49,6 +49,14 @@ Public Class HistorialesTests
         Dim escrito = leer.Datos
         Assert.Equal(Path.Combine(dir, "informe.doc"), escrito)
         Assert.Equal(File.ReadAllBytes(origen), File.ReadAllBytes(escrito))
+
+        ' a personalised anamnesis copied into the case file keeps its long questions whole
+        Dim pregunta = New String("x"c, 60) & " ¿Dolor?"
+        Nueva(New AnamnesisPersonalizadas_Pregunas(), "CodAnamnesis", 1, "Linea", 1, "TextoPregunta", pregunta, "Altura", 1, "Orden", 1, "Anotaciones", "")
+        Dim anamnesis As New Historiales_Anamnesis()
+        anamnesis.CrearNueva(1, "0000000002")
+        Assert.True(anamnesis.BuscarPorCP("0000000002"))
+        Assert.Equal(pregunta, anamnesis.TextoPregunta)
     End Sub
 End Class
 
@@ -83,6 +91,14 @@ Public Class VisitasTests
         Assert.Equal(50D, v.Pagado)
         Assert.Equal(50D, v.TotalIngresos(3, 2024))
         Assert.True(v.VisitasHistorial("0000000001"))
+
+        ' of the case file's visits, only the unbilled one is listed
+        Dim otra As New Visitas()
+        otra.AñadirVisita(New Date(2024, 3, 5), 0, "0000000001", "001", 1, 0, "01", "00001")
+        v.ModificarRegistro() : v.Facturada = True : v.GuardarModificaciones()
+        Assert.True(v.VisitasHistorial("0000000001", False))
+        Assert.Equal(1, v.NumRegistros())
+        Assert.Equal(otra.CodVisita, v.CodVisita)
     End Sub
 End Class
 

@@ -431,8 +431,8 @@ CREATE TABLE dbo.Historiales (
   CodProfesional nvarchar(255), CodEmpresa nvarchar(255), Facturado bit, PRIMARY KEY (CodHistorial))
 GO
 CREATE TABLE dbo.Historiales_Anamnesis (
-  codHistorial nvarchar(12) NOT NULL, Linea int NOT NULL, TextoPregunta nvarchar(50), Altura int,
-  Anotaciones nvarchar(150), Orden int, Respuesta nvarchar(1), PRIMARY KEY (codHistorial, Linea))
+  codHistorial nvarchar(12) NOT NULL, Linea int NOT NULL, TextoPregunta nvarchar(255), Altura int,
+  Anotaciones nvarchar(255), Orden int, Respuesta nvarchar(1), PRIMARY KEY (codHistorial, Linea))
 GO
 CREATE TABLE dbo.Historiales_Autorizaciones (
   CodHistorial nvarchar(15) NOT NULL, Linea int NOT NULL, Fecha datetime, Descripcion nvarchar(100),
@@ -774,7 +774,7 @@ GO
 -- terminal 1, the server's own (RutaBD.txt line two), which a RED install copies (Terminales.ClonarTerminal).
 INSERT INTO dbo.Terminales (CodTerminal, NombreEquipo, EmpresaPred, RibbonApariencia, Servidor) VALUES (1, '', '01', 0, 1)
 GO
--- customer 0000000000, which InicializarDatos (Clientes.EliminarClientes) keeps.
+-- customer 0000000000, which Clientes.EliminarClientes keeps (SERVIDOR's InicializarDatos then empties Clientes).
 INSERT INTO dbo.Clientes (CodCliente, RazonSocial, Nombre, Apellidos, FechaAlta, ImprimirFechas, TodasLasFechas, Automatico)
 VALUES ('0000000000', '', '', '', '20000101', 0, 0, 0)
 GO

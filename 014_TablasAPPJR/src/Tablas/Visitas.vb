@@ -684,7 +684,7 @@ Inherits ElreVo.BD.TablaBD_SQL
 
         ' With Todas set to False, only visits not yet billed are kept.
         If Not Todas Then
-            Sql.Append(" And Facturada=false")
+            Sql.Append(" And Facturada=0")
         End If
 
         Sql.Append(" Order by Fecha,CodVisita")
@@ -697,10 +697,10 @@ Inherits ElreVo.BD.TablaBD_SQL
 
         Sql.Append("Select * from Visitas Where CodHistorial='" & TextoSQL(Historial) & "'")
         ' Leaves out visits marked VisitaDeCorte.
-        Sql.Append(" And VisitaDeCorte=False ")
+        Sql.Append(" And VisitaDeCorte=0 ")
 
         If Not Todas Then
-            Sql.Append(" And Facturada=false")
+            Sql.Append(" And Facturada=0")
         End If
 
         Sql.Append(" Order by Fecha,CodVisita")

@@ -566,7 +566,7 @@ Public Class ArchivosPruebas
 
     Public Shared Function SQL_Listado() As String
         Dim SQL As String
-        SQL = "Select ArchivosInformes.Archivo,ArchivosInformes.Datos From ArchivosInformes"
+        SQL = "Select ArchivosPruebas.Archivo,ArchivosPruebas.Datos From ArchivosPruebas"
         Return SQL
     End Function
 
