@@ -8,16 +8,19 @@ Public Class RollosTests
     End Sub
 
     <Fact>
-    Public Sub L8_Ticket_PrintsNumberDateTotalAndCompany()
-        Call New Empresas_ConfigImpresionTicket().NuevaConfiguracion("01")
+    Public Sub L8_Ticket_PrintsNumberDateTotalCompanyAndVatBreakdown()
+        Dim config As New Empresas_ConfigImpresionTicket()
+        config.NuevaConfiguracion("01")
+        config.BuscarPorCP("01") : config.ModificarRegistro() : config.ImprimirDesgloseIVA = True : config.GuardarModificaciones()
         Nueva(New Tickets_Cab(), "CodTicket", "012026T00007", "CodCliente", "PAC0000001", "Fecha", #3/2/2026 10:30:00 AM#,
               "BaseImponible", 30D, "CuotaIVA", 6.3D, "TOTAL", 36.3D, "Observaciones", "")
         Nueva(New Tickets_Lin(), "CodTicket", "012026T00007", "Linea", 1, "Descripcion", "Masaje", "NumeroSerie", "",
-              "Cantidad", 2.0, "TOTAL", 36.3D, "Imprimir", True, "ImprimirPrecios", True)
+              "Cantidad", 2.0, "BaseImponible", 30D, "TipoIVA", 21.0, "CuotaIVA", 6.3D, "TOTAL", 36.3D, "Imprimir", True, "ImprimirPrecios", True)
         Dim hojas = Paginas(Sub() Call New ClasesImpresion.Imprimir("ELREVO").Ticket("012026T00007", 80, False, Impresora))
         Assert.Single(hojas)
         Assert.Contains("Ticket Nº 00007", hojas(0))
         Assert.Contains("TOTAL EUR", hojas(0))
+        Assert.Contains("Desglose de I.V.A.", hojas(0))
     End Sub
 
     <Fact>

@@ -64,7 +64,7 @@ Namespace Tickets
                     Linea(G, "% IVA", fGeneral, Xini, Y, Ancho * 0.6F, StringAlignment.Far)
                     Y = Linea(G, "Cuota", fGeneral, Xini, Y, Ancho, StringAlignment.Far)
                     While Not IVAS.EOF
-                        Linea(G, CDec(IVAS.CampoPorNombre("Base")).ToString(Formato.Decimales), fGeneral, Xini, Y, Ancho * 0.4F, StringAlignment.Far)
+                        Linea(G, CDec(IVAS.CampoPorNombre("BaseImponible")).ToString(Formato.Decimales), fGeneral, Xini, Y, Ancho * 0.4F, StringAlignment.Far)
                         Linea(G, CDec(IVAS.CampoPorNombre("TipoIVA")).ToString("#,0.0"), fGeneral, Xini, Y, Ancho * 0.6F, StringAlignment.Far)
                         Y = Linea(G, CDec(IVAS.CampoPorNombre("CuotaIVA")).ToString(Formato.Decimales), fGeneral, Xini, Y, Ancho, StringAlignment.Far)
                         IVAS.MoverSiguiente()
