@@ -36,6 +36,7 @@ Public Class TarjetasTests
         Dim leido = TarjetaBono.LeerDatos(New Tarjeta(lector))
         Assert.Equal(("BON", "12", 10, 4, True, #12/25/2030#),
                      (leido.Tipo, leido.CodigoBono, leido.NumeroSesiones, leido.SesionesUsadas, leido.Caduca, leido.FechaCaducidad))
+        Assert.Equal("BON", TTarjeta.TipoDeTarjeta(New Tarjeta(lector)))
     End Sub
 
     <Fact>

@@ -36,6 +36,7 @@ Public Class AyudasTests
         Assert.Equal(16639, Monedas.Pesetas(100D))
         Assert.Equal(12.5D, Conversion.NumeroDecimal("12.5"))
         Assert.Equal("doce euros con cincuenta centimos", New NumLetra().NumeroEnLetra(12.5))
+        Assert.Equal("treinta y cinco", New NumLetra().NumeroEnLetra(35.0))
         Assert.Equal("45", CuentasBancarias.CalcularDC("21000418", "0200051332"))
         Assert.True(CuentasBancarias.CalcularDC("21000418", "0200051332", "45"))
     End Sub
@@ -71,6 +72,8 @@ Public Class AyudasTests
             nodos.Add("his", New TreeNode("Historiales"), "pac")
             Assert.Equal("Historiales", nodos("pac").Nodes(0).Text)
             Assert.Null(nodos("nada"))
+            nodos.Remove("his")
+            Assert.Empty(nodos("pac").Nodes)
             nodos.Remove("pac")
             Assert.Empty(arbol.Nodes)
         End Using

@@ -54,14 +54,14 @@ Public Class NumLetra
     End Function
 
     ''' <summary>
-    ''' The text form must have a comma before the decimals, as under a Spanish culture; without one
-    ''' Substring throws.
+    ''' The text form is taken with two decimals, which must follow a comma, as under a Spanish
+    ''' culture; without one Substring throws.
     ''' </summary>
     Public Function NumeroEnLetra(ByVal Numero As Double) As String
         Dim DecimalesA, EnterosAL As String
         Dim EnterosA, DecimalesE As Integer
 
-        Dim Nume As String = Numero.ToString
+        Dim Nume As String = Numero.ToString("0.00")
         Dim Pos As Integer = Nume.IndexOf(",")
         ' Cents are two digits: 12,5 is twelve euros and fifty cents.
         DecimalesA = Nume.Substring(Pos + 1).PadRight(2, "0"c)

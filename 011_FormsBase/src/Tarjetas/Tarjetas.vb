@@ -12,7 +12,7 @@ Public Class TTarjeta
         bOKPrimero = True
 
 
-        Tipo = tarjeta.LeerDatos(0, 3)
+        Tipo = tarjeta.LeerDatos(32, 3)
 
         Return Tipo
     End Function

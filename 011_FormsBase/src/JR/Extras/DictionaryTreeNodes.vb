@@ -48,7 +48,7 @@ Public Class DictionaryTreeNodes
 
     End Sub
     Public Sub Remove(ByVal Key As String)
-        mParent.Nodes.Remove(CType(Dictionary(Key), TreeNode))
+        CType(Dictionary(Key), TreeNode).Remove()
         Dictionary.Remove(Key)
     End Sub
 
