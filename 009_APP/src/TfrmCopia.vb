@@ -34,7 +34,7 @@ Public Class TfrmCopia
   Private Sub ButtonX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSeleccionarCarpeta.Click
 
     Dim Dialogo As New OpenFileDialog
-    Dialogo.Filter = "Archivos de copia de seguridad|*.zip"
+    Dialogo.Filter = "Archivos de copia de seguridad|*.ZIP"
 
     If (Dialogo.ShowDialog = Windows.Forms.DialogResult.OK) Then
       lCarpeta.Text = Dialogo.FileName

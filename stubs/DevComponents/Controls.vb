@@ -130,6 +130,15 @@ Namespace DevComponents.DotNetBar.Controls
     Public Class ReflectionLabel
         Inherits Label
         Public ReadOnly Property BackgroundStyle As New ElementStyle
+
+        ' The caption's markup (<b>, <i>, <font size="+n" color="...">) is drawn as its words: bold where
+        ' it says <b>, at the size that size="+n" adds to the label's font.
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim tamaño = Font.Size + CSng(Val(System.Text.RegularExpressions.Regex.Match(Text, "size=""([+-]?\d+)""").Groups(1).Value))
+            Using letra As New Font(Font.FontFamily, tamaño, If(Text.Contains("<b>"), FontStyle.Bold, FontStyle.Regular))
+                TextRenderer.DrawText(e.Graphics, System.Text.RegularExpressions.Regex.Replace(Text, "<[^>]*>", ""), letra, ClientRectangle, ForeColor, TextFormatFlags.VerticalCenter)
+            End Using
+        End Sub
     End Class
 
     Public Class DataGridViewX

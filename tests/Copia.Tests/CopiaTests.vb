@@ -43,7 +43,7 @@ Public Class CopiaTests
     <Fact>
     Public Sub P5_Restore_SkipsAnEntryOutsideTheProgramFolder()
         Cliente("CAMBIADO")
-        Dim zip As String = Path.Combine(Destino, "con-salida.zip")
+        Dim zip As String = Path.Combine(Destino, "CON-SALIDA.ZIP")
         Using z = ZipFile.Open(zip, ZipArchiveMode.Create)
             For Each b In BaseDatos.Bases
                 z.CreateEntryFromFile(Path.Combine(BaseDatos.CarpetaBak(), b & ".BAK"), b & ".BAK")
@@ -57,12 +57,20 @@ Public Class CopiaTests
         Assert.Equal("", Cliente())
     End Sub
 
-    ' 009: choose the zip in the open-file dialog, next step, restore; the success message is answered.
+    ' 009: open the zip's folder in the open-file dialog, find the zip listed there (its filter matched case by case,
+    ' as Mono's dialog matches), choose it, next step, restore; the success message is answered.
     Private Sub Restaurar(zip As String)
         Using f As New APP.TfrmCopia
             f.Show()
             Assert.Equal("Restauración de copia", Asistente(f, Sub(d)
-                                                                   Todos(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = zip
+                                                                   Dim nombre = Todos(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                                                   nombre.Text = Path.GetDirectoryName(zip)
+                                                                   Pulsar(d, "Open")
+                                                                   Dim lista = Todos(d).OfType(Of ListView)().Single()
+                                                                   Dim hasta = Now.AddSeconds(5)
+                                                                   While lista.Items.Count = 0 AndAlso Now < hasta : Application.DoEvents() : End While
+                                                                   Assert.Contains(Path.GetFileName(zip), lista.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                                                                   nombre.Text = zip
                                                                    Pulsar(d, "Open")
                                                                End Sub, Sub() Assert.Equal(zip, Ctl(Of Label)(f, "lCarpeta").Text)))
         End Using
