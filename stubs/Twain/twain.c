@@ -6,7 +6,8 @@
  *
  * DSM_Entry serves the triplets openTwain sends: open and close of the manager and of the one
  * source ("stand-in scanner"), its identity, the capabilities openTwain reads and sets, enable and
- * disable, an XFERREADY event (CLOSEDSOK after a settings-only enable) on the next ProcessEvent, the
+ * disable, an XFERREADY event (CLOSEDSOK after a settings-only enable) on the next ProcessEvent, with a
+ * message posted to the parent window at enable so that the application's pump passes one on, the
  * image information of a small colour page, its native transfer (a packed DIB) or file transfer
  * (a BMP file, the one format it offers), and the end of the transfer. Structures are the TWAIN
  * specification's, two-byte packed. A failed call leaves a condition code that DAT_STATUS reads.
@@ -18,6 +19,7 @@
 #include <stdlib.h>
 #include <string.h>
 #include <time.h>
+#include <X11/Xlib.h>
 
 /* return codes */
 #define RC_SUCCESS 0
@@ -229,6 +231,23 @@ static uint16_t capability(struct session *s, uint16_t msg, TW_CAPABILITY *cap)
     return fail(CC_BADPROTOCOL);
 }
 
+/* A source with an event to report posts a message to the parent window given at enable, so that the
+ * application's message filter runs and passes it on in MSG_PROCESSEVENT. Under Mono that window is an
+ * X window, and a posted message is a ClientMessage of the atom _SWF_PostMessageAtom carrying the
+ * window's handle and the message (WM_NULL here). Without a display nothing is posted. */
+static void post_to_parent(void *parent)
+{
+    static Display *display;
+    if (!display && !(display = XOpenDisplay(NULL))) return;
+    XEvent ev;
+    memset(&ev, 0, sizeof ev);
+    ev.xclient.type = ClientMessage; ev.xclient.window = (Window)parent; ev.xclient.format = 32;
+    ev.xclient.message_type = XInternAtom(display, "_SWF_PostMessageAtom", False);
+    ev.xclient.data.l[0] = (long)parent;
+    XSendEvent(display, (Window)parent, False, NoEventMask, &ev);
+    XFlush(display);
+}
+
 static void backslashes_to_slashes(char *s) { for (; *s; s++) if (*s == '\\') *s = '/'; }
 
 static uint16_t write_bmp(const char *name)
@@ -311,6 +330,7 @@ static uint16_t control(TW_IDENTITY *origin, uint16_t dat, uint16_t msg, void *d
             s->ds_enabled = 1;
             s->pending_event = msg == MSG_ENABLEDS ? MSG_XFERREADY : MSG_CLOSEDSOK;
             s->pages = msg == MSG_ENABLEDS ? 1 : 0;
+            post_to_parent(((TW_USERINTERFACE *)data)->hParent);
             return RC_SUCCESS;
         }
         if (msg == MSG_DISABLEDS) {

@@ -46,6 +46,20 @@ Public Class OpenTwainTests
     End Sub
 
     <Fact>
+    Public Sub L5_Adquirir_TwiceOnOneCaptura_EachScanSavesItsPageAndEnds()
+        Dim carpeta = CarpetaNueva()
+        Dim c As New Captura(carpeta)
+        Dim fines As Integer
+        AddHandler c.ProcesoAdquisicionFinalizado, Sub() fines += 1
+        For vez = 1 To 2
+            c.Adquirir(Escaner)
+            Bombear(Function() fines = vez)
+            Assert.Equal(vez, fines)
+            Assert.Equal(vez, Directory.GetFiles(carpeta).Length)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub L5_FileTransfer_TheSourceWritesTheBmpTheProfileAsksFor()
         Dim carpeta = CarpetaNueva()
         Dim tw As New Twain(False)
