@@ -15,16 +15,14 @@ Public Class OpenTwainTests
         Return d
     End Function
 
-    ' The source answers through the message filter, so messages must flow: a timer keeps
-    ' the queue busy while DoEvents runs until hecho or 10 seconds.
+    ' The source answers through the message filter when the message it posts at enable is
+    ' pumped, so DoEvents runs until hecho or 10 seconds.
     Private Shared Sub Bombear(hecho As Func(Of Boolean))
-        Using t As New Timer With {.Interval = 10, .Enabled = True}
-            Dim limite = Date.Now.AddSeconds(10)
-            While Not hecho() AndAlso Date.Now < limite
-                Application.DoEvents()
-                Threading.Thread.Sleep(5)
-            End While
-        End Using
+        Dim limite = Date.Now.AddSeconds(10)
+        While Not hecho() AndAlso Date.Now < limite
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        End While
     End Sub
 
     <Fact>
