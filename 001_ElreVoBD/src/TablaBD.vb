@@ -214,7 +214,8 @@ Public Class TablaBD
             If Tabla.Rows.Count = 0 Then
                 Return False
             End If
-            Fila = Tabla.Rows.Item(0)
+            PosicionRegistro = 0
+            Fila = Tabla.Rows.Item(PosicionRegistro)
             Return True
         Catch ex As Exception
             Throw New Exception("Se ha producido un error en el comando fill." & vbCrLf & _
@@ -236,7 +237,8 @@ Public Class TablaBD
             If Tabla.Rows.Count = 0 Then
                 Return False
             End If
-            Fila = Tabla.Rows.Item(0)
+            PosicionRegistro = 0
+            Fila = Tabla.Rows.Item(PosicionRegistro)
             Return True
         Catch ex As Exception
             Throw New Exception("Se ha producido un error en el comando fill." & vbCrLf & _
@@ -300,7 +302,7 @@ Public Class TablaBD
             Orden = IdTabla
         End If
         _EOF = False
-        Dim Sql As String = "Select * from " & NombreTabla & " where " & Campo & "=" & Valor.ToString & " order by " & Orden
+        Dim Sql As String = "Select * from " & NombreTabla & " where " & Campo & "=" & Valor.ToString(System.Globalization.CultureInfo.InvariantCulture) & " order by " & Orden
         Dim Comando As New OleDbCommand(Sql, Conexion)
         Adaptador.SelectCommand = Comando
         Datos.Reset()
@@ -928,6 +930,7 @@ Public Class TablaBD
         Adaptador.DeleteCommand = Conststr.GetDeleteCommand
         Adaptador.Update(Datos, NombreTabla)
         Datos.AcceptChanges()
+        Return True
     End Function
 
     ''' <summary>
@@ -1006,7 +1009,7 @@ Public Class TablaBD
         'Deshecha la operacion si hay un error al guardar devolviendo FALSO
         Dim Conststr As New OleDbCommandBuilder(Adaptador)
         Try
-            Adaptador.UpdateCommand = Conststr.GetInsertCommand
+            Adaptador.InsertCommand = Conststr.GetInsertCommand
             Adaptador.Update(Datos, NombreTabla)
             Datos.AcceptChanges()
             Return True
