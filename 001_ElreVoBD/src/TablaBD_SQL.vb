@@ -371,7 +371,7 @@ Public Class TablaBD_SQL
         _EOF = False
         Dim SQL As String
         Dim Comando As SqlCommand
-        SQL = "Select * from " & NombreTabla & " where " & Campo & "=" & Valor.ToString() & " order by " & Orden
+        SQL = "Select * from " & NombreTabla & " where " & Campo & "=" & Valor.ToString(Globalization.CultureInfo.InvariantCulture) & " order by " & Orden
         'crea el comando
         Comando = New SqlCommand(SQL, Conexion)
         Comando.CommandTimeout = 120
@@ -433,7 +433,7 @@ Public Class TablaBD_SQL
         _EOF = False
         Dim SQL As String
         Dim Comando As SqlCommand
-        SQL = "Select * from " & NombreTabla & " where " & Campo & "=" & Valor.ToString() & " order by " & Orden
+        SQL = "Select * from " & NombreTabla & " where " & Campo & "=" & BoolAInt(Valor).ToString() & " order by " & Orden
         'crea el comando
         Comando = New SqlCommand(SQL, Conexion)
         Comando.CommandTimeout = 120
@@ -594,7 +594,7 @@ Public Class TablaBD_SQL
             Return b
         Catch ex As SqlException
             MsgBox(ex.Message)
-            Return 0
+            Throw
         End Try
 
     End Function
@@ -786,8 +786,8 @@ Public Class TablaBD_SQL
     'SELECIONAR REGISTRO
     Public Sub SelRegistro(ByVal Campo As String, ByVal Valor As String)
         Dim FilasRet() As DataRow
-        FilasRet = Datos.Tables(0).[Select](Campo & "='" & Valor & "'")
-        Fila = FilasRet(0)
+        FilasRet = Datos.Tables(0).[Select](Campo & "='" & Replace(Valor, "'", "''") & "'")
+        If FilasRet.Length > 0 Then Fila = FilasRet(0)
     End Sub
 
     ' Devuelve el número de registros
@@ -891,11 +891,11 @@ Public Class TablaBD_SQL
             'crea el datatable
             Tabx = Datx.Tables(NombreTabla)
             If Tabx.Rows.Count = 0 Then
-                Codigo = (Letra & "1")
-                Return Codigo.PadLeft(CInt(Ceros), Convert.ToChar("0"))
+                Codigo = "1"
+                Return Letra & Codigo.PadLeft(Math.Max(0, CInt(Ceros) - 1), Convert.ToChar("0"))
             End If
             Codigo = (CInt(Convert.ToString((Tabx.Rows(Tabx.Rows.Count - 1).Item(0))).Substring(Desde)) + 1).ToString()
-            Return (Letra & Codigo).PadLeft(CInt(Ceros), Convert.ToChar("0"))
+            Return Letra & Codigo.PadLeft(Math.Max(0, CInt(Ceros) - 1), Convert.ToChar("0"))
         Catch ex As Exception
             Throw New Exception("Se ha producido un error en el comando fillEschema." & vbCrLf & "Tabla: " & NombreTabla & vbCrLf & "Descripción del error:" & vbCrLf & ex.Message)
         Finally
@@ -1171,6 +1171,7 @@ Public Class TablaBD_SQL
         ' Actualiza la información en el DataSet
         Adaptador.Update(Datos, NombreTabla)
         Datos.AcceptChanges()
+        Return True
     End Function
 
 
@@ -1355,7 +1356,9 @@ Public Class TablaBD_SQL
     End Function
 
     Protected Function SumarColumna(ByVal Campo As String) As Decimal
-        Dim resu As Decimal = Convert.ToDecimal(Computar("Sum(" & Campo & ")", Campo & "<>0"))
+        Dim o As Object = Computar("Sum(" & Campo & ")", Campo & "<>0")
+        If Convert.IsDBNull(o) Then Return 0D
+        Dim resu As Decimal = Convert.ToDecimal(o)
         Return resu
     End Function
 
@@ -1491,15 +1494,19 @@ Public Class TablaBD_SQL
         Dim str As String = IO.Path.GetTempFileName
 
         Dim fs As New IO.FileStream(str, IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite)
-        img.Save(fs, System.Drawing.Imaging.ImageFormat.Png)
-        fs.Position = 0
-        Dim imgLength As Integer = CInt(fs.Length)
+        Try
+            img.Save(fs, System.Drawing.Imaging.ImageFormat.Png)
+            fs.Position = 0
+            Dim imgLength As Integer = CInt(fs.Length)
 
-        Dim bytes(imgLength - 1) As Byte
-        fs.Read(bytes, 0, imgLength)
-        fs.Close()
+            Dim bytes(imgLength - 1) As Byte
+            fs.Read(bytes, 0, imgLength)
 
-        Return bytes
+            Return bytes
+        Finally
+            fs.Close()
+            IO.File.Delete(str)
+        End Try
     End Function
     Public Shared Function Bytes2Image(ByVal bytes() As Byte) As Image
         If bytes Is Nothing Then Return Nothing
