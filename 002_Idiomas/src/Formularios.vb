@@ -38,11 +38,12 @@ Public Class Formularios
             If Pedida.Contains("[") Then
                 ' Example: "Fecha alta [dd/mm]" gives Interior "[dd/mm]" and key "Fecha_alta".
                 Interior = Pedida.Substring(Pedida.IndexOf("["c), Pedida.Length - Pedida.IndexOf("["c))
-                ' The minus one drops the character just before "[", meant to be the space
-                ' turned underscore.
-                Pedida = Pedida.Substring(0, Pedida.IndexOf("["c) - 1)
+                ' The underscore just before "[", if any, is the space turned underscore
+                ' and is dropped.
+                Pedida = Pedida.Substring(0, Pedida.IndexOf("["c))
+                If Pedida.EndsWith("_") Then Pedida = Pedida.Substring(0, Pedida.Length - 1)
             End If
-            Resultado = Lector.GetString(Pedida)
+            Resultado = If(Lector Is Nothing, Nothing, Lector.GetString(Pedida))
             ' A missing key or an empty translation returns the input unchanged.
             If Not Resultado Is Nothing Then
                 If Resultado.Length > 0 Then Original = Resultado & " " & Interior
