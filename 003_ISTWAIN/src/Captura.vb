@@ -62,6 +62,7 @@ Public Class Captura
 
         TW.RefreshSources()
         For Each s As String In TW.AvailableSources
+            If i > Datos.GetUpperBound(0) Then ReDim Preserve Datos(i)
             Datos(i) = s
             i += 1
         Next
@@ -89,8 +90,8 @@ Public Class Captura
             Dim i As Integer
 
             InProgress = False
-            ' The caller is still signalled when no pages arrive; Imagenes then keeps what it held
-            ' before.
+            _Imagenes = New Image() {}
+            ' The caller is still signalled when no pages arrive; Imagenes is then empty.
             If TW.Images Is Nothing Then
                 RaiseEvent ProcesoAdquisicionFinalizado()
                 Exit Sub
@@ -106,8 +107,9 @@ Public Class Captura
             RaiseEvent ProcesoAdquisicionFinalizado()
 
         Catch ex As Exception
-            ' An error here means ProcesoAdquisicionFinalizado is not raised.
+            ' An error here is traced and ProcesoAdquisicionFinalizado is still raised.
             Trace.WriteLine(ex.ToString)
+            RaiseEvent ProcesoAdquisicionFinalizado()
         End Try
     End Sub
 
