@@ -3,6 +3,7 @@ Imports System.Data.SqlClient
 Public Class TfrmCopia
 
     Private RutaSQL As String = ""
+    Private _CopiaConErrores As Boolean = False
     Private _FicheroZIP As New C1.C1Zip.C1ZipFile
 
 #Region "Eventos"
@@ -39,9 +40,9 @@ Public Class TfrmCopia
             lCarpeta.Text = Carpeta.SelectedPath
 
             If txtNombreArchivo.Text.Length = 0 Then
-                ' The date parts have no zero padding. Day 5 of month 3 gives "IFISIO5_COPIA_53"
+                ' The date parts are zero padded. Day 5 of month 3 gives "IFISIO5_COPIA_0503"
                 ' followed by the year, which stays within the 28-character limit.
-                txtNombreArchivo.Text = "IFISIO5_COPIA_" + Date.Today.Day.ToString + Date.Today.Month.ToString + Date.Today.Year.ToString
+                txtNombreArchivo.Text = "IFISIO5_COPIA_" + Date.Today.ToString("ddMMyyyy")
             End If
             bSiguiente.Enabled = True
         End If
@@ -136,6 +137,9 @@ Public Class TfrmCopia
             MsgBox(ex.Message)
             Actualizaciones = 0
             CopiarBD = False
+            _CopiaConErrores = True
+        Finally
+            BD.Close()
         End Try
 
         Return CopiarBD
@@ -146,6 +150,8 @@ Public Class TfrmCopia
 
     Private Sub bRealizarCopia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bRealizarCopia.Click
 
+        _CopiaConErrores = False
+        ProgesoCopia.Value = 0
         Me.CopiarBases()
 
         'Comprimimos el archivo
@@ -166,6 +172,11 @@ Public Class TfrmCopia
         ' The bar's Maximum of 13 is six backups, one per zipped file, and this copy. It is
         ' reached only when exactly six .bak files are found.
         ProgesoCopia.Value += 1
+
+        If _CopiaConErrores Then
+            MsgBox("La copia de seguridad no se ha completado correctamente")
+            Exit Sub
+        End If
 
         txtInfo.Text += "Eliminado archivos temporales..." + vbCrLf
         txtInfo.Refresh()
@@ -228,6 +239,11 @@ Public Class TfrmCopia
                 Errores += vbCrLf + ex.Message
             End Try
         Next
+
+        If Errores.Length > 0 Then
+            MsgBox(Errores)
+            _CopiaConErrores = True
+        End If
 
     End Sub
 
