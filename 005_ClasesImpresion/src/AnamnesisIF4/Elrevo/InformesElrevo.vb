@@ -68,6 +68,7 @@ Partial Public Class Informes
         ' observation sections of the visits.
         For cont = 0 To 9
             If Me.Control(cont) = False Then
+                Continuar = True
                 Select Case cont
                     Case 0
                         ' Sections 0 to 6 that ConfHIST hides count as done, so they are marked
