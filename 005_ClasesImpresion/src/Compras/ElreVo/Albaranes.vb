@@ -152,8 +152,10 @@ Namespace Compras.ElreVo
                 End While
             End If
             ' The remarks are clipped to a 200 by 10 mm box.
-            G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, _
-                New RectangleF(16 + Xini, 220 + Yini, 200, 10))
+            Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+                G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, _
+                    New RectangleF(16 + Xini, 220 + Yini, 200, 10))
+            End Using
 
         End Sub
 
@@ -254,7 +256,7 @@ Namespace Compras.ElreVo
                     End If
 
                     Yloc = Yloc + AltoCampo
-                    If Yloc >= 220 + Xini Then
+                    If Yloc >= 220 + Yini Then
                         ' Step past the line just drawn so the next page begins with the following
                         ' one, since the MoverSiguiente at the end of the loop is skipped on this
                         ' path.
@@ -300,8 +302,9 @@ Namespace Compras.ElreVo
                 ' Set before the preview starts so the end-of-document reload of lines takes
                 ' place.
                 ImprimiendoVP = True
-                Dim VPrev As New FormsBase.TfrmVistaPrevia(Imp)
-                VPrev.ShowDialog()
+                Using VPrev As New FormsBase.TfrmVistaPrevia(Imp)
+                    VPrev.ShowDialog()
+                End Using
             Else
                 ImprimiendoVP = False
                 Imp.Print()
