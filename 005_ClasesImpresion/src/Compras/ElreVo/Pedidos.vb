@@ -151,12 +151,16 @@ Public Class Pedidos
     End Sub
 
     Private Sub ImprimirDatosDocumento(ByRef G As Graphics, ByVal NumPagina As Integer)
-        G.DrawString("Pedido a proveedor", New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point), Brushes.Black, Xini + 60, Yini + 5)
+        Using FontTitulo As New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point)
+            G.DrawString("Pedido a proveedor", FontTitulo, Brushes.Black, Xini + 60, Yini + 5)
+        End Using
         FormatoT = New StringFormat
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("F", FontDatosDoc)
         ' The Y position is a fixed 10 mm and is not shifted by Yini.
-        G.DrawString("Pedido Nº " & CAB.Numero & "  " & "Fecha: " & CAB.Fecha.ToString(FormsBase.Formato.FechaCorta), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 60, 10)
+        Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Pedido Nº " & CAB.Numero & "  " & "Fecha: " & CAB.Fecha.ToString(FormsBase.Formato.FechaCorta), FontNumero, Brushes.Black, Xini + 60, 10)
+        End Using
     End Sub
 
     Private Function ImprimirLineas(ByRef G As Graphics) As Boolean
