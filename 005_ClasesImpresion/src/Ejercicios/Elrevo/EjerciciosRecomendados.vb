@@ -126,6 +126,7 @@ Partial Public Class EjerciciosRecomendados
         IMP.DocumentName = "Listado de ejercicios recomendados"
         VP.WindowState = FormWindowState.Maximized
         VP.ShowDialog()
+        VP.Dispose()
     End Sub
 
 End Class
