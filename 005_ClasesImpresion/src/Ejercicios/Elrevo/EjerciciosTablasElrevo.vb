@@ -92,7 +92,7 @@ Partial Public Class EjerciciosTabla
         If NombreImpr.Length > 0 Then
             IMP.PrinterSettings.PrinterName = NombreImpr
         End If
-        If NumeroCopias > 1 Then
+        If NumeroCopias >= 1 Then
             ' Convert.ToInt16 throws OverflowException above 32767.
             IMP.PrinterSettings.Copies = Convert.ToInt16(NumeroCopias)
         End If
@@ -111,6 +111,7 @@ Partial Public Class EjerciciosTabla
         IMP.DocumentName = "Tabla de ejercicios"
         VP.WindowState = FormWindowState.Maximized
         VP.ShowDialog()
+        VP.Dispose()
     End Sub
 
 End Class
