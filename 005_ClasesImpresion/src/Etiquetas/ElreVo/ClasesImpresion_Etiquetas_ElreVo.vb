@@ -103,13 +103,15 @@ Namespace Etiquetas.ElreVo
             ' repeats the single page this many times; the page handler never draws more than one.
             PagSistema.Copies = CShort(Copias)
             Imp.PrinterSettings = PagSistema
-            Imp.PrinterSettings.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
+            Imp.DefaultPageSettings.PaperSize = PagPers
+            Imp.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
             ' The record is loaded before printing starts, because ImprimirPagina reads the CLI
             ' fields on every page it renders.
             CLI.BuscarPorCP(Identificador)
 
             ' TamFuente here is the Integer point-size argument and hides the SizeF field of the
             ' same name. The font is rebuilt on every call, so each label uses the size passed in.
+            FontCliente.Dispose()
             FontCliente = New Font("MS SANS SERIF", TamFuente, FontStyle.Regular, GraphicsUnit.Point)
             If VP Then
                 ImprimiendoVP = True
@@ -117,6 +119,7 @@ Namespace Etiquetas.ElreVo
                 ' with the settings and record set above.
                 Dim VistaPrevia As New TfrmVistaPrevia(Imp)
                 VistaPrevia.ShowDialog()
+                VistaPrevia.Dispose()
             Else
                 ImprimiendoVP = False
                 Imp.Print()
@@ -199,7 +202,8 @@ Namespace Etiquetas.ElreVo
             End If
             PagSistema.Copies = CShort(Copias)
             Imp.PrinterSettings = PagSistema
-            Imp.PrinterSettings.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
+            Imp.DefaultPageSettings.PaperSize = PagPers
+            Imp.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
             CLI.BuscarPorCP(Identificador)
 
             FontCliente = New Font("MS SANS SERIF", TamFuente, FontStyle.Regular, GraphicsUnit.Point)
@@ -288,7 +292,8 @@ Namespace Etiquetas.ElreVo
             End If
             PagSistema.Copies = CShort(Copias)
             Imp.PrinterSettings = PagSistema
-            Imp.PrinterSettings.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
+            Imp.DefaultPageSettings.PaperSize = PagPers
+            Imp.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
             CLI.BuscarPorCP(Identificador)
 
             FontCliente = New Font("MS SANS SERIF", TamFuente, FontStyle.Regular, GraphicsUnit.Point)
@@ -412,6 +417,7 @@ Namespace Etiquetas.ElreVo
             G.DrawImage(BarCode.Image, 0, 0, 25, 10)
             ' This overwrites the FontCliente field, so the TamFuente argument has no effect on
             ' this layout. The next Imprimir call rebuilds the font.
+            FontCliente.Dispose()
             FontCliente = New Font("MS SANS SERIF", 6, FontStyle.Regular, GraphicsUnit.Point)
             ' The 6 mm box holds about two lines at 6 pt (about 2.1 mm per em). DrawString clips
             ' longer text to the rectangle.
@@ -444,7 +450,8 @@ Namespace Etiquetas.ElreVo
             End If
             PagSistema.Copies = CShort(Copias)
             Imp.PrinterSettings = PagSistema
-            Imp.PrinterSettings.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
+            Imp.DefaultPageSettings.PaperSize = PagPers
+            Imp.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
             ' DATOS must be loaded first, because both layouts read it on every page render.
             DATOS.BuscarPorCP(Identificador)
 
