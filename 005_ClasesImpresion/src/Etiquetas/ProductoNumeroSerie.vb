@@ -92,7 +92,10 @@ Namespace Etiquetas
                 Dim pYini As Integer = Yini + 0
                 ' The image is stretched to 60 x 15 mm whatever the serial length, so a longer
                 ' serial gives narrower bars.
-                G.DrawImage(Barras.Image, 0, 0, 60, 15)
+                Dim ImgBarras As Image = Barras.Image
+                G.DrawImage(ImgBarras, 0, 0, 60, 15)
+                ImgBarras.Dispose()
+                Barras.Dispose()
                 ' DATOS holds the product loaded in Imprimir, and FontCliente has already been
                 ' replaced there with the caller's size.
                 G.DrawString(DATOS.DescripcionProducto, FontCliente, Brushes.Black, New RectangleF(0, 16, 60, 10), FormatoT)
