@@ -38,19 +38,19 @@ Public Class Imprimir
         Select Case pPlantilla
             Case "ELREVO"
                 Dim Factura As New Ventas.Elrevo.Facturas
-                Factura.Imprimir(Identificador, Copias, VP, Impresora, False)
+                Factura.Imprimir(Identificador, Copias, VP, Impresora, ImprimirLogo)
             Case "ELREVO2"
                 Dim Factura As New Ventas.Elrevo2.Facturas
-                Factura.Imprimir(Identificador, Copias, VP, Impresora, False)
+                Factura.Imprimir(Identificador, Copias, VP, Impresora, ImprimirLogo)
             Case "ELREVO3"
                 Dim Factura As New Ventas.Elrevo3.Facturas
-                Factura.Imprimir(Identificador, Copias, VP, Impresora, False)
+                Factura.Imprimir(Identificador, Copias, VP, Impresora, ImprimirLogo)
             Case "ELREVO4"
                 Dim Factura As New Ventas.Elrevo4.Facturas
-                Factura.Imprimir(Identificador, Copias, VP, Impresora, False)
+                Factura.Imprimir(Identificador, Copias, VP, Impresora, ImprimirLogo)
             Case "ELREVO5"
                 Dim Factura As New Ventas.Elrevo5.Facturas
-                Factura.Imprimir(Identificador, Copias, VP, Impresora, False)
+                Factura.Imprimir(Identificador, Copias, VP, Impresora, ImprimirLogo)
         End Select
     End Sub
 
@@ -105,7 +105,7 @@ Public Class Imprimir
         Select Case pPlantilla
             Case "ELREVO_ANAMNESIS"
                 Dim NewAnamnesis As New AnamnesisIF4.Elrevo.Informes
-                NewAnamnesis.Imprimir(Identificador, Empresa, Impresora, 1, VP)
+                NewAnamnesis.Imprimir(Identificador, Empresa, Impresora, Copias, VP)
         End Select
     End Sub
 
@@ -113,7 +113,7 @@ Public Class Imprimir
         Select Case pPlantilla
             Case "ELREVO_ANAMNESIS"
                 Dim NewAnamnesis As New AnamnesisPer.Elrevo.Anamnesis
-                NewAnamnesis.Imprimir(Identificador, Empresa, Impresora, 1, VP)
+                NewAnamnesis.Imprimir(Identificador, Empresa, Impresora, Copias, VP)
         End Select
     End Sub
 
@@ -125,7 +125,7 @@ Public Class Imprimir
         Select Case pPlantilla
             Case "ELREVO_FICHA"
                 Dim NewFicha As New FichaPaciente.ElreVo.FichaPaciente
-                NewFicha.Imprimir(Identificador, Empresa, Impresora, 1, VP)
+                NewFicha.Imprimir(Identificador, Empresa, Impresora, Copias, VP)
         End Select
     End Sub
 
