@@ -63,8 +63,9 @@ Namespace Justificantes
                 ' Always one copy; a printer name set once stays on Imp for later calls.
                 Imp.PrinterSettings.Copies = 1
                 If VP Then
-                    Dim VistaPrevia As New TfrmVistaPrevia(Imp)
-                    VistaPrevia.ShowDialog()
+                    Using VistaPrevia As New TfrmVistaPrevia(Imp)
+                        VistaPrevia.ShowDialog()
+                    End Using
                 Else
                     Imp.Print()
                 End If
