@@ -67,8 +67,9 @@ Namespace Justificantes
                 CLI.BuscarPorCP(HIST.CodPaciente)
                 EST.BuscarPorCP(VIS.CodEmpresa)
                 If VistaPrevia Then
-                    Dim VistaPrev As New TfrmVistaPrevia(Imp)
-                    VistaPrev.ShowDialog()
+                    Using VistaPrev As New TfrmVistaPrevia(Imp)
+                        VistaPrev.ShowDialog()
+                    End Using
                 Else
                     Imp.Print()
                 End If
