@@ -80,8 +80,9 @@ Namespace Tickets
                 Imp.PrinterSettings.Copies = 1
                 If VistaPrevia Then
                     ImprimiendoVP = True
-                    Dim VistaoPrevia As New TfrmVistaPrevia(Imp)
-                    VistaoPrevia.ShowDialog()
+                    Using VistaoPrevia As New TfrmVistaPrevia(Imp)
+                        VistaoPrevia.ShowDialog()
+                    End Using
                 Else
                     ImprimiendoVP = False
                     Imp.Print()
