@@ -135,7 +135,9 @@ Public Class AlbaranesEmi
                 LINIVA.MoverSiguiente()
             End While
         End If
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        End Using
         FormatoT.Alignment = StringAlignment.Near
         ' Drawn above the item header at Yini + 50. Text beyond the 43 mm box is clipped.
         G.DrawString("Descripción del trabajo realizado: " & ControlChars.NewLine & CAB.TrabajosRealizados, FontCliente, Brushes.Black, New RectangleF(Xini + 10, Yini + 50, 200, 43), FormatoT)
@@ -162,12 +164,16 @@ Public Class AlbaranesEmi
         G.DrawString(PROVINCIAS.Descripcion, FontCliente, Brushes.Black, X0, Y0)
     End Sub
     Private Sub ImprimirDatosDocumento(ByRef G As Graphics, ByVal NumPagina As Integer)
-        G.DrawString("Albarán", New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point), Brushes.Black, Xini + 90, Yini + 5)
+        Using FontTitulo As New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point)
+            G.DrawString("Albarán", FontTitulo, Brushes.Black, Xini + 90, Yini + 5)
+        End Using
         FormatoT = New StringFormat
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("F", FontDatosDoc)
         ' The Y position here is absolute, not shifted by Yini.
-        G.DrawString("Albarán Nº " & CAB.Numero & "  Fecha: " & CAB.Fecha.ToString(Formato.FechaCorta), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 10)
+        Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Albarán Nº " & CAB.Numero & "  Fecha: " & CAB.Fecha.ToString(Formato.FechaCorta), FontNumero, Brushes.Black, Xini + 90, 10)
+        End Using
     End Sub
     Private Function ImprimirLineas(ByRef G As Graphics) As Boolean
         Dim Tam, Y As Integer
@@ -244,6 +250,7 @@ Public Class AlbaranesEmi
         If Impresora.Length > 0 Then
             Imp.PrinterSettings.PrinterName = Impresora
         End If
+        If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
         CAB.BuscarPorCP(Identificador)
         LIN.BuscarPorCP(Identificador)
         ' The customer is looked up through the header, so CAB must be loaded first.
@@ -252,8 +259,9 @@ Public Class AlbaranesEmi
             ' ImprimirPagina reads this flag after the last page to decide whether to reload the
             ' lines.
             ImprimiendoVP = True
-            Dim V As New FormsBase.TfrmVistaPrevia(Imp)
-            V.ShowDialog()
+            Using V As New FormsBase.TfrmVistaPrevia(Imp)
+                V.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()
