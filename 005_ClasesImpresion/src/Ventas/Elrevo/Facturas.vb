@@ -121,7 +121,7 @@ Public Class Facturas
         '
         G.DrawRectangle(Pens.DarkOrange, Xini + 90, Yini + 60, 110, 35)
         '
-        Dim CodigoBarras As New C1.Win.C1BarCode.C1BarCode
+        Using CodigoBarras As New C1.Win.C1BarCode.C1BarCode
 
         ' One barcode control is reused three times. Each new Text regenerates Image before it is
         ' drawn. The bars are 45 x 8 mm, stacked 13 mm apart, with no text under them.
@@ -135,6 +135,7 @@ Public Class Facturas
 
         CodigoBarras.Text = CAB.CodCliente
         G.DrawImage(CodigoBarras.Image, Xini + 15, Yini + 86, 45, 8)
+        End Using
         '
         ' Rayado Cliente
         '
@@ -248,7 +249,9 @@ Public Class Facturas
                 LIVA.MoverSiguiente()
             Loop
         End If
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+        Using FontObservaciones As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FontObservaciones, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+        End Using
         If PLANTILLA.FormaPago_Imprimir AndAlso FP.BuscarPorCP(CAB.FormaDePago) Then
             ' These two lines use absolute coordinates, unaffected by Xini/Yini.
             G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, 5, 250)
@@ -295,7 +298,9 @@ Public Class Facturas
 
         TamFuente = G.MeasureString("F", FontDatosDoc)
         ' The vertical position is fixed at 48 mm and does not follow the template's Y margin.
-        G.DrawString("Factura Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, 90 + Xini, 48)
+        Using FontFactura As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Factura Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontFactura, Brushes.Black, 90 + Xini, 48)
+        End Using
     End Sub
     '
     '
@@ -381,6 +386,7 @@ Public Class Facturas
         pImprimirLogo = ImprimirLogo
         ' An empty name keeps the PrintDocument's current printer.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
         ' The header must load first, because the customer and company keys come from it.
         CAB.BuscarPorCP(Identificador)
         LIN.BuscarPorCP(Identificador)
@@ -390,8 +396,9 @@ Public Class Facturas
             ' The flag is set before printing starts, so ImprimirPagina knows whether to reload
             ' the lines after the last page.
             ImprimiendoVP = True
-            Dim Vista As New FormsBase.TfrmVistaPrevia(Imp)
-            Vista.ShowDialog()
+            Using Vista As New FormsBase.TfrmVistaPrevia(Imp)
+                Vista.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()
