@@ -138,7 +138,7 @@ Namespace Ventas.Elrevo
 
             ' This local LIN shadows the field, so reading the VAT breakdown does not move the
             ' order-line cursor.
-            Dim LIN As New TablasAPP.JR.Tablas.Presupuestos_Lin
+            Dim LIN As New TablasAPP.JR.Tablas.Pedidos_Lin
             FormatoT.Alignment = StringAlignment.Far
             TamFuente = G.MeasureString("H", FontLin1)
 
@@ -157,7 +157,9 @@ Namespace Ventas.Elrevo
             End If
 
 
-            G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+            Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+                G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+            End Using
             FormatoT.Alignment = StringAlignment.Near
             G.DrawString("Descripción del trabajo a realizar: " & vbCrLf & CAB.TrabajosRealizados, FontCliente, Brushes.Black, New RectangleF(Xini + 10, Yini + 50, 200, 43), FormatoT)
 
@@ -186,7 +188,9 @@ Namespace Ventas.Elrevo
 
         Private Sub ImprimirDatosDocumento(ByRef G As Graphics, ByVal NumPagina As Integer)
 
-            G.DrawString("Pedido", New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point), Brushes.Black, Xini + 90, Yini + 5)
+            Using FontTitulo As New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point)
+                G.DrawString("Pedido", FontTitulo, Brushes.Black, Xini + 90, Yini + 5)
+            End Using
 
             ' FormatoT is only created here, so this method must run before ImprimirLineas and
             ' ImprimirPIE, which both change its alignment.
@@ -194,7 +198,9 @@ Namespace Ventas.Elrevo
             FormatoT.Alignment = StringAlignment.Far
 
             TamFuente = G.MeasureString("F", FontDatosDoc)
-            G.DrawString("Pedido Nº " & CAB.Numero & "  Fecha: " & CAB.Fecha.ToString(Formato.FechaCorta), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 10)
+            Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+                G.DrawString("Pedido Nº " & CAB.Numero & "  Fecha: " & CAB.Fecha.ToString(Formato.FechaCorta), FontNumero, Brushes.Black, Xini + 90, 10)
+            End Using
 
 
         End Sub
@@ -280,6 +286,7 @@ Namespace Ventas.Elrevo
         Public Sub Imprimir(ByVal Identificador As String, ByVal Copias As Integer, ByVal VP As Boolean, ByVal Impresora As String)
             ' An empty printer name keeps the default printer.
             If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+            If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
 
             CAB.BuscarPorCP(Identificador)
             ' The line query leaves the cursor on the first line, ready for the first page.
@@ -291,8 +298,9 @@ Namespace Ventas.Elrevo
                 ' The flag has to be set before the preview is shown, because the last page checks
                 ' it to query the lines again.
                 ImprimiendoVP = True
-                Dim Form As New TfrmVistaPrevia(Imp)
-                Form.ShowDialog()
+                Using Form As New TfrmVistaPrevia(Imp)
+                    Form.ShowDialog()
+                End Using
             Else
                 ImprimiendoVP = False
                 Imp.Print()
