@@ -67,6 +67,7 @@ Public Class Presupuestos
         If Impresora.Length > 0 Then
             Imp.PrinterSettings.PrinterName = Impresora
         End If
+        Imp.PrinterSettings.Copies = CShort(Math.Max(1, Copias))
 
         PLANTILLA.BuscarPorCP(Globales.PlantillaSel)
         CAB.BuscarPorCP(Identificador)
@@ -78,6 +79,7 @@ Public Class Presupuestos
             ImprimiendoVP = True
             Dim Vista As FormsBase.TfrmVistaPrevia = New FormsBase.TfrmVistaPrevia(Imp)
             Vista.ShowDialog()
+            Vista.Dispose()
         Else
             ImprimiendoVP = False
             Imp.Print()
@@ -134,6 +136,7 @@ Public Class Presupuestos
         '' CAB.CodCliente
         CB.Text = CAB.CodCliente
         G.DrawImage(CB.Image, Xini + 15, Yini + 86, 45, 8)
+        CB.Dispose()
 
         FormatoT = New StringFormat
         FormatoT.Alignment = StringAlignment.Far
@@ -252,7 +255,9 @@ Public Class Presupuestos
         End If
 
 
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        End Using
     End Sub
     Private Sub ImprimirDatosCliente(ByRef G As Graphics)
         Dim Xt As Int32 = Xini + 91
@@ -278,7 +283,9 @@ Public Class Presupuestos
         FormatoT = New StringFormat
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("F", FontDatosDoc)
-        G.DrawString("Presupuesto Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 48)
+        Using FontTitulo As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Presupuesto Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontTitulo, Brushes.Black, Xini + 90, 48)
+        End Using
     End Sub
     Private Function ImprimirLineas(ByRef G As Graphics) As Boolean
         Dim yIM As Int32
