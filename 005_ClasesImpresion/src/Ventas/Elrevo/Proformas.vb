@@ -118,6 +118,7 @@ Public Class Proformas
 
         CB.Text = CAB.CodCliente
         G.DrawImage(CB.Image, Xini + 15, Yini + 86, 45, 8)
+        CB.Dispose()
 
 
         FormatoT = New StringFormat
@@ -233,7 +234,9 @@ Public Class Proformas
             End While
         End If
 
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        Using FObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        End Using
     End Sub
     Private Sub ImprimirDatosCliente(ByRef G As Graphics)
         Dim Xdir As Integer = Xini + 91
@@ -257,7 +260,9 @@ Public Class Proformas
         FormatoT.Alignment = StringAlignment.Far
 
         TamFuente = G.MeasureString("F", FontDatosDoc)
-        G.DrawString("Proforma Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 48)
+        Using FTit As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Proforma Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FTit, Brushes.Black, Xini + 90, 48)
+        End Using
 
     End Sub
     Private Function ImprimirLineas(ByRef G As Graphics) As Boolean
@@ -313,7 +318,7 @@ Public Class Proformas
                     LinFin += TamFuente.Height
                 End If
                 '--------------------------------------------------------------------Si hay que pasar de página
-                If LinFin >= Xini + 220 Then
+                If LinFin >= Yini + 220 Then
                     ' The current line is already drawn, so the cursor moves past it before the
                     ' page ends. If nothing remains, the footer goes on this page and False is
                     ' returned, which avoids a trailing page holding only a footer.
@@ -350,8 +355,9 @@ Public Class Proformas
         ' complete pass.
         If VP Then
             ImprimiendoVP = True
-            Dim V As New TfrmVistaPrevia(Imp)
-            V.ShowDialog()
+            Using V As New TfrmVistaPrevia(Imp)
+                V.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()
