@@ -116,7 +116,9 @@ Public Class AlbaranesEmi
             Loop
         End If
 
-        G.DrawString("Observaciones: " & Me.CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(16 + Me.Xini, 220 + Me.Yini, 200, 10))
+        Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & Me.CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(16 + Me.Xini, 220 + Me.Yini, 200, 10))
+        End Using
 
         Me.FormatoT.Alignment = StringAlignment.Near
         ' The work description fills the band between the header and the item column titles, which
@@ -145,12 +147,16 @@ Public Class AlbaranesEmi
 
     End Sub
     Private Sub ImprimirDatosDocumento(ByRef G As Graphics, ByVal NumPagina As Integer)
-        G.DrawString("Albarán", New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point), Brushes.Black, 90 + Me.Xini, Me.Yini + 5)
+        Using FontTitulo As New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point)
+            G.DrawString("Albarán", FontTitulo, Brushes.Black, 90 + Me.Xini, Me.Yini + 5)
+        End Using
 
         Me.FormatoT = New StringFormat
         Me.FormatoT.Alignment = StringAlignment.Far
         Me.TamFuente = G.MeasureString("F", Me.FontDatosDoc)
-        G.DrawString("Albarán Nº " & Me.CAB.Numero & "  Fecha: " & Me.CAB.Fecha.ToString(Formato.FechaCorta), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, 90 + Me.Xini, 10)
+        Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Albarán Nº " & Me.CAB.Numero & "  Fecha: " & Me.CAB.Fecha.ToString(Formato.FechaCorta), FontNumero, Brushes.Black, 90 + Me.Xini, 10)
+        End Using
 
     End Sub
     ''' <summary>
@@ -201,7 +207,7 @@ Public Class AlbaranesEmi
                 End If
                 ' Once the lines reach the footer area, the page is cut and the rest continue on
                 ' the next page.
-                If Y >= 220 + Me.Xini Then
+                If Y >= 220 + Me.Yini Then
                     ' The Return below skips the MoverSiguiente at the end of the loop, so the
                     ' cursor moves here. Otherwise the next page would print this line again.
                     Me.LIN.MoverSiguiente()
@@ -226,6 +232,7 @@ Public Class AlbaranesEmi
     Public Sub Imprimir(ByVal Identificador As String, ByVal Copias As Integer, ByVal VP As Boolean, ByVal Impresora As String)
         ' An empty name keeps the printer already set in PrinterSettings.
         If Impresora.Length > 0 Then Me.Imp.PrinterSettings.PrinterName = Impresora
+        Me.Imp.PrinterSettings.Copies = CShort(Copias)
 
         ' The header must load first, because the customer lookup uses its CodCliente.
         Me.CAB.BuscarPorCP(Identificador)
