@@ -119,22 +119,22 @@ Public Class Facturas
         ' "HOLA" is measured only to get one line height for the font. Each company field then
         ' advances by that height.
         TamFuente = G.MeasureString("HOLA", fNomComer)
-        G.DrawString(EMP.NombreComercial, fNomComer, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, CordY + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.NombreComercial, fNomComer, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, TamFuente.Height), FormatoT)
         CordY = CordY + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontEMPRESA)
-        G.DrawString(EMP.RazonSocial, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, CordY + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.RazonSocial, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, TamFuente.Height), FormatoT)
         CordY = CordY + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontEMPRESA)
-        G.DrawString(EMP.CIF, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, CordY + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CIF, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, TamFuente.Height), FormatoT)
         CordY = CordY + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontEMPRESA)
-        G.DrawString(EMP.Direccion, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, CordY + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.Direccion, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, TamFuente.Height), FormatoT)
         CordY = CordY + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontEMPRESA)
-        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, CordY + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, TamFuente.Height), FormatoT)
         CordY = CordY + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontEMPRESA)
-        G.DrawString(PROVINCIAS.Descripcion, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, CordY + TamFuente.Height), FormatoT)
+        G.DrawString(PROVINCIAS.Descripcion, FontEMPRESA, Brushes.Black, New RectangleF(CordX, CordY, AnchoArea, TamFuente.Height), FormatoT)
         CordY = CordY + TamFuente.Height
 
     End Sub
@@ -218,18 +218,20 @@ Public Class Facturas
             Loop
         End If
 
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+        Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+        End Using
 
         If PLANTILLA.FormaPago_Imprimir Then
             If FP.BuscarPorCP(CAB.FormaDePago) Then
-                G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, 5, 250)
+                G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, Xini + 5, Yini + 250)
             End If
         End If
 
         If PLANTILLA.PendientePago_Imprimir Then
             ' The balance uses today's date, not the invoice date. For example, TOTAL 121.00 with
             ' Pagado 50.00 prints 71.00.
-            G.DrawString("Pendiente de pago a fecha " & DateTime.Today().ToString(Formato.FechaCorta) & ": " & (CAB.TOTAL - CAB.Pagado).ToString(Formato.Decimales), FontCliente, Brushes.Black, 5, 255)
+            G.DrawString("Pendiente de pago a fecha " & DateTime.Today().ToString(Formato.FechaCorta) & ": " & (CAB.TOTAL - CAB.Pagado).ToString(Formato.Decimales), FontCliente, Brushes.Black, Xini + 5, Yini + 255)
         End If
     End Sub
 
@@ -353,6 +355,7 @@ Public Class Facturas
 
         ' An empty printer name keeps the PrintDocument's default printer.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        Imp.PrinterSettings.Copies = CShort(Copias)
         ' CAB must be loaded first, because the customer and company lookups below use its fields.
         ' LIN is left positioned on the first line for ImprimirLineas.
         CAB.BuscarPorCP(Identificador)
@@ -366,6 +369,7 @@ Public Class Facturas
             ImprimiendoVP = True
             Dim f As New FormsBase.TfrmVistaPrevia(Imp)
             f.ShowDialog()
+            f.Dispose()
         Else
             ImprimiendoVP = False
             Imp.Print()
