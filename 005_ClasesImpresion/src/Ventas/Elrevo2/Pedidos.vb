@@ -103,7 +103,7 @@ Public Class Pedidos
         Base = 0
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("H", FontLin1)
-        Dim D As New TablasAPP.JR.Tablas.Presupuestos_Lin
+        Dim D As New TablasAPP.JR.Tablas.Pedidos_Lin
         ' Each row holds Base, TipoIVA and CuotaIVA, and the single variable Base is reused for
         ' all three.
         If D.CalcularIVASBASES(CAB.CodPedido) Then
@@ -119,7 +119,9 @@ Public Class Pedidos
                 D.MoverSiguiente()
             Loop
         End If
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        End Using
         FormatoT.Alignment = StringAlignment.Near
         G.DrawString("Descripción del trabajo a realizar: " & vbCrLf & CAB.TrabajosRealizados, FontCliente, Brushes.Black, New RectangleF(Xini + 10, Yini + 50, 200, 43), FormatoT)
     End Sub
@@ -142,11 +144,15 @@ Public Class Pedidos
         G.DrawString(PROVINCIAS.Descripcion, FontCliente, Brushes.Black, X, Y)
     End Sub
     Private Sub ImprimirDatosDocumento(ByRef G As Graphics, ByVal NumPagina As Integer)
-        G.DrawString("Pedido", New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point), Brushes.Black, Xini + 90, Yini + 5)
+        Using FontTitulo As New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point)
+            G.DrawString("Pedido", FontTitulo, Brushes.Black, Xini + 90, Yini + 5)
+        End Using
         FormatoT = New StringFormat
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("F", FontDatosDoc)
-        G.DrawString("Pedido Nº " & CAB.Numero & "  Fecha: " & CAB.Fecha.ToString(Formato.FechaCorta), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 10)
+        Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Pedido Nº " & CAB.Numero & "  Fecha: " & CAB.Fecha.ToString(Formato.FechaCorta), FontNumero, Brushes.Black, Xini + 90, 10)
+        End Using
     End Sub
     Private Function ImprimirLineas(ByRef G As Graphics) As Boolean
         Dim TamaLin As Integer
