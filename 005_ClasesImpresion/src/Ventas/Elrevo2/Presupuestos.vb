@@ -39,6 +39,8 @@ Public Class Presupuestos
     Dim FontLogo As New Font("MS SANS SERIF", 8, FontStyle.Bold, GraphicsUnit.Point)
     Dim FontDir As New Font("MS SANS SERIF", 9, FontStyle.Regular, GraphicsUnit.Point)
     Dim FontLOPD As New Font("MS SANS SERIF", 7, FontStyle.Regular, GraphicsUnit.Point)
+    Dim FontObservaciones As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+    Dim FontTituloDoc As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
 
 
     Dim FormatoT As StringFormat
@@ -88,15 +90,17 @@ Public Class Presupuestos
 
         G.DrawRectangle(Pens.DarkOrange, Xini + 90, Yini + 60, 110, 35)
 
-        Dim CodigoBarras As New C1BarCode
+        Dim CodigoBarras As C1BarCode = CodigosB
         ' One barcode object is reused; its image is drawn after each change of Text, so each
         ' image shows the current value.
         CodigoBarras.CodeType = C1.Win.C1BarCode.CodeTypeEnum.Code128C
         CodigoBarras.Text = CAB.CodPresupuesto
         CodigoBarras.ShowText = False
         G.DrawImage(CodigoBarras.Image, Xini + 15, Yini + 60, 45, 8)
+        CodigoBarras.CodeType = C1.Win.C1BarCode.CodeTypeEnum.Code128
         CodigoBarras.Text = CAB.Fecha
         G.DrawImage(CodigoBarras.Image, Xini + 15, Yini + 73, 45, 8)
+        CodigoBarras.CodeType = C1.Win.C1BarCode.CodeTypeEnum.Code128C
         CodigoBarras.Text = CAB.CodCliente
         G.DrawImage(CodigoBarras.Image, Xini + 15, Yini + 86, 45, 8)
 
@@ -122,22 +126,22 @@ Public Class Presupuestos
         PROVINCIAS.BuscarPorCP(POBLACIONES.CodProvincia)
         ' Only the font's line height matters here, not the sample text.
         TamFuente = G.MeasureString("HOLA", FontRazonSocial)
-        G.DrawString(EMP.NombreComercial, FontRazonSocial, Brushes.Black, New RectangleF(X1, Y1, Ancho, Y1 + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.NombreComercial, FontRazonSocial, Brushes.Black, New RectangleF(X1, Y1, Ancho, TamFuente.Height), FormatoT)
         Y1 = Y1 + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontNombreComercial)
-        G.DrawString(EMP.RazonSocial, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, Y1 + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.RazonSocial, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, TamFuente.Height), FormatoT)
         Y1 = Y1 + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontNombreComercial)
-        G.DrawString(EMP.CIF, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, Y1 + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CIF, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, TamFuente.Height), FormatoT)
         Y1 = Y1 + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontNombreComercial)
-        G.DrawString(EMP.Direccion, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, Y1 + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.Direccion, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, TamFuente.Height), FormatoT)
         Y1 = Y1 + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontNombreComercial)
-        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, Y1 + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, TamFuente.Height), FormatoT)
         Y1 = Y1 + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", FontNombreComercial)
-        G.DrawString(PROVINCIAS.Descripcion, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, Y1 + TamFuente.Height), FormatoT)
+        G.DrawString(PROVINCIAS.Descripcion, FontNombreComercial, Brushes.Black, New RectangleF(X1, Y1, Ancho, TamFuente.Height), FormatoT)
         Y1 = Y1 + TamFuente.Height
 
     End Sub
@@ -215,7 +219,7 @@ Public Class Presupuestos
             End While
 
         End If
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        G.DrawString("Observaciones: " & CAB.Observaciones, FontObservaciones, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
 
     End Sub
 
@@ -239,7 +243,7 @@ Public Class Presupuestos
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("F", FontDatosDoc)
         ' The Y here is an absolute 48 mm; Yini is not added to it.
-        G.DrawString("Presupuesto Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 48)
+        G.DrawString("Presupuesto Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontTituloDoc, Brushes.Black, Xini + 90, 48)
 
 
     End Sub
@@ -321,6 +325,7 @@ Public Class Presupuestos
 
         ' An empty name keeps the default printer.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        Imp.PrinterSettings.Copies = CShort(Copias)
 
         ' CAB must be loaded before CLI and EMP, because their keys come from it.
         PLANTILLA.BuscarPorCP(Globales.PlantillaSel)
