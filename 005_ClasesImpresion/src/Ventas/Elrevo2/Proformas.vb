@@ -97,7 +97,7 @@ Namespace Ventas.Elrevo2
             End If
             ''MARCO NUMERO , FECHA y CLIENTE
             G.DrawRectangle(Pens.DarkOrange, Xini + 90, Yini + 60, 110, 35)
-            Dim CodigosB As New C1BarCode
+            Using CodigosB As New C1BarCode
             CodigosB.CodeType = CodeTypeEnum.Ansi39x
             CodigosB.Text = CAB.CodProforma
             CodigosB.ShowText = False
@@ -108,6 +108,7 @@ Namespace Ventas.Elrevo2
             G.DrawImage(CodigosB.Image, Xini + 15, Yini + 73, 45, 8)
             CodigosB.Text = CAB.CodCliente
             G.DrawImage(CodigosB.Image, Xini + 15, Yini + 86, 45, 8)
+            End Using
 
 
             ''DATOS DE LA EMPRESA
@@ -224,7 +225,9 @@ Namespace Ventas.Elrevo2
             End If
 
             ''OBSERVACIONES
-            G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF((Xini + 16), (Yini + 220), 200, 10))
+            Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+                G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF((Xini + 16), (Yini + 220), 200, 10))
+            End Using
         End Sub
 
         'DATOS CLIENTE
@@ -249,7 +252,9 @@ Namespace Ventas.Elrevo2
             FormatoT = New StringFormat
             FormatoT.Alignment = StringAlignment.Far
             TamFuente = G.MeasureString("F", FontDatosDoc)
-            G.DrawString("Proforma Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, (Xini + 90), 48)
+            Using FontNum As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+                G.DrawString("Proforma Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontNum, Brushes.Black, (Xini + 90), 48)
+            End Using
         End Sub
 
         ''IMPRIMIR LINEAS
@@ -305,7 +310,7 @@ Namespace Ventas.Elrevo2
                     ' Once the page limit is reached, the cursor is advanced first so the next
                     ' page starts at the following line. If that was the last line, the footer
                     ' goes on this page and printing stops.
-                    If Ya >= (Xini + 220) Then
+                    If Ya >= (Yini + 220) Then
                         LIN.MoverSiguiente()
                         If Not LIN.EOF Then
                             Return True
@@ -331,6 +336,7 @@ Namespace Ventas.Elrevo2
         Public Sub Imprimir(ByVal Identificador As String, ByVal Copias As Integer, ByVal VP As Boolean, ByVal Impresora As String)
             ' An empty printer name keeps the default printer.
             If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+            Imp.PrinterSettings.Copies = CShort(Copias)
             ''CARGAMOS LA PLANTILLA
             PLANTILLA.BuscarPorCP(Globales.PlantillaSel)
             ' The header must load before the customer and company, whose keys come from it.
@@ -343,8 +349,9 @@ Namespace Ventas.Elrevo2
             ' page reload the lines for another pass.
             If VP Then      ' Visualizarlo antes de imprimir
                 ImprimiendoVP = True
-                Dim Vista As FormsBase.TfrmVistaPrevia = New FormsBase.TfrmVistaPrevia(Imp)
-                Vista.ShowDialog()
+                Using Vista As FormsBase.TfrmVistaPrevia = New FormsBase.TfrmVistaPrevia(Imp)
+                    Vista.ShowDialog()
+                End Using
             Else            ' Imprimir directamente sin visualizacion previa
                 ImprimiendoVP = False
                 Imp.Print()
