@@ -88,6 +88,7 @@ Partial Public Class Facturas
 		Dim LPlica As New Pen(Color.Orange, 0.7)
 		LPlica.DashStyle = Drawing2D.DashStyle.Solid
 		G.DrawRectangle(LPlica, Xini + 90, Yini + 60, 110, 35)
+		LPlica.Dispose()
 		'Datos de la empresa
 		Dim Fuente As Font
 		Dim FuenteNC As Font
@@ -109,22 +110,22 @@ Partial Public Class Facturas
 		' Measuring a sample word gives the line height of the font, which is used to step down
 		' one row at a time.
 		TamFuente = G.MeasureString("HOLA", FuenteNC)
-		G.DrawString(EMP.NombreComercial, FuenteNC, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, YActual + TamFuente.Height), FormatoT)
+		G.DrawString(EMP.NombreComercial, FuenteNC, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, TamFuente.Height), FormatoT)
 		YActual = YActual + TamFuente.Height
 		TamFuente = G.MeasureString("HOLA", Fuente)
-		G.DrawString(EMP.RazonSocial, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, YActual + TamFuente.Height), FormatoT)
+		G.DrawString(EMP.RazonSocial, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, TamFuente.Height), FormatoT)
 		YActual = YActual + TamFuente.Height
 		TamFuente = G.MeasureString("HOLA", Fuente)
-		G.DrawString(EMP.CIF, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, YActual + TamFuente.Height), FormatoT)
+		G.DrawString(EMP.CIF, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, TamFuente.Height), FormatoT)
 		YActual = YActual + TamFuente.Height
 		TamFuente = G.MeasureString("HOLA", Fuente)
-		G.DrawString(EMP.Direccion, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, YActual + TamFuente.Height), FormatoT)
+		G.DrawString(EMP.Direccion, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, TamFuente.Height), FormatoT)
 		YActual = YActual + TamFuente.Height
 		TamFuente = G.MeasureString("HOLA", Fuente)
-		G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, YActual + TamFuente.Height), FormatoT)
+		G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, TamFuente.Height), FormatoT)
 		YActual = YActual + TamFuente.Height
 		TamFuente = G.MeasureString("HOLA", Fuente)
-		G.DrawString(PROVINCIAS.Descripcion, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, YActual + TamFuente.Height), FormatoT)
+		G.DrawString(PROVINCIAS.Descripcion, Fuente, Brushes.Black, New RectangleF(XInicial, YActual, Ancho, TamFuente.Height), FormatoT)
 		YActual = YActual + TamFuente.Height
 	End Sub
 	''' <summary>
@@ -192,7 +193,9 @@ Partial Public Class Facturas
 				LinBases.MoverSiguiente()
 			Loop
 		End If
-		G.DrawString("Observaciones: " & CAB.Observaciones, New System.Drawing.Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+		Using FuenteObs As New System.Drawing.Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+			G.DrawString("Observaciones: " & CAB.Observaciones, FuenteObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+		End Using
 		If PLANTILLA.FormaPago_Imprimir AndAlso FP.BuscarPorCP(CAB.FormaDePago) Then G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, 5, 250)
 		' Pending is the total minus the amount paid, dated with today's date rather than the
 		' invoice date. For example, 121.00 - 50.00 prints 71.00.
@@ -221,7 +224,9 @@ Partial Public Class Facturas
 		FormatoT = New StringFormat
 		FormatoT.Alignment = StringAlignment.Far
 		TamFuente = G.MeasureString("F", FontDatosDoc)
-		G.DrawString("Factura Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New System.Drawing.Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 48)
+		Using FuenteDoc As New System.Drawing.Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+			G.DrawString("Factura Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FuenteDoc, Brushes.Black, Xini + 90, 48)
+		End Using
 	End Sub
 	Private Function ImprimirLineas(ByRef G As Graphics) As Boolean
 		'Devolvemos True si quedan en el Query lineas por imprimir (o se ha llegado al maximo de lineas imprimiendo las que hay)
@@ -297,6 +302,7 @@ Partial Public Class Facturas
         pImprimirLogo = ImprimirLogo
         ' An empty name leaves the document on its current printer.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        Imp.PrinterSettings.Copies = CShort(Copias)
         CAB.BuscarPorCP(Identificador)
         'Buscamos las lineas de la factura
         LIN.BuscarPorCP(Identificador)
