@@ -142,7 +142,9 @@ Namespace Ventas.Elrevo4
                 End While
             End If
 
-            G.DrawString("Observaciones: " + CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF((Xini) + 16, (Yini) + 220, 200, 10))
+            Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+                G.DrawString("Observaciones: " + CAB.Observaciones, FontObs, Brushes.Black, New RectangleF((Xini) + 16, (Yini) + 220, 200, 10))
+            End Using
 
             FormatoT.Alignment = StringAlignment.Near
             ' This is drawn near the top of the page but only from the footer routine, so it
@@ -182,7 +184,9 @@ Namespace Ventas.Elrevo4
 
         Private Sub ImprimirDatosDocumento(ByRef G As Graphics, ByVal NumPagina As Integer)
 
-            G.DrawString("Albarán", New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point), Brushes.Black, (Xini) + 90, (Yini) + 5)
+            Using FontTitulo As New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point)
+                G.DrawString("Albarán", FontTitulo, Brushes.Black, (Xini) + 90, (Yini) + 5)
+            End Using
 
             ' FormatoT is created only here. ImprimirLineas and ImprimirPIE reuse it, so this
             ' method must run before them on every page.
@@ -190,8 +194,10 @@ Namespace Ventas.Elrevo4
             FormatoT.Alignment = StringAlignment.Far
             TamFuente = G.MeasureString("F", FontDatosDoc)
             ' The vertical position of 10 mm is absolute and does not follow Yini.
-            G.DrawString("Albarán Nº " + CAB.Numero + "  Fecha: " + CAB.Fecha.ToString(Formato.FechaCorta),
-                         New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, (Xini) + 90, 10)
+            Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+                G.DrawString("Albarán Nº " + CAB.Numero + "  Fecha: " + CAB.Fecha.ToString(Formato.FechaCorta),
+                             FontNumero, Brushes.Black, (Xini) + 90, 10)
+            End Using
 
         End Sub
 
@@ -262,7 +268,7 @@ Namespace Ventas.Elrevo4
                     ' Once the lines reach this height the page is closed. The tax summary,
                     ' totals, remarks and work done are drawn only when no lines remain, so they
                     ' appear on the last page alone.
-                    If PosYini >= (Xini) + 220 Then
+                    If PosYini >= (Yini) + 220 Then
 
                         ' The current line must be consumed before returning, or the next page
                         ' would print it a second time.
@@ -298,6 +304,7 @@ Namespace Ventas.Elrevo4
 
             ' --- PROPIEDADES DEL PAPEL---
             If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+            Imp.PrinterSettings.Copies = CShort(Copias)
 
             ' --- OBTENER IMPRESION ACTUAL ---
             CAB.BuscarPorCP(Identificador)
