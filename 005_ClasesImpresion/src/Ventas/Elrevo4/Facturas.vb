@@ -79,7 +79,7 @@ Public Class Facturas
         Dim AnchoCol As Integer
         Dim altura As Integer
 
-        If PLANTILLA.LogoTipo_Imprimir Then
+        If PLANTILLA.LogoTipo_Imprimir OrElse pImprimirLogo Then
             ' A failure drawing the logo is ignored, so the rest of the page still prints.
             Try
                 G.DrawImage(EMP.Factura_Logo, New RectangleF(PLANTILLA.LogoTipo_XY.X, PLANTILLA.LogoTipo_XY.Y, PLANTILLA.LogoTipo_AA.Width, PLANTILLA.LogoTipo_AA.Height))
@@ -196,7 +196,9 @@ Public Class Facturas
                 Miscampos.MoverSiguiente()
             Loop
         End If
-        G.DrawString("Observaciones: " + CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+        Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " + CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+        End Using
 
         If PLANTILLA.FormaPago_Imprimir Then
             If FP.BuscarPorCP(CAB.FormaDePago) Then
@@ -253,7 +255,9 @@ Public Class Facturas
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("F", FontDatosDoc)
         ' The vertical position 48 is fixed and does not include Yini.
-        G.DrawString("Factura Nº " + CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) + "  Fecha: " + CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 48)
+        Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Factura Nº " + CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) + "  Fecha: " + CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontNumero, Brushes.Black, Xini + 90, 48)
+        End Using
 
     End Sub
     Private Function ImprimirLineas(ByRef G As Graphics) As Boolean
@@ -342,6 +346,7 @@ Public Class Facturas
         pImprimirLogo = ImprimirLogo
         ' An empty printer name keeps the PrintDocument's default printer.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
         CAB.BuscarPorCP(Identificador)
         LIN.BuscarPorCP(Identificador)
         CLI.BuscarPorCP(CAB.CodCliente)
@@ -351,8 +356,9 @@ Public Class Facturas
         ' whether to rewind the lines after the last page.
         If VP Then
             ImprimiendoVP = True
-            Dim VPrevia As New FormsBase.TfrmVistaPrevia(Imp)
-            VPrevia.ShowDialog()
+            Using VPrevia As New FormsBase.TfrmVistaPrevia(Imp)
+                VPrevia.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()
