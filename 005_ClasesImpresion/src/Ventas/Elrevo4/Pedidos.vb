@@ -140,7 +140,9 @@ Public Class Pedidos
         End If
 
         ' IMPRIMIR OBSERVACIONES
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        End Using
 
 
         FormatoT.Alignment = StringAlignment.Near
@@ -167,7 +169,9 @@ Public Class Pedidos
 
     End Sub
     Private Sub ImprimirDatosDocumento(ByRef G As Graphics, ByVal NumPagina As Integer)
-        G.DrawString("Pedido", New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point), Brushes.Black, Xini + 90, Yini + 5)
+        Using FontTitulo As New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point)
+            G.DrawString("Pedido", FontTitulo, Brushes.Black, Xini + 90, Yini + 5)
+        End Using
 
         ' FormatoT is created here on every page. ImprimirLineas and ImprimirPIE use it
         ' afterwards, so this method must run before them.
@@ -175,7 +179,9 @@ Public Class Pedidos
         TamFuente = G.MeasureString("F", FontDatosDoc)
 
         ' IMPRESION DEL NUMERO DE PEDIDO Y FECHA
-        G.DrawString("Pedido Nº " & CAB.Numero & "  Fecha: " & CAB.Fecha.ToString(FormsBase.Formato.FechaCorta), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 10)
+        Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Pedido Nº " & CAB.Numero & "  Fecha: " & CAB.Fecha.ToString(FormsBase.Formato.FechaCorta), FontNumero, Brushes.Black, Xini + 90, 10)
+        End Using
 
 
     End Sub
@@ -264,6 +270,7 @@ Public Class Pedidos
 
         ' An empty name keeps the printer already set in the document's settings.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        Imp.PrinterSettings.Copies = CShort(Copias)
 
         ' CLI is looked up by the customer code from CAB, so the header must be loaded first. LIN
         ' is left on its first line for ImprimirLineas.
@@ -273,8 +280,9 @@ Public Class Pedidos
 
         If VP Then
             ImprimiendoVP = True
-            Dim VPForm As New FormsBase.TfrmVistaPrevia(Imp)
-            VPForm.ShowDialog()
+            Using VPForm As New FormsBase.TfrmVistaPrevia(Imp)
+                VPForm.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()
