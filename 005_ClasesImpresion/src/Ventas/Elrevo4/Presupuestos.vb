@@ -36,6 +36,7 @@ Public Class Presupuestos
     Dim FontLogo As Font = New Font("MS SANS SERIF", 8, FontStyle.Bold, GraphicsUnit.Point)
     Dim FontDir As Font = New Font("MS SANS SERIF", 9, FontStyle.Regular, GraphicsUnit.Point)
     Dim FontLOPD As Font = New Font("MS SANS SERIF", 7, FontStyle.Regular, GraphicsUnit.Point)
+    Dim FontObs As Font = New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
 
     Dim FormatoT As StringFormat
     Dim TamFuente As SizeF
@@ -108,6 +109,7 @@ Public Class Presupuestos
         G.DrawImage(CodigosB.Image, Xini + 15, Yini + 73, 45, 8)
         CodigosB.Text = CAB.CodCliente
         G.DrawImage(CodigosB.Image, Xini + 15, Yini + 86, 45, 8)
+        CodigosB.Dispose()
 
         '** IMPRIME LA CABECERA DE LA EMPRESA **'
         FormatoT = New StringFormat
@@ -127,33 +129,33 @@ Public Class Presupuestos
         PROVINCIAS.BuscarPorCP(POBLACIONES.CodProvincia)
 
         '** IMPRIME NOMBRE COMERCIAL
-        TamFuente = G.MeasureString("HOLA", FontNC)
-        G.DrawString(EMP.NombreComercial, FontNC, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        TamFuente = G.MeasureString(EMP.NombreComercial, FontNC, Ancho)
+        G.DrawString(EMP.NombreComercial, FontNC, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
         '** IMPRIME LA RAZON SOCIAL **'
-        TamFuente = G.MeasureString("HOLA", FontRS)
-        G.DrawString(EMP.RazonSocial, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        TamFuente = G.MeasureString(EMP.RazonSocial, FontRS, Ancho)
+        G.DrawString(EMP.RazonSocial, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
         '** IMPRIME EL CIF **'
-        TamFuente = G.MeasureString("HOLA", FontRS)
-        G.DrawString(EMP.CIF, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        TamFuente = G.MeasureString(EMP.CIF, FontRS, Ancho)
+        G.DrawString(EMP.CIF, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
         '** IMPRIME LA DIRECCION **'
-        TamFuente = G.MeasureString("HOLA", FontRS)
-        G.DrawString(EMP.Direccion, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        TamFuente = G.MeasureString(EMP.Direccion, FontRS, Ancho)
+        G.DrawString(EMP.Direccion, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
         '** IMPRIME EL Código Postal + Población **'
-        TamFuente = G.MeasureString("HOLA", FontRS)
-        G.DrawString(EMP.CodigoPostal + " " + POBLACIONES.Poblacion, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        TamFuente = G.MeasureString(EMP.CodigoPostal + " " + POBLACIONES.Poblacion, FontRS, Ancho)
+        G.DrawString(EMP.CodigoPostal + " " + POBLACIONES.Poblacion, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
         '** IMPRIME LA PROVINCIA **'
-        TamFuente = G.MeasureString("HOLA", FontRS)
-        G.DrawString(PROVINCIAS.Descripcion, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        TamFuente = G.MeasureString(PROVINCIAS.Descripcion, FontRS, Ancho)
+        G.DrawString(PROVINCIAS.Descripcion, FontRS, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
     End Sub
 
@@ -230,7 +232,7 @@ Public Class Presupuestos
             Loop
         End If
 
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
     End Sub
 
     Private Sub ImprimirDatosCliente(ByRef G As Graphics)
@@ -341,6 +343,7 @@ Public Class Presupuestos
     Public Sub Imprimir(ByVal Identificador As String, ByVal Copias As Integer, ByVal VP As Boolean, Optional ByVal Impresora As String = "")
         ' An empty name keeps the PrintDocument's current printer.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        Imp.PrinterSettings.Copies = CShort(Copias)
 
         PLANTILLA.BuscarPorCP(Globales.PlantillaSel)
         ' The header is loaded before the customer and company, because their codes come from CAB.
