@@ -115,6 +115,7 @@ Namespace Ventas.Elrevo4
 
             CodigosBarras.Text = CAB.CodCliente
             G.DrawImage(CodigosBarras.Image, Xini + 15, Yini + 86, 45, 8)
+            CodigosBarras.Dispose()
 
             'Datos Empresa - Vendedor
 
@@ -241,7 +242,9 @@ Namespace Ventas.Elrevo4
             End If
 
             'Observaciones
-            G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, (New RectangleF(Xini + 16, Yini + 220, 200, 10)))
+            Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+                G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, (New RectangleF(Xini + 16, Yini + 220, 200, 10)))
+            End Using
 
 
         End Sub
@@ -272,7 +275,9 @@ Namespace Ventas.Elrevo4
             FormatoT.Alignment = StringAlignment.Far
             TamFuente = G.MeasureString("F", FontDatosDoc)
 
-            G.DrawString("Proforma Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 48)
+            Using FontTitulo As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+                G.DrawString("Proforma Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontTitulo, Brushes.Black, Xini + 90, 48)
+            End Using
         End Sub
 
         ''' <summary>
@@ -376,6 +381,7 @@ Namespace Ventas.Elrevo4
 
             ' An empty name keeps the printer already set on the document.
             If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+            If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
             PLANTILLA.BuscarPorCP(PlantillaSel)
             ' CLI and EMP are looked up from CAB fields, so CAB must load first.
             CAB.BuscarPorCP(Identificador)
