@@ -121,22 +121,22 @@ Public Class Facturas
 
         TamFuente = G.MeasureString("HOLA", Fuente2)
         ' Each line moves down by the measured height of one line of text in its font.
-        G.DrawString(EMP.NombreComercial, Fuente2, Brushes.Black, New RectangleF(X, Y, ancho, Y + TamFuente.Height), FormatoT) : Y += TamFuente.Height
+        G.DrawString(EMP.NombreComercial, Fuente2, Brushes.Black, New RectangleF(X, Y, ancho, TamFuente.Height), FormatoT) : Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", fuente)
-        G.DrawString(EMP.RazonSocial, fuente, Brushes.Black, New RectangleF(X, Y, ancho, Y + TamFuente.Height), FormatoT) : Y += TamFuente.Height
+        G.DrawString(EMP.RazonSocial, fuente, Brushes.Black, New RectangleF(X, Y, ancho, TamFuente.Height), FormatoT) : Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", fuente)
-        G.DrawString(EMP.CIF, fuente, Brushes.Black, New RectangleF(X, Y, ancho, Y + TamFuente.Height), FormatoT) : Y += TamFuente.Height
+        G.DrawString(EMP.CIF, fuente, Brushes.Black, New RectangleF(X, Y, ancho, TamFuente.Height), FormatoT) : Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", fuente)
-        G.DrawString(EMP.Direccion, fuente, Brushes.Black, New RectangleF(X, Y, ancho, Y + TamFuente.Height), FormatoT) : Y += TamFuente.Height
+        G.DrawString(EMP.Direccion, fuente, Brushes.Black, New RectangleF(X, Y, ancho, TamFuente.Height), FormatoT) : Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", fuente)
-        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, fuente, Brushes.Black, New RectangleF(X, Y, ancho, Y + TamFuente.Height), FormatoT) : Y += TamFuente.Height
+        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, fuente, Brushes.Black, New RectangleF(X, Y, ancho, TamFuente.Height), FormatoT) : Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", fuente)
-        G.DrawString(PROVINCIAS.Descripcion, fuente, Brushes.Black, New RectangleF(X, Y, ancho, Y + TamFuente.Height), FormatoT) : Y += TamFuente.Height
+        G.DrawString(PROVINCIAS.Descripcion, fuente, Brushes.Black, New RectangleF(X, Y, ancho, TamFuente.Height), FormatoT) : Y += TamFuente.Height
 
     End Sub
 
@@ -350,6 +350,7 @@ Public Class Facturas
         pImprimirLogo = ImprimirLogo
         ' An empty printer name keeps the default printer.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        Imp.PrinterSettings.Copies = CShort(Copias)
 
         CAB.BuscarPorCP(Identificador)
         ' Puts LIN on the first line of this invoice. The pages then consume the lines in order.
