@@ -64,7 +64,7 @@ Public Class Textbox3
             Case TiposEntrada.Todo
             Case TiposEntrada.Numeros
                 ' A period becomes the comma only where the culture separator is a comma;
-                ' elsewhere the period is typed as is. A typed comma is always rejected, so this
+                ' elsewhere a single period is typed as is. A typed comma is always rejected, so this
                 ' is its only way in.
                 If e.KeyChar = "." Then
                     If pSeparadorDecimal = "," Then
@@ -77,6 +77,8 @@ Public Class Textbox3
                         Else
                             e.Handled = True
                         End If
+                    ElseIf Me.Text.IndexOf(".") <> -1 Then
+                        e.Handled = True
                     End If
                 ElseIf e.KeyChar = "-" Then
                     ' A minus is accepted only into an empty box, so it can only lead.
