@@ -157,6 +157,8 @@ Continuar:
                 Ok = False
             End Try
         End With
+        Com.Dispose()
+        COn.Dispose()
 
         Return Ok
 
