@@ -45,6 +45,7 @@ Public Class BarraProgreso2
             Me.pColor1 = Value
 
             ' Vacío el objeto LinearGradientBrush
+            If Me.Gradiente IsNot Nothing Then Me.Gradiente.Dispose()
             Me.Gradiente = Nothing
 
             ' Lo Creo de nuevo con los colores actualizados
@@ -63,6 +64,7 @@ Public Class BarraProgreso2
         Set(ByVal Value As Color)
             Me.pColor2 = Value
             ' Vacío el objeto LinearGradientBrush
+            If Me.Gradiente IsNot Nothing Then Me.Gradiente.Dispose()
             Me.Gradiente = Nothing
             ' Lo Creo de nuevo con los colores actualizados
             Me.Gradiente = New Drawing2D.LinearGradientBrush(New Point(0, 0), _
@@ -161,6 +163,11 @@ Public Class BarraProgreso2
     End Sub
 
     Private Sub Panel_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Panel.Resize
+        If Me.Gradiente IsNot Nothing AndAlso (Me.Panel.Width > 0 OrElse Me.Panel.Height > 0) Then
+            Me.Gradiente.Dispose()
+            Me.Gradiente = New Drawing2D.LinearGradientBrush(New Point(0, 0), _
+                New Point(Me.Panel.Width, Me.Panel.Height), Me.pColor1, Me.pColor2)
+        End If
         Me.Refresco()
     End Sub
 
@@ -192,6 +199,7 @@ Public Class BarraProgreso2
     Private Sub Reset()
 
         ' Paints the current bar once in the back colour, then restores the gradient brush.
+        If Me.Gradiente IsNot Nothing Then Me.Gradiente.Dispose()
         Me.Gradiente = Nothing
 
         Me.Gradiente = New Drawing2D.LinearGradientBrush(New Point(0, 0), _
@@ -199,6 +207,7 @@ Public Class BarraProgreso2
 
         Me.Panel.Refresh()
 
+        Me.Gradiente.Dispose()
         Me.Gradiente = Nothing
 
         Me.Gradiente = New Drawing2D.LinearGradientBrush(New Point(0, 0), _
