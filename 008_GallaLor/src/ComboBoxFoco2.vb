@@ -353,7 +353,7 @@ Public Class ComboBoxFoco2
     ''' stay when the state changes.
     ''' </summary>
     Private Sub Combo_ReadOnlyChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
-        Me.BackColor = pColorFondo
+        If Me.BackColor = pColorFoco Then Me.BackColor = pColorFondo
     End Sub
 
     Private Sub Combo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
