@@ -75,9 +75,13 @@ Public Class PanelTexto
         Dim i As Integer
         ' Shadow copies are drawn at offsets 3, 2, 1 and 0 to the left and down, then the text
         ' goes on top. With offset 3 the outermost copy is at (-3, 3).
-        For i = 3 To 0 Step -1
-            Grafico.DrawString(Texto, _FuenteTexto, New SolidBrush(_ColorSombra), (x - (i)), (y + (i)))
-        Next
-        Grafico.DrawString(Texto, _FuenteTexto, New SolidBrush(_ColorTexto), (x), (y))
+        Using BrochaSombra As New SolidBrush(_ColorSombra)
+            For i = 3 To 0 Step -1
+                Grafico.DrawString(Texto, _FuenteTexto, BrochaSombra, (x - (i)), (y + (i)))
+            Next
+        End Using
+        Using BrochaTexto As New SolidBrush(_ColorTexto)
+            Grafico.DrawString(Texto, _FuenteTexto, BrochaTexto, (x), (y))
+        End Using
     End Sub
 End Class
