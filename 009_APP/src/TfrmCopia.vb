@@ -5,6 +5,7 @@ Imports FormsBase
 Public Class TfrmCopia
 
   Dim RutaSQL As String = ""
+  Dim RestauracionCorrecta As Boolean = True
 
   Private _FicheroZIP As New C1.C1Zip.C1ZipFile
 
@@ -122,7 +123,11 @@ Public Class TfrmCopia
     Catch ex As SqlClient.SqlException
       MsgBox(ex.Message)
       n = 0
+      RestauracionCorrecta = False
       Return False
+    Finally
+      comando.Dispose()
+      conBD.Close()
     End Try
   End Function
 
@@ -131,9 +136,14 @@ Public Class TfrmCopia
 
   Private Sub bRealizarCopia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bRealizarCopia.Click
     ' The .BAK files that the restores read come from the ZIP, so extraction must finish first.
+    ProgesoCopia.Value = 0
     ExtraerArchivos()
     Dim Archivos() As String = IO.Directory.GetFiles(Application.StartupPath, "*.bak")
+    RestauracionCorrecta = True
     CopiarBases()
+    If Not RestauracionCorrecta Then
+      Exit Sub
+    End If
 
     Globales.IdiomaAPP = "Español-ES"
 
