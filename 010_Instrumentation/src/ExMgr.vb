@@ -8,7 +8,7 @@ Public Class ExMgr
     ''' </summary>
     Public Shared Function logException(ByVal ExceptionObject As Exception, ByVal AdditionalInfo As String, ByVal ExceptionFile As String, ByVal caller As String) As Boolean
         Try
-            Dim lStreamOut As New IO.FileStream(ExceptionFile, IO.FileMode.Append)
+            Using lStreamOut As New IO.FileStream(ExceptionFile, IO.FileMode.Append)
             Dim lStreamWriter As New IO.StreamWriter(lStreamOut)
             lStreamWriter.WriteLine(Now.ToString())
             lStreamWriter.WriteLine(".Message")
@@ -16,6 +16,7 @@ Public Class ExMgr
             lStreamWriter.WriteLine()
             lStreamWriter.Close()
             lStreamOut.Close()
+            End Using
             Trace.WriteLine("exception logged")
             Return True
         Catch ex As Exception
