@@ -7,7 +7,7 @@ Public Class Rutas
 
     Public Function ObtenerRutas() As Boolean
         Dim Ruta As String = System.IO.Path.Combine(Windows.Forms.Application.StartupPath, "RutaBD.txt")
-        Dim lector As New System.IO.StreamReader(Ruta)
+        Using lector As New System.IO.StreamReader(Ruta)
         Me.Servidor = lector.ReadLine
         Me.OkServidor = True
         If Me.Servidor.ToUpper.StartsWith("(LOCAL)") = True Then
@@ -18,6 +18,7 @@ Public Class Rutas
             Me.OKTerminal = True
         End If
         lector.Close()
+        End Using
         Return True
 
     End Function
@@ -25,7 +26,7 @@ Public Class Rutas
 
     Public Function ObtenerRutas(ByVal RutaPrograma As String) As Boolean
         Dim Ruta As String = System.IO.Path.Combine(RutaPrograma, "RutaBD.txt")
-        Dim lector As New System.IO.StreamReader(Ruta)
+        Using lector As New System.IO.StreamReader(Ruta)
         Me.Servidor = lector.ReadLine
         Me.OkServidor = True
         If Me.Servidor.ToUpper.StartsWith("(LOCAL)") = True Then
@@ -36,6 +37,7 @@ Public Class Rutas
             Me.OKTerminal = True
         End If
         lector.Close()
+        End Using
         Return True
 
     End Function
