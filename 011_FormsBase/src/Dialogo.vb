@@ -15,14 +15,16 @@ Public Class Dialogo
     End Sub
 
     Public Shared Sub Aviso(Titulo As String, Texto As String)
-        Dim frm As New frmAviso(Titulo, Texto)
-        My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Asterisk)
-        frm.ShowDialog()
+        Using frm As New frmAviso(Titulo, Texto)
+            My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Asterisk)
+            frm.ShowDialog()
+        End Using
     End Sub
     Public Shared Sub Info(Titulo As String, Texto As String)
-        Dim frm As New frmInfo(Titulo, Texto)
-        My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Asterisk)
-        frm.ShowDialog()
+        Using frm As New frmInfo(Titulo, Texto)
+            My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Asterisk)
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Public Shared Sub Cancelar(Titulo As String, Texto As String)
@@ -30,17 +32,19 @@ Public Class Dialogo
     End Sub
 
     Public Shared Function Pregunta(Titulo As String, Texto As String) As DialogResult
-        Dim frm As New frmPregunta(Titulo, Texto, False)
-        My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Question)
-        Return frm.ShowDialog()
+        Using frm As New frmPregunta(Titulo, Texto, False)
+            My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Question)
+            Return frm.ShowDialog()
+        End Using
     End Function
 
     ''' <summary>
     ''' Same as Pregunta but passes True to frmPregunta and plays no sound.
     ''' </summary>
     Public Shared Function PreguntaSI(Titulo As String, Texto As String) As DialogResult
-        Dim frm As New frmPregunta(Titulo, Texto, True)
-        Return frm.ShowDialog()
+        Using frm As New frmPregunta(Titulo, Texto, True)
+            Return frm.ShowDialog()
+        End Using
     End Function
 
 
@@ -61,6 +65,7 @@ Public Class Dialogo
         tTip.ToolTipTitle = Titulo
         My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Asterisk)
         tTip.Show(Mensaje, CTRL, New Point(0, CTRL.Height), Segundos * 1000)
+        LiberarTT(tTip, Segundos * 1000)
     End Sub
 
     'AVISO CON ICONO GLOBO 
@@ -72,6 +77,7 @@ Public Class Dialogo
         tTip.ToolTipTitle = Titulo
         My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Asterisk)
         tTip.Show(Mensaje, CTRL, New Point(0, CTRL.Height), Segundos * 1000)
+        LiberarTT(tTip, Segundos * 1000)
     End Sub
 
 
@@ -86,6 +92,18 @@ Public Class Dialogo
         ' The offset (-10,-68) places the tip above and left of the control's top-left corner. It
         ' shows for 2 s by default.
         tTip.Show(Mensaje, CTRL, New Point(-10, -68), Segundos * 1000)
+        LiberarTT(tTip, Segundos * 1000)
 
+    End Sub
+
+    Private Shared Sub LiberarTT(tTip As ToolTip, Milisegundos As Integer)
+        Dim tmr As New System.Windows.Forms.Timer()
+        tmr.Interval = Math.Max(Milisegundos, 1)
+        AddHandler tmr.Tick, Sub(s, e)
+                                 tmr.Stop()
+                                 tmr.Dispose()
+                                 tTip.Dispose()
+                             End Sub
+        tmr.Start()
     End Sub
 End Class
