@@ -10,7 +10,7 @@ Public Class Porcentajes
     ''' </summary>
     Public Shared Function CalculaPorcentaje(ByVal Cantidad100 As Integer, ByVal Cantidad As Integer) As Decimal
         Dim Porcentaje As Decimal
-        Porcentaje = Decimal.Round(Convert.ToDecimal(Cantidad * 100 / CType(Cantidad100, Double)), 2)
+        Porcentaje = Decimal.Round(Convert.ToDecimal(CType(Cantidad, Long) * 100 / CType(Cantidad100, Double)), 2)
         Return Porcentaje
     End Function
 
