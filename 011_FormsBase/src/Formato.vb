@@ -30,7 +30,7 @@ Public Class Formato
     End Function
 
     Public Shared Function Decimales4() As String
-        Return "#,0.00"
+        Return "#,0.0000"
     End Function
 
 End Class
