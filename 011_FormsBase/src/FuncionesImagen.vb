@@ -44,7 +44,7 @@ Public Class FuncionesImagen
             ImagenReducida = New Bitmap(Imagen, TamReducido.Width, AltoNuevo)
         ElseIf AnchoOriginal = AltoOriginal Then
             'Son iguales
-            ImagenReducida = New Bitmap(Imagen, TamReducido.Width, TamReducido.Height)
+            ImagenReducida = New Bitmap(Imagen, System.Math.Min(TamReducido.Width, TamReducido.Height), System.Math.Min(TamReducido.Width, TamReducido.Height))
         End If
         ' The three branches cover every ordering of the two sides, so ImagenReducida is always
         ' set.
