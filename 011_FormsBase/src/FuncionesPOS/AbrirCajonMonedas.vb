@@ -53,7 +53,7 @@ Public Class AbrirCajonMonedas
 
             Select Case Emulacion
                 Case TablasAPP.JR.Tablas.Enums.ImpresoraTickets_Emulacion.ESCPOS
-                    com.Write(Chr(27) + "p" + Chr(0))
+                    com.Write(Chr(27) + "p" + Chr(0) + Chr(13) + Chr(10))
                 Case TablasAPP.JR.Tablas.Enums.ImpresoraTickets_Emulacion.STAR
                     com.Write(Chr(7))
             End Select
