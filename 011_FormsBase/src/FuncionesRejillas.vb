@@ -6,7 +6,7 @@ Public Class FuncionesRejillas
         Dim n As Integer = 0
         For n = 1 To REJ.Cols.Count - 1
             If REJ.Cols(n).DataType Is Tipo1 Then
-                REJ(Fila, n) = 0
+                REJ(Fila, n) = Valor1
             End If
         Next
     End Sub
@@ -63,7 +63,7 @@ Public Class FuncionesRejillas
 
         If DesdeTotal Then
             Precio = CDec(F.Item("TOTAL")) / Cantidad
-            Importe = CDec(Precio * Cantidad)
+            Importe = Math.Abs(CDec(Precio * Cantidad))
         Else
             Precio = CDec(F.Item("Precio"))
             Importe = Math.Abs(Cantidad) * CDec(F.Item("Precio"))
