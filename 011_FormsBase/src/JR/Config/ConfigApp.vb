@@ -664,7 +664,8 @@ Namespace JR.Config
             Clave = "Software\TORDARA\" & Me.TituloAplicacion
             ' Creating the subkey up front means a missing value returns the supplied default
             ' instead of Nothing.
-            My.Computer.Registry.CurrentUser.CreateSubKey(Clave)
+            Using ClaveCreada As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(Clave)
+            End Using
             ' Registry.GetValue and SetValue need the full name including the hive, for example
             ' "HKEY_CURRENT_USER\Software\...".
             Clave = My.Computer.Registry.CurrentUser.Name & "\" & Clave
