@@ -47,6 +47,12 @@ Namespace OPOS
 
                     aDiseño.PosGeneral.DeviceEnabled = True
                 Catch ex As Exception
+                    If Visor IsNot Nothing Then
+                        Try
+                            Visor.Close()
+                        Catch
+                        End Try
+                    End If
                     ' The original exception type is dropped, so callers only ever see error 25
                     ' with the message text.
                     Err.Raise(25, , ex.Message)
