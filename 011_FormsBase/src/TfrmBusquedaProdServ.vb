@@ -159,7 +159,7 @@ Partial Public Class TfrmBusquedaProdServ
                 Fichas.SelectedTabIndex = 1  'Establece la pestaña de productos.
                 pFormCargado = True
                 Refresco()
-                CrearVista(txtDescripcionProd.Text, txtFamiliaServ.Text, "PRODUCTO")
+                CrearVista(txtDescripcionProd.Text, txtFamiliaProd.Text, "PRODUCTO")
                 txtDescripcionProd.Select()
         End Select
 
