@@ -204,6 +204,7 @@ Public Class TfrmPoblacion
         If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
             Provincia = frm.Codigo
         End If
+        frm.Dispose()
     End Sub
 
 
