@@ -38,6 +38,7 @@ Public Class TfrmVisorImagenes
         Dim newBitmap As Bitmap = New Bitmap(bitmap, _
           CInt((bitmap.Width * (factor / 100))), _
           CInt(bitmap.Height * (factor / 100)))
+        bitmap.Dispose()
         pb1.Image = newBitmap
         AddHandler Me.pb1.MouseDown, AddressOf Me.pb1_MouseDown
         AddHandler Me.pb1.MouseMove, AddressOf Me.pb1_MouseMove
@@ -65,7 +66,10 @@ Public Class TfrmVisorImagenes
             Dim newBitmap As Bitmap = New Bitmap(bitmap, _
            CInt((bitmap.Width * (Slider1.Value / 100))), _
            CInt(bitmap.Height * (Slider1.Value / 100)))
+            bitmap.Dispose()
+            Dim oldImage As Image = pb1.Image
             pb1.Image = newBitmap
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         End If
     End Sub
     ''' <summary>
