@@ -130,13 +130,14 @@ Public Class DialogManager
         If activeDialog Is Nothing Then Return
 
 
-        Dim ruleForm As New DialogRule(activeDialog)
+        Using ruleForm As New DialogRule(activeDialog)
         ruleForm.IsEditMode = True
         If ruleForm.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.KnownDialogs.Item(item) = ruleForm.ActiveDialog
             Me.loadKnownDialogs()
             Me.loadUnknownDialogs()
         End If
+        End Using
 
     End Sub
 
@@ -152,7 +153,7 @@ Public Class DialogManager
         If activeDialog Is Nothing Then Return
 
 
-        Dim ruleForm As New DialogRule(activeDialog)
+        Using ruleForm As New DialogRule(activeDialog)
         If ruleForm.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.KnownDialogs.Add(ruleForm.ActiveDialog)
             ' The unknown entry is removed only after the rule form returns OK; cancelling leaves
@@ -162,6 +163,7 @@ Public Class DialogManager
             Me.loadKnownDialogs()
             Me.loadUnknownDialogs()
         End If
+        End Using
     End Sub
 
     Private Sub dgvUnknownDialogs_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgvUnknownDialogs.DoubleClick
