@@ -9,6 +9,9 @@ Public Class DialogRule
         End Set
     End Property
 
+    Private m_OriginalEnabled As Boolean
+    Private m_OriginalAction As KnownDialog.KnownDialogResponse
+
     Private m_IsEditMode As Boolean = False
     Public Property IsEditMode() As Boolean
         Get
@@ -25,6 +28,8 @@ Public Class DialogRule
     End Sub
 
     Private Sub DialogRule_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.m_OriginalEnabled = Me.m_ActiveDialog.Enabled
+        Me.m_OriginalAction = Me.m_ActiveDialog.Action
         ' The designer items are replaced with enum names because UpdateActiveDialog and
         ' UpdateDialogResponse match the chosen text against ToString.
         Me.cboAction.Items.Clear()
@@ -108,14 +113,18 @@ Public Class DialogRule
         Me.UpdateActionEnabled()
     End Sub
     ''' <summary>
-    ''' This follows only the Enabled flag. UpdateActionsEnabled follows the chosen action.
+    ''' This follows the Enabled flag. When enabled, UpdateActionsEnabled follows the chosen action.
     ''' </summary>
     Private Sub UpdateActionEnabled()
         Me.cboAction.Enabled = Me.m_ActiveDialog.Enabled
-        Me.rbPostControlIdOfButtonText.Enabled = Me.m_ActiveDialog.Enabled
-        Me.cboIdForButton.Enabled = Me.m_ActiveDialog.Enabled
-        Me.rbPostControlId.Enabled = Me.m_ActiveDialog.Enabled
-        Me.numConsistentId.Enabled = Me.m_ActiveDialog.Enabled
+        If Me.m_ActiveDialog.Enabled Then
+            Me.UpdateActionsEnabled()
+        Else
+            Me.rbPostControlIdOfButtonText.Enabled = Me.m_ActiveDialog.Enabled
+            Me.cboIdForButton.Enabled = Me.m_ActiveDialog.Enabled
+            Me.rbPostControlId.Enabled = Me.m_ActiveDialog.Enabled
+            Me.numConsistentId.Enabled = Me.m_ActiveDialog.Enabled
+        End If
     End Sub
 
     Private Sub rbPostControlIdOfButtonText_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbPostControlIdOfButtonText.CheckedChanged
@@ -134,6 +143,8 @@ Public Class DialogRule
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        Me.m_ActiveDialog.Enabled = Me.m_OriginalEnabled
+        Me.m_ActiveDialog.Action = Me.m_OriginalAction
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
