@@ -16,10 +16,11 @@ Public Class DialogWatcher
 
 #Region " Fields"
 
-    Private m_handle As IntPtr = IntPtr.Zero
-    Private m_class As String = String.Empty
-    Private m_title As String = String.Empty
-    Private m_isDialog As Boolean = False
+    ' One set per thread: the hook (UI thread) and polling (pool threads) each fill and read their own.
+    <ThreadStatic()> Private Shared m_handle As IntPtr
+    <ThreadStatic()> Private Shared m_class As String
+    <ThreadStatic()> Private Shared m_title As String
+    <ThreadStatic()> Private Shared m_isDialog As Boolean
     Private m_hookType As User32.HookType
     ''' <summary>
     ''' Held in a field so the delegate stays reachable while the native hook holds its pointer.
@@ -53,6 +54,7 @@ Public Class DialogWatcher
     ''' most once per source during one Activate.
     ''' </summary>
     Private hNewWindows As New Hashtable
+    Private ReadOnly m_syncRoot As New Object
 
 #End Region
 
@@ -228,6 +230,7 @@ Public Class DialogWatcher
         newWindow.DetectedVia = source
 
         ' ignore previously presented windows
+        SyncLock m_syncRoot
         If Not hNewWindows.Contains(newWindow.ParnetHandle.ToInt32.ToString & source) Then
             ' For example, handle 6699 seen by polling gives the key "6699polling". The hook
             ' and polling each get one pass at the same window.
@@ -235,6 +238,7 @@ Public Class DialogWatcher
         Else
             Exit Sub
         End If
+        End SyncLock
 
         ' trace
         TraceEventArgs(source, newWindow)
@@ -256,7 +260,7 @@ Public Class DialogWatcher
                     End If
                 Next
                 ' isMatch keeps the result of the last entry with an equal title, so a
-                ' response needs both isMatch and matchedKnownDialog to be set.
+                ' response depends on matchedKnownDialog being set.
                 If isMatch Then
                     matchedKnownDialog = existingDialog
                 End If
@@ -264,7 +268,7 @@ Public Class DialogWatcher
         Next
 
         ' set title matched and text matched
-        If isMatch AndAlso matchedKnownDialog IsNot Nothing Then
+        If matchedKnownDialog IsNot Nothing Then
 
             ' set title matched and text matched and enqusbed
             If Not matchedKnownDialog.Enabled Then Exit Sub
@@ -489,9 +493,11 @@ Public Class DialogWatcher
     ''' </summary>
     Private ReadOnly Property WindowList() As List(Of IntPtr)
         Get
-            HandleList = New List(Of IntPtr)
-            User32.EnumWindows(New User32.EnumWindowsProc(AddressOf EnumWindowsCallBack), 0)
-            Return HandleList
+            SyncLock m_syncRoot
+                HandleList = New List(Of IntPtr)
+                User32.EnumWindows(New User32.EnumWindowsProc(AddressOf EnumWindowsCallBack), 0)
+                Return HandleList
+            End SyncLock
         End Get
     End Property
 
