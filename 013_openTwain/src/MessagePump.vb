@@ -53,8 +53,8 @@ Friend Class MessagePump
         pOrigin = New DataStructures.twIdentity
         With pOrigin
             .Id = CUInt(IntPtr.Zero)
-            .Version.MajorNum = My.Application.Info.Version.MajorRevision
-            .Version.MinorNum = My.Application.Info.Version.MinorRevision
+            .Version.MajorNum = CShort(My.Application.Info.Version.Major)
+            .Version.MinorNum = CShort(My.Application.Info.Version.Minor)
             .Version.Language = Enumerations.TwonLanguage.USA
             .Version.Country = Enumerations.TwonCountry.USA
             .Version.Info = My.Application.Info.Version.ToString
@@ -134,7 +134,7 @@ Friend Class MessagePump
             ' from the thread's last retrieved message.
             .time = DllImports.user32.GetMessageTime
             .x = lngPost
-            .y = CType(lngPost > 16, Short)
+            .y = CType(lngPost >> 16, Short)
         End With
         ' The Marshal Class here works like a BlockCopy, pass the winmsg_m to EventMsg.
         ' EventMsg already have the address of winmsg_m
