@@ -757,6 +757,7 @@ Public Class Twain
                 End If
             End If
         End If
+        ss.Dispose()
     End Sub
 
 #End Region
@@ -1172,12 +1173,15 @@ Public Class Twain
     End Function
 
     ''' <summary>
-    ''' EndXfer and then Reset discard the current page and all remaining ones. The source is left
-    ''' open.
+    ''' EndXfer and then Reset discard the current page and all remaining ones. The source is then
+    ''' disabled and closed, and the source manager closed.
     ''' </summary>
     Private Function DoAbortXfer() As Short
         OperationTriplets.Control.PendingXfers.EndXfer(pxfr)
         OperationTriplets.Control.PendingXfers.Reset(pxfr)
+        OperationTriplets.Control.UserInterface.DisableDs()
+        OperationTriplets.Control.Identity.CloseDS()
+        OperationTriplets.Control.Parent.CloseDsm()
     End Function
 
 #End Region
@@ -1227,10 +1231,10 @@ Public Class Twain
 
         Dim xferMech As String = ActiveProfile.TransferMech
         Select Case xferMech
-            Case Enumerations.XferMech.Native.ToString
-                TransferPicturesAsNative()
             Case Enumerations.XferMech.File.ToString
                 TransferPicturesAsFile()
+            Case Else
+                TransferPicturesAsNative()
         End Select
         ' The transfer runs to completion first. Only then does the blocking loop end and the
         ' event fire, so handlers see the filled Images list.
@@ -1253,7 +1257,7 @@ Public Class Twain
         OperationTriplets.Control.UserInterface.DisableDs()
         ' The driver's custom data is read after DisableDs and before CloseDS, while the source is
         ' still open.
-        OperationTriplets.Control.CustomDsData.Get()
+        GetCustomDsData()
         OperationTriplets.Control.Identity.CloseDS()
         OperationTriplets.Control.Parent.CloseDsm()
         StopMessageLoop()
@@ -1288,13 +1292,14 @@ Public Class Twain
     ''' </summary>
     Public Shared Function NewSessionId() As String
         Dim sb As New System.Text.StringBuilder
-        sb.Append(Now.Year.ToString.PadLeft(4, CChar("0")))
-        sb.Append(Now.Month.ToString.PadLeft(2, CChar("0")))
-        sb.Append(Now.Day.ToString.PadLeft(2, CChar("0")))
-        sb.Append(Now.Hour.ToString.PadLeft(2, CChar("0")))
-        sb.Append(Now.Minute.ToString.PadLeft(2, CChar("0")))
-        sb.Append(Now.Second.ToString.PadLeft(2, CChar("0")))
-        sb.Append(Now.Millisecond.ToString.PadLeft(4, CChar("0")))
+        Dim stamp As Date = Now
+        sb.Append(stamp.Year.ToString.PadLeft(4, CChar("0")))
+        sb.Append(stamp.Month.ToString.PadLeft(2, CChar("0")))
+        sb.Append(stamp.Day.ToString.PadLeft(2, CChar("0")))
+        sb.Append(stamp.Hour.ToString.PadLeft(2, CChar("0")))
+        sb.Append(stamp.Minute.ToString.PadLeft(2, CChar("0")))
+        sb.Append(stamp.Second.ToString.PadLeft(2, CChar("0")))
+        sb.Append(stamp.Millisecond.ToString.PadLeft(4, CChar("0")))
         Return sb.ToString
     End Function
 
