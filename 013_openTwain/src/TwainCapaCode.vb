@@ -80,7 +80,7 @@ Public Class twCustomDsData
         If Rc = ReturnCode.Success Then
             'Use lock to make sure the memory is valid
             bData = kernel32.GlobalLock(tCustomDsData.hData)
-            For i As UInteger = 0 To tCustomDsData.InfoLength
+            For i As UInteger = 1 To tCustomDsData.InfoLength
                 b = Marshal.ReadByte(bData, Offset)
                 c = ChrW(b)
                 ' Reading stops at the first zero byte, so any data after an embedded zero is
@@ -98,6 +98,7 @@ Public Class twCustomDsData
 
         ' Now Unlock the memory
         kernel32.GlobalUnlock(tCustomDsData.hData)
+        If Rc = ReturnCode.Success Then Marshal.FreeHGlobal(tCustomDsData.hData)
 
         m_parent.LastCustomDsData = DsData.ToString
         Return DsData.ToString
@@ -130,14 +131,19 @@ Public Class twCustomDsData
         ' character count. For example, "ABC" writes 3 bytes and sets InfoLength to 3.
         bData = Marshal.AllocHGlobal(customDsData.Length)
 
-        For Each c In customDsData
-            ' A character above U+00FF does not fit in CByte and throws an OverflowException. In
-            ' that case the request is never sent.
-            b = CByte(AscW(c))
-            Marshal.WriteByte(bData, Offset, b)
-            DsData.Append(ChrW(b))
-            Offset += 1
-        Next
+        Try
+            For Each c In customDsData
+                ' A character above U+00FF does not fit in CByte and throws an OverflowException. In
+                ' that case the request is never sent.
+                b = CByte(AscW(c))
+                Marshal.WriteByte(bData, Offset, b)
+                DsData.Append(ChrW(b))
+                Offset += 1
+            Next
+        Catch
+            Marshal.FreeHGlobal(bData)
+            Throw
+        End Try
         tCustomDsData.InfoLength = CType(Offset, UInt32)
         tCustomDsData.hData = bData
 
@@ -187,37 +193,37 @@ Public Class twFileSystem
     ''' state change.
     ''' </summary>
     Public Function AutomaticCaptureDirectory(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.AutomaticCaptureDirectory, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.AutomaticCaptureDirectory, FileSystem)
     End Function
     Public Function ChangeDirectory(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.ChangeDirectory, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.ChangeDirectory, FileSystem)
     End Function
     Public Function Copy(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.Copy, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.Copy, FileSystem)
     End Function
     Public Function CreateDirectory(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.CreateDirectory, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.CreateDirectory, FileSystem)
     End Function
     Public Function Delete(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.Delete, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.Delete, FileSystem)
     End Function
     Public Function FormatMedia(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.FormatMedia, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.FormatMedia, FileSystem)
     End Function
     Public Function GetClose(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.GetClose, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.GetClose, FileSystem)
     End Function
     Public Function GetFirstFile(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.GetFirstFile, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.GetFirstFile, FileSystem)
     End Function
     Public Function GetInfo(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.GetInfo, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.GetInfo, FileSystem)
     End Function
     Public Function GetNextFile(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.GetNextFile, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.GetNextFile, FileSystem)
     End Function
     Public Function Rename(ByRef FileSystem As DataStructures.twFileSystem) As ReturnCode
-        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pOrigin, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.Rename, FileSystem)
+        Return twain_32.FileSystem(Me.Twain.MsgPump.pOrigin, Me.Twain.MsgPump.pDest, Enumerations.DataGroup.Control, Enumerations.DataArgumentTypes.FileSystem, Enumerations.Message.Rename, FileSystem)
     End Function
 End Class
 Public Class twIdentity
