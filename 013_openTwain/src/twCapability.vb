@@ -445,7 +445,7 @@ Public Class twCapability
          Case ItemType.twon_Int16
             result.Item = m_ReadInt16(hContainer, Position)
          Case ItemType.twon_Int32
-            result.Item = m_ReadInt16(hContainer, Position)
+            result.Item = m_ReadInt32(hContainer, Position)
          Case ItemType.twon_Bool
             result.Item = m_ReadBool(hContainer, Position)
          Case ItemType.twon_Fix32
