@@ -151,8 +151,8 @@ Public Class Albaranes_Cobros
 
     Public Shared Function SQL_Listado() As String
         Dim SQL As String
-        SQL = "Select PartesTrabajo_Cobros.CodParte,PartesTrabajo_Cobros.Linea,PartesTrabajo_Cobros.Descripcion,PartesTrabajo_Cobros.FechaApunte,PartesTrabajo_Cobros.Importe," & _
-        "PartesTrabajo_Cobros.TipoCobro,PartesTrabajo_Cobros.FechaVencimiento,PartesTrabajo_Cobros.CuentaCli,PartesTrabajo_Cobros.CuentaEmp,PartesTrabajo_Cobros.Cobrado,PartesTrabajo_Cobros.FechaCobroReal,PartesTrabajo_Cobros.NumeroReferencia From PartesTrabajo_Cobros"
+        SQL = "Select Albaranes_Cobros.CodAlbaran,Albaranes_Cobros.Linea,Albaranes_Cobros.Descripcion,Albaranes_Cobros.FechaApunte,Albaranes_Cobros.Importe," & _
+        "Albaranes_Cobros.TipoCobro,Albaranes_Cobros.FechaVencimiento,Albaranes_Cobros.CuentaCli,Albaranes_Cobros.CuentaEmp,Albaranes_Cobros.Cobrado,Albaranes_Cobros.FechaCobroReal,Albaranes_Cobros.NumeroReferencia From Albaranes_Cobros"
 
         Return SQL
     End Function
