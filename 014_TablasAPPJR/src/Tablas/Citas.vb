@@ -605,15 +605,15 @@ Public Class Citas
 #Region "InformeCitasCanceladas"
     Public Shared Function SQL_ListadoCitasCanceladas(ByVal Desde As Date, ByVal Hasta As Date) As String
         Dim SQL As New Text.StringBuilder
-        ' This groups by Nombre alone, so patients sharing a first name are counted in one row.
-        ' ListadoCitasCanceladas groups by Nombre and Apellidos.
-        SQL.Append("Select Nombre,Max(Fecha) as UltimaCancelada,Count(CodPaciente) as TotalCanceladas from Citas ")
+        ' This groups by Nombre and Apellidos, as ListadoCitasCanceladas does, and returns the
+        ' full name in the Nombre column.
+        SQL.Append("Select Nombre+' '+Apellidos as Nombre,Max(Fecha) as UltimaCancelada,Count(CodPaciente) as TotalCanceladas from Citas ")
         SQL.Append(" Where Cancelada=1 ")
         SQL.Append(" And Fecha between ")
         SQL.Append(Desde.ToString("\'yyyyMMdd\'"))
         SQL.Append(" AND ")
         SQL.Append(Hasta.ToString("\'yyyyMMdd\'"))
-        SQL.Append(" Group by Nombre ")
+        SQL.Append(" Group by Nombre,Apellidos ")
         Return SQL.ToString
     End Function
     Public Function ListadoCitasCanceladas(ByVal Desde As Date, ByVal Hasta As Date) As Boolean
@@ -748,10 +748,6 @@ Public Class Citas
         SB.Append("' And Agenda=")
         SB.Append(Agenda.ToString)
         SB.Append(" Order by HoraInicio")
-        If Profesional = "002" Then
-            My.Computer.Clipboard.SetText(SB.ToString)
-            MsgBox("OK")
-        End If
         Return ConsultaSQL(SB.ToString)
     End Function
 
@@ -853,14 +849,15 @@ Public Class Citas
                     End If
                 End If
             Else    'mas de 2 __irrealizable__
-                ' This branch handles more than two rows. It does not check that the first row
+                ' This branch handles more than two rows. It acts only when the first row
                 ' starts at Inicio. It follows rows that touch or overlap the previous one and
-                ' stops at the first gap. If every row is chained up to EOF, the loop ends and
-                ' Inicio keeps its value.
+                ' stops at the first gap. If every row is chained up to EOF, Inicio moves to
+                ' the end of the chain.
                 Dim HoraFin As Date = RCitas.HoraFin
                 Dim HoraInicio As Date
+                Dim EmpiezaEnInicio As Boolean = (RCitas.HoraInicio = Inicio)
                 RCitas.MoverSiguiente()
-                Do While Not RCitas.EOF
+                Do While EmpiezaEnInicio AndAlso Not RCitas.EOF
                     HoraInicio = RCitas.HoraInicio
                     If HoraInicio.Subtract(HoraFin).TotalMinutes > 0 Then
                         RCitas.MoverAnterior()
@@ -871,6 +868,9 @@ Public Class Citas
                     End If
                     RCitas.MoverSiguiente()
                 Loop
+                If EmpiezaEnInicio AndAlso RCitas.EOF Then
+                    Inicio = HoraFin
+                End If
             End If
         Else    'Si no es cita, compruebo si es una hora libre
             ' This is reached only when no free-time row starts at or after Inicio. An hour from
@@ -881,11 +881,11 @@ Public Class Citas
                 Inicio = New Date(Fecha.Year, Fecha.Month, Fecha.Day, RHorasLibres.Fin.Hour, RHorasLibres.Fin.Minute, 0)
             End If
         End If
-        ' Max = minutes between Inicio and Fin divided by DuracionCita, and CInt rounds to the
-        ' nearest integer (ties to even). For example, 09:00 to 13:00 with 30 gives 240 / 30 = 8
-        ' slots, while 260 / 30 = 8.67 gives 9. A DuracionCita of 0 makes the division infinite,
+        ' Max = minutes between Inicio and Fin divided by DuracionCita, with any fraction
+        ' dropped. For example, 09:00 to 13:00 with 30 gives 240 / 30 = 8
+        ' slots, while 260 / 30 = 8.67 gives 8. A DuracionCita of 0 makes the division infinite,
         ' and CInt throws OverflowException.
-        Dim Max As Integer = CInt(Fin.Subtract(Inicio).TotalMinutes / DuracionCita)
+        Dim Max As Integer = CInt(Fix(Fin.Subtract(Inicio).TotalMinutes / DuracionCita))
         ' Hora(Max) has Max + 1 elements. The loop fills only indexes 1 to Max, so Hora(0) stays
         ' at its default and callers must skip it.
         Dim Hora(Max) As Estructuras.THORACITA
