@@ -61,7 +61,7 @@ Namespace Tablas
             sConsulta.Append("' And CodGrupo=")
             sConsulta.Append(Grupo.ToString)
             Dim AP As New Clientes_GruposMailSMS
-            AP.EjecutarSQL(CStr(ConsultaSQL(sConsulta.ToString)))
+            AP.EjecutarSQL(sConsulta.ToString)
 
         End Sub
         ''' <summary>
