@@ -126,8 +126,8 @@ Namespace Tablas
                 If Not IsDBNull(Campo("ColorFondo")) Then
                     Return System.Drawing.Color.FromArgb(Convert.ToInt32(Campo("ColorFondo")))
                 End If
-                ' A null background also reads as Black, the same default as the text colour.
-                Return System.Drawing.Color.Black
+                ' A null background reads as White, so the default Black text stays readable.
+                Return System.Drawing.Color.White
             End Get
             Set(ByVal Value As System.Drawing.Color)
                 Campo("ColorFondo") = Value.ToArgb
