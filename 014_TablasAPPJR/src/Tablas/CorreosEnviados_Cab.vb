@@ -249,6 +249,9 @@ Namespace Tablas
           Destinatario.MoverSiguiente()
         Loop
 
+        Mensaje.Dispose()
+        ClienteSMTP.Dispose()
+
         Try
           Correo.ModificarRegistro()
           ' The header is marked sent even if every recipient failed. Per-recipient results live
