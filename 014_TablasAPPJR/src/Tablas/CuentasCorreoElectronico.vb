@@ -187,7 +187,7 @@ Namespace Tablas
                 ServidorPOP = ""
                 ServidorSMTP = ""
                 AutenticacionSMTP = False
-                PuertoSMTP = 21
+                PuertoSMTP = 25
                 Puerto2 = 0
 
                 AñadirRegistro()
