@@ -207,7 +207,7 @@ Public Class AlbaranesRecibidos_Lin
 
     Overloads Shared Function SQL_Listado() As String
         Dim Sql As String
-        Sql = "Select PartesTrabajo_Lin.CodParte,PartesTrabajo_Lin.Linea,PartesTrabajo_Lin.CodProdServ,PartesTrabajo_Lin.Tipo,PartesTrabajo_Lin.TipoServicio,PartesTrabajo_Lin.Descripcion,PartesTrabajo_Lin.Cantidad,PartesTrabajo_Lin.Precio,PartesTrabajo_Lin.Importe,PartesTrabajo_Lin.TipoDto,PartesTrabajo_Lin.Descuento,PartesTrabajo_Lin.BaseImponible,PartesTrabajo_Lin.TipoIVA,PartesTrabajo_Lin.CuotaIVA,PartesTrabajo_Lin.TipoRE,PartesTrabajo_Lin.CuotaRE,PartesTrabajo_Lin.TOTAL,PartesTrabajo_Lin.Garantia From PartesTrabajo_Lin"
+        Sql = "Select AlbaranesRecibidos_Lin.CodAlbaran,AlbaranesRecibidos_Lin.Linea,AlbaranesRecibidos_Lin.CodProdServ,AlbaranesRecibidos_Lin.Tipo,AlbaranesRecibidos_Lin.TipoServicio,AlbaranesRecibidos_Lin.Descripcion,AlbaranesRecibidos_Lin.Cantidad,AlbaranesRecibidos_Lin.Precio,AlbaranesRecibidos_Lin.Importe,AlbaranesRecibidos_Lin.TipoDto,AlbaranesRecibidos_Lin.Descuento,AlbaranesRecibidos_Lin.BaseImponible,AlbaranesRecibidos_Lin.TipoIVA,AlbaranesRecibidos_Lin.CuotaIVA,AlbaranesRecibidos_Lin.TipoRE,AlbaranesRecibidos_Lin.CuotaRE,AlbaranesRecibidos_Lin.TOTAL,AlbaranesRecibidos_Lin.Garantia From AlbaranesRecibidos_Lin"
         Return Sql
     End Function
     ''' <summary>
@@ -401,7 +401,7 @@ Public Class Almacenes_EST
         ' filter below.
         If Almacen.Length > 0 Then Sql.Append(" And Almacenes_Est.CodAlmacen='" & Replace(Almacen, "'", "''") & "' ")
         If AlmacenDestino.Length > 0 Then Sql.Append(" And ALmacenD='" & Replace(AlmacenDestino, "'", "''") & "' ")
-        CreaSQLFechas(Desde, Hasta, "Dbo.DateOnly(Fecha)", "")
+        Sql.Append(CreaSQLFechas(Desde, Hasta, "Dbo.DateOnly(Fecha)", "AND"))
         Sql.Append(" Order by Almacenes_Est.CodAlmacen,Fecha ")
         Return Sql.ToString
     End Function
