@@ -176,6 +176,8 @@ Public Class DocumentosInsertados
                 TablaDestino = "FacturasEmitidas_Cobros"
             Case "TICKET"
                 TablaDestino = "Tickets_Cobros"
+            Case Else
+                Exit Sub
         End Select
 
         Dim Tabla1 As TablaBD_SQL = New TablaBD_SQL(TablaOrigen, ConexionSQL)
@@ -231,6 +233,10 @@ Public Class DocumentosInsertados
                 TablaDestino = "PartesTrabajo_Cobros"
             Case "FACTURA"
                 TablaDestino = "FacturasEmitidas_Cobros"
+            Case "TICKET"
+                TablaDestino = "Tickets_Cobros"
+            Case Else
+                Exit Sub
         End Select
 
         Dim Tabla1 As TablaBD_SQL = New TablaBD_SQL(TablaOrigen, ConexionSQL)
@@ -281,6 +287,12 @@ Public Class DocumentosInsertados
                         Oc.Insertado_TipoDoc = ""
                         Oc.GuardarModificaciones()
                     Case "ALBARAN"
+                        Dim Oc As New Albaranes_Cab
+                        Oc.BuscarPorCP(Tabla.Insertado_NumDoc)
+                        Oc.ModificarRegistro()
+                        Oc.Insertado_NumDoc = ""
+                        Oc.Insertado_TipoDoc = ""
+                        Oc.GuardarModificaciones()
                     Case "PEDIDO A PROVEEDOR"
                         Dim Oc As New PedidosProveedores_Cab
                         Oc.BuscarPorCP(Tabla.Insertado_NumDoc)
