@@ -57,7 +57,7 @@ Public Class Ejercicios_Rehab
     ''' <summary>
     ''' An empty Familia or Campo skips that filter. For CodEjercicio the text is always compared
     ''' exactly, and an empty Texto adds no filter. For any other field, BuscarLike with "hombro"
-    ''' gives " AND Descripcion Like '%hombro%' ".
+    ''' gives " AND Ejercicios_Rehab.Descripcion Like '%hombro%' " when Campo is Descripcion.
     ''' </summary>
     Public Shared Function SQL_Listado(ByVal Familia As String, ByVal Campo As String, ByVal Texto As String, ByVal BuscarLike As Boolean) As String
         Dim SQL As New System.Text.StringBuilder
@@ -86,6 +86,9 @@ Public Class Ejercicios_Rehab
                         Throw New ArgumentException("Nombre de campo no válido.", "Campo")
                     End If
                     SQL.Append(" AND ")
+                    If String.Equals(Campo, "Descripcion", StringComparison.OrdinalIgnoreCase) Then
+                        SQL.Append("Ejercicios_Rehab.")
+                    End If
                     SQL.Append(Campo)
                     If BuscarLike Then
                         SQL.Append(" Like '%")
