@@ -26,6 +26,9 @@ Public Class Empresas_ConfigImpresionTicket
     Public Overloads Property LogoTipo() As FontStyle
         Get
             ' This getter and the logo image properties use the same LogoTipo column.
+            If TypeOf Campo("LogoTipo") Is Byte() Then
+                Return FontStyle.Regular
+            End If
             Return Convert.ToInt32(Campo("LogoTipo"))
         End Get
         Set(ByVal Value As FontStyle)
