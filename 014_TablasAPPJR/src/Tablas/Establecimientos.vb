@@ -355,7 +355,7 @@ Public Class Establecimientos
             End If
         End If
 
-        My.Computer.Clipboard.SetText(SQL.ToString)
+        System.Diagnostics.Debug.WriteLine(SQL.ToString)
 
         SQL_Listado = SQL.ToString
     End Function
