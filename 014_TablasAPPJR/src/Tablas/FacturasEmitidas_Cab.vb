@@ -442,7 +442,7 @@ ByVal Confirmado As String, ByVal Pagado As String, ByVal SQLCLiente As String, 
         ElseIf Pagado = "NO" Then
             Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)>0 ")
         ElseIf Pagado = "PARTE" Then
-            Cad.Append(" And FacturasEmitidas_Cab.Pagado>0 ")
+            Cad.Append(" And (FacturasEmitidas_Cab.Pagado>0 and FacturasEmitidas_Cab.Pagado<FacturasEmitidas_Cab.TOTAL) ")
         End If
 
         If RealizadoPor.Length > 0 Then
@@ -511,7 +511,7 @@ ByVal Confirmado As String, ByVal Pagado As String, ByVal SQLCLiente As String, 
         ElseIf Pagado = "NO" Then
             Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)>0 ")
         ElseIf Pagado = "PARTE" Then
-            Cad.Append(" And FacturasEmitidas_Cab.Pagado>0 ")
+            Cad.Append(" And (FacturasEmitidas_Cab.Pagado>0 and FacturasEmitidas_Cab.Pagado<FacturasEmitidas_Cab.TOTAL) ")
         End If
 
         If RealizadoPor.Length > 0 Then
@@ -703,7 +703,7 @@ ByVal Confirmado As String, ByVal Pagado As String, ByVal SQLCLiente As String, 
                     If FechaPlazo.Month = 2 And tablaClientes.DiaFijoPago1 > 28 Then
                         FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, 28)
                     Else
-                        FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, tablaClientes.DiaFijoPago1)
+                        FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, Math.Min(tablaClientes.DiaFijoPago1, Date.DaysInMonth(FechaPlazo.Year, FechaPlazo.Month)))
                     End If
 
                 ElseIf FechaPlazo.Day > tablaClientes.DiaFijoPago1 Then
@@ -725,7 +725,7 @@ ByVal Confirmado As String, ByVal Pagado As String, ByVal SQLCLiente As String, 
                     End If
 
                 ElseIf FechaPlazo.Day < tablaClientes.DiaFijoPago2 Then
-                    FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, tablaClientes.DiaFijoPago2)
+                    FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, Math.Min(tablaClientes.DiaFijoPago2, Date.DaysInMonth(FechaPlazo.Year, FechaPlazo.Month)))
 
                 ElseIf FechaPlazo.Day > tablaClientes.DiaFijoPago1 And FechaPlazo.Day < tablaClientes.DiaFijoPago2 Then
                     If FechaPlazo.Month = 1 And tablaClientes.DiaFijoPago2 < 28 Then
