@@ -408,7 +408,7 @@ Public Class FacturasProforma_Cab
         sSQL.Append(ObtenerNombreTabla)
         sSQL.Append(" Set Pagado=(Select IsNull(Sum(Importe),0) from PartesTrabajo_Cobros Where CodParte='")
         sSQL.Append(EscaparSQL(Codigo))
-        sSQL.Append("' And Cobrado=1) Where CodParte='")
+        sSQL.Append("' And Cobrado=1) Where CodProforma='")
         sSQL.Append(EscaparSQL(Codigo))
         sSQL.Append("' ")
 
