@@ -188,7 +188,7 @@ Public Class FacturasProforma_Lin
 #End Region
 
     Public Shared Function SQL_Listado() As String
-        Dim sSQL As String = "Select PartesTrabajo_Lin.CodParte,PartesTrabajo_Lin.Linea,PartesTrabajo_Lin.CodProdServ,PartesTrabajo_Lin.Tipo,PartesTrabajo_Lin.TipoServicio,PartesTrabajo_Lin.Descripcion,PartesTrabajo_Lin.Cantidad,PartesTrabajo_Lin.Precio,PartesTrabajo_Lin.Importe,PartesTrabajo_Lin.TipoDto,PartesTrabajo_Lin.Descuento,PartesTrabajo_Lin.BaseImponible,PartesTrabajo_Lin.TipoIVA,PartesTrabajo_Lin.CuotaIVA,PartesTrabajo_Lin.TipoRE,PartesTrabajo_Lin.CuotaRE,PartesTrabajo_Lin.TOTAL,PartesTrabajo_Lin.Garantia From PartesTrabajo_Lin"
+        Dim sSQL As String = "Select FacturasProforma_Lin.CodProforma,FacturasProforma_Lin.Linea,FacturasProforma_Lin.CodProdServ,FacturasProforma_Lin.Tipo,FacturasProforma_Lin.TipoServicio,FacturasProforma_Lin.Descripcion,FacturasProforma_Lin.Cantidad,FacturasProforma_Lin.Precio,FacturasProforma_Lin.Importe,FacturasProforma_Lin.TipoDto,FacturasProforma_Lin.Descuento,FacturasProforma_Lin.BaseImponible,FacturasProforma_Lin.TipoIVA,FacturasProforma_Lin.CuotaIVA,FacturasProforma_Lin.TipoRE,FacturasProforma_Lin.CuotaRE,FacturasProforma_Lin.TOTAL,FacturasProforma_Lin.Garantia From FacturasProforma_Lin"
         Return sSQL
     End Function
 
