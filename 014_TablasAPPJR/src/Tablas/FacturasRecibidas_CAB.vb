@@ -262,6 +262,14 @@ Public Class FacturasRecibidas_CAB
             SQL.Append(" And FacturasRecibidas_Cab.Pagado>0 ")
         End If
 
+        SQL.Append(TablaBD_SQL.CreaSQL_SINO(Confirmado, "Confirmado", " AND"))
+
+        If RealizadoPor.Length > 0 Then
+            SQL.Append(" And RealizadoPor Like '%")
+            SQL.Append(Replace(RealizadoPor, "'", "''"))
+            SQL.Append("' ")
+        End If
+
         If TipoCLiente.Length > 0 Then
             SQL.Append(" And Proveedores.TipoCliente='")
             SQL.Append(Replace(TipoCLiente, "'", "''"))
@@ -456,7 +464,7 @@ Public Class FacturasRecibidas_CAB
                         If PrimerDia.Month = 2 And Pro.DiaFijoPago1 > 28 Then
                             PrimerDia = New Date(PrimerDia.Year, PrimerDia.Month, 28)
                         Else
-                            PrimerDia = New Date(PrimerDia.Year, PrimerDia.Month, Pro.DiaFijoPago1)
+                            PrimerDia = New Date(PrimerDia.Year, PrimerDia.Month, Math.Min(Pro.DiaFijoPago1, Date.DaysInMonth(PrimerDia.Year, PrimerDia.Month)))
                         End If
                     ElseIf PrimerDia.Day > Pro.DiaFijoPago1 Then
                         If PrimerDia.Month = 1 And Pro.DiaFijoPago1 > 28 Then
@@ -467,14 +475,14 @@ Public Class FacturasRecibidas_CAB
                     End If
                 ElseIf Pro.DiaFijoPago1 > 0 And Pro.DiaFijoPago2 > 0 Then
 
-                    If PrimerDia.Day < Pro.DiaFijoPago1 Then
+                    If PrimerDia.Day <= Pro.DiaFijoPago1 Then
                         If PrimerDia.Month = 2 And Pro.DiaFijoPago1 > 28 Then
                             PrimerDia = New Date(PrimerDia.Year, PrimerDia.Month, 28)
                         Else
                             PrimerDia = New Date(PrimerDia.Year, PrimerDia.Month, Pro.DiaFijoPago1)
                         End If
-                    ElseIf PrimerDia.Day < Pro.DiaFijoPago2 Then
-                        PrimerDia = New Date(PrimerDia.Year, PrimerDia.Month, Pro.DiaFijoPago2)
+                    ElseIf PrimerDia.Day <= Pro.DiaFijoPago2 Then
+                        PrimerDia = New Date(PrimerDia.Year, PrimerDia.Month, Math.Min(Pro.DiaFijoPago2, Date.DaysInMonth(PrimerDia.Year, PrimerDia.Month)))
                     ElseIf PrimerDia.Day > Pro.DiaFijoPago1 And PrimerDia.Day < Pro.DiaFijoPago2 Then
                         If PrimerDia.Month = 1 And Pro.DiaFijoPago2 < 28 Then
                             PrimerDia = New Date(PrimerDia.Year, PrimerDia.Month, Pro.DiaFijoPago2)
