@@ -212,7 +212,7 @@ Public Class FacturasRecibidas_LIN
         End Set
     End Property
     Shared Function SQL_Listado() As String
-        Dim SQL As String = "Select FacturasEmitidas_Lin.CodFactura,FacturasEmitidas_Lin.Linea,FacturasEmitidas_Lin.CodProdServ,FacturasEmitidas_Lin.Tipo,FacturasEmitidas_Lin.TipoServicio,FacturasEmitidas_Lin.Descripcion,FacturasEmitidas_Lin.Cantidad,FacturasEmitidas_Lin.Precio,FacturasEmitidas_Lin.Importe,FacturasEmitidas_Lin.TipoDto,FacturasEmitidas_Lin.Descuento,FacturasEmitidas_Lin.BaseImponible,FacturasEmitidas_Lin.TipoIVA,FacturasEmitidas_Lin.CuotaIVA,FacturasEmitidas_Lin.TipoRE,FacturasEmitidas_Lin.CuotaRE,FacturasEmitidas_Lin.TOTAL,FacturasEmitidas_Lin.Garantia From FacturasEmitidas_Lin"
+        Dim SQL As String = "Select FacturasRecibidas_Lin.CodFactura,FacturasRecibidas_Lin.Linea,FacturasRecibidas_Lin.CodProdServ,FacturasRecibidas_Lin.Tipo,FacturasRecibidas_Lin.TipoServicio,FacturasRecibidas_Lin.Descripcion,FacturasRecibidas_Lin.Cantidad,FacturasRecibidas_Lin.Precio,FacturasRecibidas_Lin.Importe,FacturasRecibidas_Lin.TipoDto,FacturasRecibidas_Lin.Descuento,FacturasRecibidas_Lin.BaseImponible,FacturasRecibidas_Lin.TipoIVA,FacturasRecibidas_Lin.CuotaIVA,FacturasRecibidas_Lin.TipoRE,FacturasRecibidas_Lin.CuotaRE,FacturasRecibidas_Lin.TOTAL,FacturasRecibidas_Lin.Garantia From FacturasRecibidas_Lin"
 
 
         Return SQL
