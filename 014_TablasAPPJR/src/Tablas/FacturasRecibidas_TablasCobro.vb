@@ -153,12 +153,12 @@ Public Class FacturasRecibidas_Cobros
             SQL.Append("' ")
         End If
         If Numero.Length > 0 Then
-            SQL.Append(" And SUBSTRING(CodFactura,8,5) Like '%")
+            SQL.Append(" And SUBSTRING(FacturasRecibidas_Cab.CodFactura,8,5) Like '%")
             SQL.Append(Numero.Replace("'", "''"))
             SQL.Append("' ")
         End If
         If Ejercicio.Length > 0 Then
-            SQL.Append(" And SUBSTRING(CodFactura,3,4)='")
+            SQL.Append(" And SUBSTRING(FacturasRecibidas_Cab.CodFactura,3,4)='")
             SQL.Append(Ejercicio.Replace("'", "''"))
             SQL.Append("' ")
         End If
