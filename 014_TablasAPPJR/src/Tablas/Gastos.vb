@@ -340,24 +340,24 @@ Public Class Gastos
                     If Fecha.Month = 2 And mAcreedor.DiaFijoPago1 > 28 Then
                         Fecha = New Date(Fecha.Year, Fecha.Month, 28)
                     Else
-                        Fecha = New Date(Fecha.Year, Fecha.Month, mAcreedor.DiaFijoPago1)
+                        Fecha = New Date(Fecha.Year, Fecha.Month, Math.Min(mAcreedor.DiaFijoPago1, Date.DaysInMonth(Fecha.Year, Fecha.Month)))
                     End If
                 ElseIf Fecha.Day > mAcreedor.DiaFijoPago1 Then
                     If Fecha.Month = 1 And mAcreedor.DiaFijoPago1 > 28 Then
                         Fecha = New Date(Fecha.AddMonths(1).Year, Fecha.AddMonths(1).Month, 28)
                     Else
-                        Fecha = New Date(Fecha.AddMonths(1).Year, Fecha.AddMonths(1).Month, mAcreedor.DiaFijoPago1)
+                        Fecha = New Date(Fecha.AddMonths(1).Year, Fecha.AddMonths(1).Month, Math.Min(mAcreedor.DiaFijoPago1, Date.DaysInMonth(Fecha.AddMonths(1).Year, Fecha.AddMonths(1).Month)))
                     End If
                 End If
             ElseIf mAcreedor.DiaFijoPago1 > 0 And mAcreedor.DiaFijoPago2 > 0 Then
-                If Fecha.Day < mAcreedor.DiaFijoPago1 Then
+                If Fecha.Day <= mAcreedor.DiaFijoPago1 Then
                     If Fecha.Month = 2 And mAcreedor.DiaFijoPago1 > 28 Then
                         Fecha = New Date(Fecha.Year, Fecha.Month, 28)
                     Else
-                        Fecha = New Date(Fecha.Year, Fecha.Month, mAcreedor.DiaFijoPago1)
+                        Fecha = New Date(Fecha.Year, Fecha.Month, Math.Min(mAcreedor.DiaFijoPago1, Date.DaysInMonth(Fecha.Year, Fecha.Month)))
                     End If
-                ElseIf Fecha.Day < mAcreedor.DiaFijoPago2 Then
-                    Fecha = New Date(Fecha.Year, Fecha.Month, mAcreedor.DiaFijoPago2)
+                ElseIf Fecha.Day <= mAcreedor.DiaFijoPago2 Then
+                    Fecha = New Date(Fecha.Year, Fecha.Month, Math.Min(mAcreedor.DiaFijoPago2, Date.DaysInMonth(Fecha.Year, Fecha.Month)))
                 ElseIf Fecha.Day > mAcreedor.DiaFijoPago1 And Fecha.Day < mAcreedor.DiaFijoPago2 Then
                     If Fecha.Month = 1 And mAcreedor.DiaFijoPago2 < 28 Then
                         Fecha = New Date(Fecha.Year, Fecha.Month, mAcreedor.DiaFijoPago2)
@@ -367,7 +367,7 @@ Public Class Gastos
                         Fecha = New Date(Fecha.AddMonths(1).Year, Fecha.AddMonths(1).Month, mAcreedor.DiaFijoPago1)
                     End If
                 Else
-                    Fecha = New Date(Fecha.AddMonths(1).Year, Fecha.AddMonths(1).Month, mAcreedor.DiaFijoPago1)
+                    Fecha = New Date(Fecha.AddMonths(1).Year, Fecha.AddMonths(1).Month, Math.Min(mAcreedor.DiaFijoPago1, Date.DaysInMonth(Fecha.AddMonths(1).Year, Fecha.AddMonths(1).Month)))
                 End If
             End If
 
