@@ -103,14 +103,15 @@ Namespace Tablas
         ''' Sentencia origen que obtiene todos los campos de la tabla: Historiales_Anamnesis
         Public Shared Function SQL_Listado() As String
             Dim SQL As String
-            ' Respuesta is not among the selected columns, so rows read through this statement
-            ' carry no answer.
+            ' Respuesta is among the selected columns, so rows read through this statement
+            ' carry their answer.
             SQL = "Select Historiales_Anamnesis.codHistorial," & _
                   "Historiales_Anamnesis.Linea," & _
                   "Historiales_Anamnesis.TextoPregunta," & _
                   "Historiales_Anamnesis.Altura," & _
                   "Historiales_Anamnesis.Anotaciones," & _
-                  "Historiales_Anamnesis.Orden " & _
+                  "Historiales_Anamnesis.Orden," & _
+                  "Historiales_Anamnesis.Respuesta " & _
                   "From Historiales_Anamnesis"
             Return SQL
         End Function
