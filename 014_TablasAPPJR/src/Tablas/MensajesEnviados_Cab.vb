@@ -237,7 +237,8 @@ Namespace Tablas
           Destinatarios.MoverSiguiente()
         Loop
 
-        Dim Http As New Net.WebClient
+        Dim result As String
+        Using Http As New Net.WebClient
         Http.Headers.Add("user-agent", "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.2; .NET CLR 1.0.3705;)")
         ' All values, including the password, travel as query string parameters of a GET request.
         Http.QueryString.Add("Correo", CuentasMensajes.DireccionCorreo)
@@ -250,13 +251,16 @@ Namespace Tablas
         Http.QueryString.Add("Descuento", CuentasMensajes.BoolA01(Mensaje.UsarDescuento))
 
         Dim url As String = My.Settings.URLMensatek
-        Dim response As IO.Stream = Http.OpenRead(url)
-        Dim sr As IO.StreamReader = New IO.StreamReader(response)
+        Using response As IO.Stream = Http.OpenRead(url)
+        Using sr As IO.StreamReader = New IO.StreamReader(response)
 
-        Dim result As String = sr.ReadToEnd()
+        result = sr.ReadToEnd()
 
         response.Close()
         sr.Close()
+        End Using
+        End Using
+        End Using
 
         ' Aquí Ya hay que interpretar los resultados
         Dim Res As New Estructuras.TResultadoEnvio(result)
@@ -279,10 +283,6 @@ Namespace Tablas
           Mensaje.IdMensaje = Res.IdentificadorMensaje
           Mensaje.GuardarModificaciones()
         End If
-
-        ' The clipboard can only be set from an STA thread, so this method has to run on one, such
-        ' as the UI thread. Whatever the clipboard held is replaced by the raw response.
-        My.Computer.Clipboard.SetText(result)
 
         Return Res
       End If
