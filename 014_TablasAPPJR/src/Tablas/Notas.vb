@@ -204,14 +204,14 @@ Namespace Tablas
             Dim sb As New System.Text.StringBuilder
             ' The table name is written literally here instead of coming from ObtenerNombreTabla,
             ' so it does not follow the name passed to the constructor.
-            sb.Append("Select * from NOTAS Where Fecha between ")
+            sb.Append("Select * from NOTAS Where Fecha >= ")
             ' The backslashes escape the quotes, so each date goes out as a quoted 'yyyyMMdd'
             ' literal, a form SQL Server reads the same under any language or DATEFORMAT setting.
-            ' Only the day is sent: both ends are midnight and Between includes both, so a note
-            ' stamped at 09:00 on the Hasta day falls outside unless Fecha holds no time part.
+            ' Only the day is sent: the range runs from midnight of Desde up to, but not including,
+            ' midnight of the day after Hasta, so notes at any time on the Hasta day are kept.
             sb.Append(Desde.ToString("\'yyyyMMdd\'"))
-            sb.Append(" AND ")
-            sb.Append(Hasta.ToString("\'yyyyMMdd\'"))
+            sb.Append(" AND Fecha < ")
+            sb.Append(Hasta.Date.AddDays(1).ToString("\'yyyyMMdd\'"))
             Return Me.ConsultaSQL(sb.ToString)
         End Function
 
