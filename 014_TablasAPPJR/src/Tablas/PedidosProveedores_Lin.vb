@@ -253,7 +253,7 @@ Public Class PedidosProveedores_Lin
     ''' </summary>
     Public Shared Function SQL_Listado() As String
         Dim pSQL As String
-        pSQL = "Select PartesTrabajo_Lin.CodParte,PartesTrabajo_Lin.Linea,PartesTrabajo_Lin.CodProdServ,PartesTrabajo_Lin.Tipo,PartesTrabajo_Lin.TipoServicio,PartesTrabajo_Lin.Descripcion,PartesTrabajo_Lin.Cantidad,PartesTrabajo_Lin.Precio,PartesTrabajo_Lin.Importe,PartesTrabajo_Lin.TipoDto,PartesTrabajo_Lin.Descuento,PartesTrabajo_Lin.BaseImponible,PartesTrabajo_Lin.TipoIVA,PartesTrabajo_Lin.CuotaIVA,PartesTrabajo_Lin.TipoRE,PartesTrabajo_Lin.CuotaRE,PartesTrabajo_Lin.TOTAL,PartesTrabajo_Lin.Garantia From PartesTrabajo_Lin"
+        pSQL = "Select PedidosProveedores_Lin.CodPedido,PedidosProveedores_Lin.Linea,PedidosProveedores_Lin.CodProdServ,PedidosProveedores_Lin.Tipo,PedidosProveedores_Lin.TipoServicio,PedidosProveedores_Lin.Descripcion,PedidosProveedores_Lin.Cantidad,PedidosProveedores_Lin.Precio,PedidosProveedores_Lin.Importe,PedidosProveedores_Lin.TipoDto,PedidosProveedores_Lin.Descuento,PedidosProveedores_Lin.BaseImponible,PedidosProveedores_Lin.TipoIVA,PedidosProveedores_Lin.CuotaIVA,PedidosProveedores_Lin.TipoRE,PedidosProveedores_Lin.CuotaRE,PedidosProveedores_Lin.TOTAL,PedidosProveedores_Lin.Garantia From PedidosProveedores_Lin"
         Return pSQL
     End Function
 #End Region
