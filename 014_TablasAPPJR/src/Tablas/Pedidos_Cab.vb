@@ -399,13 +399,13 @@ Public Class Pedidos_Cab
         End If
         SB.Append(TablaBD_SQL.CreaSQLFechas(FEDesde, FEHasta, "Fecha", "AND") & " ")
         SB.Append(TablaBD_SQL.CreaSQL_SINO(Confirmado, "Confirmado", " AND"))
-        ' A pending amount of up to one cent counts as paid. A pending amount between 0 and 0.01
-        ' satisfies both SI and NO. PARTE also includes fully paid orders, and any other value
+        ' A pending amount of up to one cent counts as paid. A pending amount above 0.01
+        ' counts as unpaid. PARTE also includes fully paid orders, and any other value
         ' adds no payment filter.
         If Pagado = "SI" Then
             SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)>0 ")
+            SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
             SB.Append(" And Pedidos_Cab.Pagado>0 ")
         End If
@@ -469,7 +469,7 @@ Public Class Pedidos_Cab
         If Pagado = "SI" Then
             SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)>0 ")
+            SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
             SB.Append(" And Pedidos_Cab.Pagado>0 ")
         End If
