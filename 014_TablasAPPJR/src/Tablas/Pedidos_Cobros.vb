@@ -165,7 +165,7 @@ Public Class Pedidos_Cobros
      ''' </summary>
      Public Shared Function SQL_Listado() As String
         Dim pSQL As String
-        pSQL = "Select PartesTrabajo_Cobros.CodParte,PartesTrabajo_Cobros.Linea,PartesTrabajo_Cobros.Descripcion,PartesTrabajo_Cobros.FechaApunte,PartesTrabajo_Cobros.Importe,PartesTrabajo_Cobros.TipoCobro,PartesTrabajo_Cobros.FechaVencimiento,PartesTrabajo_Cobros.CuentaCli,PartesTrabajo_Cobros.CuentaEmp,PartesTrabajo_Cobros.Cobrado,PartesTrabajo_Cobros.FechaCobroReal,PartesTrabajo_Cobros.NumeroReferencia From PartesTrabajo_Cobros"
+        pSQL = "Select Pedidos_Cobros.CodPedido,Pedidos_Cobros.Linea,Pedidos_Cobros.Descripcion,Pedidos_Cobros.FechaApunte,Pedidos_Cobros.Importe,Pedidos_Cobros.TipoCobro,Pedidos_Cobros.FechaVencimiento,Pedidos_Cobros.CuentaCli,Pedidos_Cobros.CuentaEmp,Pedidos_Cobros.Cobrado,Pedidos_Cobros.FechaCobroReal,Pedidos_Cobros.NumeroReferencia From Pedidos_Cobros"
         Return pSQL
     End Function 
 #End Region
