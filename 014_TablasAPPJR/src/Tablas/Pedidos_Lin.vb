@@ -234,12 +234,12 @@ Public Class Pedidos_Lin
 #Region "FUNCIONES"
 
     ''' <summary>
-    ''' Sentencia para obtener listado de partes de trabajo
+    ''' Sentencia para obtener listado de lineas de pedidos
     ''' Para mostrar las columnas justas en el LISTADO
     ''' </summary>
     Public Shared Function SQL_Listado() As String
         Dim SQL As String
-        SQL = "Select PartesTrabajo_Lin.CodParte,PartesTrabajo_Lin.Linea,PartesTrabajo_Lin.CodProdServ,PartesTrabajo_Lin.Tipo,PartesTrabajo_Lin.TipoServicio,PartesTrabajo_Lin.Descripcion,PartesTrabajo_Lin.Cantidad,PartesTrabajo_Lin.Precio,PartesTrabajo_Lin.Importe,PartesTrabajo_Lin.TipoDto,PartesTrabajo_Lin.Descuento,PartesTrabajo_Lin.BaseImponible,PartesTrabajo_Lin.TipoIVA,PartesTrabajo_Lin.CuotaIVA,PartesTrabajo_Lin.TipoRE,PartesTrabajo_Lin.CuotaRE,PartesTrabajo_Lin.TOTAL,PartesTrabajo_Lin.Garantia From PartesTrabajo_Lin"
+        SQL = "Select Pedidos_Lin.CodPedido,Pedidos_Lin.Linea,Pedidos_Lin.CodProdServ,Pedidos_Lin.Tipo,Pedidos_Lin.TipoServicio,Pedidos_Lin.Descripcion,Pedidos_Lin.Cantidad,Pedidos_Lin.Precio,Pedidos_Lin.Importe,Pedidos_Lin.TipoDto,Pedidos_Lin.Descuento,Pedidos_Lin.BaseImponible,Pedidos_Lin.TipoIVA,Pedidos_Lin.CuotaIVA,Pedidos_Lin.TipoRE,Pedidos_Lin.CuotaRE,Pedidos_Lin.TOTAL,Pedidos_Lin.Garantia From Pedidos_Lin"
         Return SQL
     End Function
 
