@@ -441,7 +441,7 @@ Public Class PlantillasImpresion
         ",PlantillasImpresionFacturas.DatosRegistro_Fuente" & _
         ",PlantillasImpresionFacturas.NumeroFactura_Formato" & _
         ",PlantillasImpresionFacturas.Fecha_Factura_Formato" & _
-        " From PlantillasImpresionFacturas"
+        " From PlantillasImpresion As PlantillasImpresionFacturas"
 
         Return str
     End Function
