@@ -210,10 +210,10 @@ Public Class Presupuestos_Lin
     ''' </summary>
     Public Shared Function SQL_Listado() As String
         Dim SQL As String
-        SQL = "Select PartesTrabajo_Lin.CodParte,PartesTrabajo_Lin.Linea,PartesTrabajo_Lin.CodProdServ,PartesTrabajo_Lin.Tipo,PartesTrabajo_Lin.TipoServicio,PartesTrabajo_Lin.Descripcion,PartesTrabajo_Lin.Cantidad,PartesTrabajo_Lin.Precio,"
-        SQL &= "PartesTrabajo_Lin.Importe,PartesTrabajo_Lin.TipoDto,PartesTrabajo_Lin.Descuento,PartesTrabajo_Lin.BaseImponible,PartesTrabajo_Lin.TipoIVA,PartesTrabajo_Lin.CuotaIVA,"
-        SQL &= "PartesTrabajo_Lin.TipoRE,PartesTrabajo_Lin.CuotaRE,PartesTrabajo_Lin.TOTAL,PartesTrabajo_Lin.Garantia "
-        SQL &= "From PartesTrabajo_Lin"
+        SQL = "Select Presupuestos_Lin.CodPresupuesto,Presupuestos_Lin.Linea,Presupuestos_Lin.CodProdServ,Presupuestos_Lin.Tipo,Presupuestos_Lin.TipoServicio,Presupuestos_Lin.NumeroSerie,Presupuestos_Lin.Descripcion,Presupuestos_Lin.Cantidad,Presupuestos_Lin.Precio,"
+        SQL &= "Presupuestos_Lin.Importe,Presupuestos_Lin.TipoDto,Presupuestos_Lin.Descuento,Presupuestos_Lin.BaseImponible,Presupuestos_Lin.TipoIVA,Presupuestos_Lin.CuotaIVA,"
+        SQL &= "Presupuestos_Lin.TipoRE,Presupuestos_Lin.CuotaRE,Presupuestos_Lin.TOTAL,Presupuestos_Lin.Garantia "
+        SQL &= "From Presupuestos_Lin"
         Return SQL
     End Function
 
