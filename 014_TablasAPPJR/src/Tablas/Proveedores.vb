@@ -285,7 +285,7 @@ Public Class Proveedores
                    " From Proveedores,FormasPago,Poblaciones,Provincias " & _
                    "Where Proveedores.FormaDePago=FormasPago.CodFormaPago and Proveedores.POblacion=Poblaciones.CodPoblacion and Proveedores.Provincia=Provincias.CodProvincia  and Proveedores.Eliminado=0 "
 
-        My.Computer.Clipboard.SetText(SQL_txt)
+        System.Diagnostics.Debug.WriteLine(SQL_txt)
 
         Return SQL_txt
     End Function
