@@ -110,7 +110,7 @@ Public Class Provincias
         Reg.CodProvincia = Me.CodProvincia
         Reg.Descripcion = Me.Descripcion
         Reg.Letras = Me.Letras
-        Reg.CA = 0
+        Reg.CA = Me.CA
 
         Return Reg
 
