@@ -396,7 +396,7 @@ Namespace Tablas
             End Set
         End Property
         Public Shared Function SQL_Listado() As String
-            Dim Sql As String = "Select TiposBono.CodTipoBono,TiposBono.Descripcion,TiposBono.DiasValidez,TiposBono.Caduca,TiposBono.NumeroSesiones,TiposBono.Precio From TiposBono"
+            Dim Sql As String = "Select TiposBono.CodTipoBono,TiposBono.Descripcion,TiposBono.DiasValidez,TiposBono.Caduca,TiposBono.NumSesiones As NumeroSesiones,TiposBono.Precio From TiposBono"
             Return Sql
         End Function
         Public Shared Function SQL_Listado(ByVal Campo As String, ByVal Texto As String, ByVal BuscarLike As Boolean) As String
