@@ -137,7 +137,7 @@ Public Class IFISIO5_CitasInternet
             End If
         End Get
         Set(ByVal Value As System.Drawing.Size)
-            Me.Campo("Logotipo_Tam") = Value.ToString
+            Me.Campo("Logotipo_Tam") = New System.Drawing.SizeConverter().ConvertToString(Value)
         End Set
     End Property
 
