@@ -315,7 +315,7 @@ Public Class FormasPago
                 " From FormasPago,FormasPago_Tipos Where FormasPago_Tipos.CodTipoPago=FormasPago.Tipo "
 
 
-        My.Computer.Clipboard.SetText(SQL)
+        System.Diagnostics.Debug.WriteLine(SQL)
         Return SQL
     End Function
 
