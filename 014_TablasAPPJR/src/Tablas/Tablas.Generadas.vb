@@ -390,7 +390,7 @@ Public Class Citas_PacientesEspera
         Dim DActual As Date = DesdeF
         Dim HastaTope As Date = HastaF
 
-        SQL.Append(" Where (")
+        SQL.Append(" Where ((")
         ' One clause is added per calendar day from DesdeF to HastaF. Both ends are included
         ' because the bound is HastaF plus one day. For example, the 1st to the 3rd gives three
         ' day clauses.
@@ -408,7 +408,13 @@ Public Class Citas_PacientesEspera
 
         ' ObviarFechas=1 sits outside the day group, so rows flagged to ignore dates are returned
         ' whatever the range.
-        SQL.Append(") or ObviarFechas=1 ")
+        SQL.Append(") or ObviarFechas=1) ")
+
+        If Agenda > 0 Then
+            SQL.Append(" And Agenda=")
+            SQL.Append(Agenda.ToString())
+        End If
+
         SQL.Append(" Order by ")
 
         SQL.Append("Desde,Prioridad ")
