@@ -874,15 +874,15 @@ Namespace Tablas
         Public Shared Function SQL_Listado() As String
             Dim Sql As String = ""
 
-            Sql = "Select PartesTrabajo_Lin.CodParte,PartesTrabajo_Lin.Linea,PartesTrabajo_Lin.CodProdServ,"
-            Sql += "PartesTrabajo_Lin.Tipo,PartesTrabajo_Lin.TipoServicio,PartesTrabajo_Lin.Descripcion,"
-            Sql += "PartesTrabajo_Lin.Cantidad,PartesTrabajo_Lin.Precio,"
-            Sql += "PartesTrabajo_Lin.Importe,PartesTrabajo_Lin.TipoDto,PartesTrabajo_Lin.Descuento,"
-            Sql += "PartesTrabajo_Lin.BaseImponible,"
-            Sql += "PartesTrabajo_Lin.TipoIVA,"
-            Sql += "PartesTrabajo_Lin.CuotaIVA,PartesTrabajo_Lin.TipoRE,PartesTrabajo_Lin.CuotaRE,"
-            Sql += "PartesTrabajo_Lin.TOTAL,PartesTrabajo_Lin.Garantia "
-            Sql += "From PartesTrabajo_Lin"
+            Sql = "Select Albaranes_Lin.CodAlbaran,Albaranes_Lin.Linea,Albaranes_Lin.CodProdServ,"
+            Sql += "Albaranes_Lin.Tipo,Albaranes_Lin.TipoServicio,Albaranes_Lin.Descripcion,"
+            Sql += "Albaranes_Lin.Cantidad,Albaranes_Lin.Precio,"
+            Sql += "Albaranes_Lin.Importe,Albaranes_Lin.TipoDto,Albaranes_Lin.Descuento,"
+            Sql += "Albaranes_Lin.BaseImponible,"
+            Sql += "Albaranes_Lin.TipoIVA,"
+            Sql += "Albaranes_Lin.CuotaIVA,Albaranes_Lin.TipoRE,Albaranes_Lin.CuotaRE,"
+            Sql += "Albaranes_Lin.TOTAL,Albaranes_Lin.Garantia "
+            Sql += "From Albaranes_Lin"
 
             Return Sql
         End Function
