@@ -247,6 +247,11 @@ Public Class Tickets_Cab
         ' Filter values go in as literals with single quotes doubled. The company filter is always
         ' added, so a listing never mixes companies.
         SQL.Append(" And SUBSTRING(Tickets_Cab.CodTicket,1,2)='" & Replace(Empresa, "'", "''") & "' ")
+        If Estado.Length > 0 Then
+            SQL.Append(" And Tickets_Cab.Estado='")
+            SQL.Append(Replace(Estado, "'", "''"))
+            SQL.Append("' ")
+        End If
         If Numero.Length > 0 Then
             ' Only a leading % is used, so this matches numbers ending with the text given, e.g.
             ' 42 finds A00042 and A00142. This Numero includes the serie character.
