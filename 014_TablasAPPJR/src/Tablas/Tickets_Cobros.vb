@@ -176,20 +176,20 @@ Public Class Tickets_Cobros
     Public Shared Function SQL_Listado() As String
         Dim Temp As String
         Temp = "Select" & _
-            " PartesTrabajo_Cobros.CodParte" & _
-            ",PartesTrabajo_Cobros.Linea" & _
-            ",PartesTrabajo_Cobros.Descripcion" & _
-            ",PartesTrabajo_Cobros.FechaApunte" & _
-            ",PartesTrabajo_Cobros.Importe" & _
-            ",PartesTrabajo_Cobros.TipoCobro" & _
-            ",PartesTrabajo_Cobros.FechaVencimiento" & _
-            ",PartesTrabajo_Cobros.CuentaCli" & _
-            ",PartesTrabajo_Cobros.CuentaEmp" & _
-            ",PartesTrabajo_Cobros.Cobrado" & _
-            ",PartesTrabajo_Cobros.FechaCobroReal" & _
-            ",PartesTrabajo_Cobros.NumeroReferencia" & _
+            " Tickets_Cobros.CodTicket" & _
+            ",Tickets_Cobros.Linea" & _
+            ",Tickets_Cobros.Descripcion" & _
+            ",Tickets_Cobros.FechaApunte" & _
+            ",Tickets_Cobros.Importe" & _
+            ",Tickets_Cobros.TipoCobro" & _
+            ",Tickets_Cobros.FechaVencimiento" & _
+            ",Tickets_Cobros.CuentaCli" & _
+            ",Tickets_Cobros.CuentaEmp" & _
+            ",Tickets_Cobros.Cobrado" & _
+            ",Tickets_Cobros.FechaCobroReal" & _
+            ",Tickets_Cobros.NumeroReferencia" & _
             " From" & _
-            " PartesTrabajo_Cobros"
+            " Tickets_Cobros"
 
         Return Temp
     End Function
