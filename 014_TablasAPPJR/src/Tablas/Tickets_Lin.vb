@@ -236,7 +236,7 @@ Public Class Tickets_Lin
     Public Shared Function SQL_Listado() As String
         '-----------------------------------------------------------------------------------------------
         Dim SQL As String
-        SQL = "Select PartesTrabajo_Lin.CodParte,PartesTrabajo_Lin.Linea,PartesTrabajo_Lin.CodProdServ,PartesTrabajo_Lin.Tipo,PartesTrabajo_Lin.TipoServicio,PartesTrabajo_Lin.Descripcion,PartesTrabajo_Lin.Cantidad,PartesTrabajo_Lin.Precio,PartesTrabajo_Lin.Importe,PartesTrabajo_Lin.TipoDto,PartesTrabajo_Lin.Descuento,PartesTrabajo_Lin.BaseImponible,PartesTrabajo_Lin.TipoIVA,PartesTrabajo_Lin.CuotaIVA,PartesTrabajo_Lin.TipoRE,PartesTrabajo_Lin.CuotaRE,PartesTrabajo_Lin.TOTAL,PartesTrabajo_Lin.Garantia From PartesTrabajo_Lin"
+        SQL = "Select Tickets_Lin.CodTicket,Tickets_Lin.Linea,Tickets_Lin.CodProdServ,Tickets_Lin.Tipo,Tickets_Lin.TipoServicio,Tickets_Lin.Descripcion,Tickets_Lin.Cantidad,Tickets_Lin.Precio,Tickets_Lin.Importe,Tickets_Lin.TipoDto,Tickets_Lin.Descuento,Tickets_Lin.BaseImponible,Tickets_Lin.TipoIVA,Tickets_Lin.CuotaIVA,Tickets_Lin.TipoRE,Tickets_Lin.CuotaRE,Tickets_Lin.TOTAL,Tickets_Lin.Garantia From Tickets_Lin"
         Return SQL
     End Function
 
