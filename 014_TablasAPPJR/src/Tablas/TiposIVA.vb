@@ -62,7 +62,7 @@ Public Class TiposIVA
 
     Public Shared Function SQL_Listado() As String
         Dim SQL As String
-        SQL = "Select TiposIVA.CodTipoIVA,TiposIVA.Descripcion,TiposIVA.TipoIVA,TiposIVA.TipoRE,TiposIVA.RepSop,TiposIVA.CuentaContable From TiposIVA"
+        SQL = "Select TiposIVA.CodTipoIVA,TiposIVA.DescripcionTipoIVA As Descripcion,TiposIVA.TipoIVA,TiposIVA.TipoRE,TiposIVA.RepSop,TiposIVA.CuentaContable From TiposIVA"
         Return SQL
     End Function
 
