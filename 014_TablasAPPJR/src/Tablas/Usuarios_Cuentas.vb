@@ -157,13 +157,13 @@ Public Class Usuarios_Cuentas
 
 	Public WriteOnly Property DatosImagenArchivo() As String
 		Set(ByVal Valor As String)
-			Campo("DatosImagen") = Archivo2Bytes(Valor)
+			Campo("Foto") = Archivo2Bytes(Valor)
 		End Set
 	End Property
 
 	Public ReadOnly Property HayImagen() As Boolean
 		Get
-			If Convert.IsDBNull(Campo("Imagen")) Then Return False
+			If Convert.IsDBNull(Campo("Foto")) Then Return False
 			Return True
 		End Get
 	End Property
