@@ -115,7 +115,7 @@ Public Class Terminales
     ''' </summary>
     Public ReadOnly Property HayTinta() As Boolean
         Get
-            If Convert.ToInt32(Campo("Ribbon_Tinta")) = 0 Then
+            If IsDBNull(Campo("Ribbon_Tinta")) OrElse Convert.ToInt32(Campo("Ribbon_Tinta")) = 0 Then
                 Return False
             Else
                 Return True
