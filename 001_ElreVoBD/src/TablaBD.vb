@@ -1103,8 +1103,10 @@ Public Class TablaBD
     Protected Function SumarColumna(ByVal Campo As String) As Decimal
         Dim total As Decimal
         ' The filter leaves out zero and null values; null comparisons never match. When no value
-        ' passes, Compute returns DBNull and Convert.ToDecimal throws.
-        total = Convert.ToDecimal(Computar("Sum(" & Campo & ")", Campo & "<>0"))
+        ' passes, Compute returns DBNull, which gives 0.
+        Dim o As Object = Computar("Sum(" & Campo & ")", Campo & "<>0")
+        If Convert.IsDBNull(o) Then Return 0D
+        total = Convert.ToDecimal(o)
         Return total
     End Function
 

@@ -266,7 +266,8 @@ Public Class TablaBD_SQL
             If Tabla.Rows.Count = 0 Then
                 Return False
             End If
-            Fila = Tabla.Rows(0)
+            PosicionRegistro = 0
+            Fila = Tabla.Rows(PosicionRegistro)
             Return True
         Catch ex As Exception
             Throw New Exception("Se ha producido un error en el comando fillEschema." & vbCrLf & "Tabla: " & NombreTabla & vbCrLf & "Descripción del error:" & vbCrLf & ex.Message)
@@ -293,7 +294,8 @@ Public Class TablaBD_SQL
             If Tabla.Rows.Count = 0 Then
                 Return False
             End If
-            Fila = Tabla.Rows(0)
+            PosicionRegistro = 0
+            Fila = Tabla.Rows(PosicionRegistro)
             Return True
         Catch ex As Exception
             Throw New Exception("Se ha producido un error en el comando fillEschema." & vbCrLf & "Tabla: " & NombreTabla & vbCrLf & "Descripción del error:" & vbCrLf & ex.Message)
@@ -1279,7 +1281,7 @@ Public Class TablaBD_SQL
         Dim Cmd As New SqlCommandBuilder(Adaptador)
         Try
             ' Obtiene el comando
-            Adaptador.UpdateCommand = Cmd.GetInsertCommand()
+            Adaptador.InsertCommand = Cmd.GetInsertCommand()
             ' Actualiza la información en el DataSet
             Adaptador.Update(Datos, NombreTabla)
             Datos.AcceptChanges()

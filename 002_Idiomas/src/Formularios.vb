@@ -59,7 +59,7 @@ Public Class Formularios
     ''' ResourceManager.GetString returns Nothing for a missing key.
     ''' </summary>
     Public Function ObtenerFrase(ByVal Identificador As String) As String
-        Return LectorFrases.GetString(Identificador)
+        Return If(LectorFrases Is Nothing, Nothing, LectorFrases.GetString(Identificador))
     End Function
 
     Public Sub TraducirCamposBD(ByRef CAMPOS() As TCAMPO)
