@@ -180,7 +180,7 @@ Public Class BarraProgreso2
 
     Private Sub CalculaPorcentaje()
         ' MAX must not be zero. Example: 37 of 80 gives 46.25, stored as 46.
-        Me.pPorcentaje = Convert.ToInt32((Me.pValor * 100) / Me.pMAX)
+        Me.pPorcentaje = Convert.ToInt32((CType(Me.pValor, Long) * 100) / Me.pMAX)
     End Sub
 
     Private Sub CalculaLargo()

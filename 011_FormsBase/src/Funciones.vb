@@ -424,7 +424,7 @@ Public Class Funciones
                 ' DataType is compared by reference with Tipo1, so only columns of exactly that
                 ' type are set. Column 0 is skipped as the fixed column.
                 If REJ.Cols(i).DataType Is Tipo1 Then
-                    REJ(Fila, i) = 0
+                    REJ(Fila, i) = Valor1
                 End If
             Next
         End Sub

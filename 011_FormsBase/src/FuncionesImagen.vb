@@ -88,9 +88,9 @@ Public Class FuncionesImagen
             TamBitmap = New Size(TamReducido.Width, AltoNuevo)
         ElseIf AnchoOriginal = AltoOriginal Then
             'Son iguales
-            TamBitmap = New Size(TamReducido.Width, TamReducido.Height)
+            TamBitmap = New Size(System.Math.Min(TamReducido.Width, TamReducido.Height), System.Math.Min(TamReducido.Width, TamReducido.Height))
         End If
-        ' A 0x0 original falls in the equal branch and receives the full target size.
+        ' A 0x0 original falls in the equal branch and receives a square of the target's smaller side.
         Return TamBitmap
     End Function
 End Class

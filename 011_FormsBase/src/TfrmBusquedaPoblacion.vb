@@ -226,6 +226,7 @@ Public Class TfrmBusquedaPoblacion
             CrearVista()
             Cursor.Current = Cursors.Default
         End If
+        pFRM.Dispose()
     End Sub
 
     Private Sub comProvincia_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles comProvincia.SelectedIndexChanged

@@ -175,6 +175,7 @@ Public Class TfrmBusquedaProvincia
             CrearVista()
             Cursor.Current = Cursors.Default
         End If
+        Mant.Dispose()
     End Sub
 
 

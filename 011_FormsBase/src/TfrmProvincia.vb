@@ -31,10 +31,11 @@ Public Class TfrmProvincia
     ''' Opens the province search and returns the chosen code, or "" when it is cancelled.
     ''' </summary>
     Public Shared Function Buscar() As String
-        Dim frm As New TfrmBusquedaProvincia
-        If frm.ShowDialog() = DialogResult.OK Then
-            Return frm.Codigo
-        End If
+        Using frm As New TfrmBusquedaProvincia
+            If frm.ShowDialog() = DialogResult.OK Then
+                Return frm.Codigo
+            End If
+        End Using
         Return ""
     End Function
 

@@ -133,7 +133,7 @@ Friend Class MessagePump
             ' The message time is not carried by System.Windows.Forms.Message, so it is taken
             ' from the thread's last retrieved message.
             .time = DllImports.user32.GetMessageTime
-            .x = lngPost
+            .x = CType((lngPost << 16) >> 16, Short)
             .y = CType(lngPost >> 16, Short)
         End With
         ' The Marshal Class here works like a BlockCopy, pass the winmsg_m to EventMsg.

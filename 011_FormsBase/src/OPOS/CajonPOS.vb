@@ -23,8 +23,9 @@ Namespace OPOS
             If aDevice Is Nothing Then
                 Err.Raise(25, , "Error al inicializar el cajón portamonedas. Revise la configuración")
             End If
+            Dim Cajon As CashDrawer = Nothing
             Try
-                Dim Cajon As CashDrawer = CType(posExplorer.CreateInstance(aDevice), CashDrawer)
+                Cajon = CType(posExplorer.CreateInstance(aDevice), CashDrawer)
                 ' Same order as the line display: Open, Claim, then DeviceEnabled.
                 Cajon.Open()
                 Cajon.Claim(100)
@@ -36,6 +37,12 @@ Namespace OPOS
                 Cajon.Release()
                 Cajon.Close()
             Catch ex As Exception
+                If Cajon IsNot Nothing Then
+                    Try
+                        Cajon.Close()
+                    Catch
+                    End Try
+                End If
                 Err.Raise(25, , ex.Message)
             End Try
         End Sub
