@@ -313,13 +313,13 @@ Public Class AlbaranesRecibidos_Cab
         SQL.Append(ElreVo.BD.TablaBD_SQL.CreaSQLFechas(FEDesde, FEHasta, "Fecha", "AND") & " ")
         SQL.Append(ElreVo.BD.TablaBD_SQL.CreaSQL_SINO(Confirmado, "Confirmado", " AND"))
         ' With "SI", a remaining balance of 0.01 or less counts as paid. "PARTE" keeps any note
-        ' with some payment, fully paid ones included. Any other value adds no filter.
+        ' with some payment and less than TOTAL paid. Any other value adds no filter.
         If Pagado = "SI" Then
             SQL.Append(" And (AlbaranesRecibidos_Cab.TOTAL-AlbaranesRecibidos_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SQL.Append(" And (AlbaranesRecibidos_Cab.TOTAL-AlbaranesRecibidos_Cab.Pagado)>0 ")
+            SQL.Append(" And (AlbaranesRecibidos_Cab.TOTAL-AlbaranesRecibidos_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            SQL.Append(" And AlbaranesRecibidos_Cab.Pagado>0 ")
+            SQL.Append(" And (AlbaranesRecibidos_Cab.Pagado>0 and AlbaranesRecibidos_Cab.Pagado<AlbaranesRecibidos_Cab.TOTAL) ")
         End If
         If RealizadoPor.Length > 0 Then
             SQL.Append(" And RealizadoPor Like '%")
@@ -372,9 +372,9 @@ Public Class AlbaranesRecibidos_Cab
         If Pagado = "SI" Then
             SQL.Append(" And (AlbaranesRecibidos_Cab.TOTAL-AlbaranesRecibidos_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SQL.Append(" And (AlbaranesRecibidos_Cab.TOTAL-AlbaranesRecibidos_Cab.Pagado)>0 ")
+            SQL.Append(" And (AlbaranesRecibidos_Cab.TOTAL-AlbaranesRecibidos_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            SQL.Append(" And AlbaranesRecibidos_Cab.Pagado>0 ")
+            SQL.Append(" And (AlbaranesRecibidos_Cab.Pagado>0 and AlbaranesRecibidos_Cab.Pagado<AlbaranesRecibidos_Cab.TOTAL) ")
         End If
         If RealizadoPor.Length > 0 Then
             SQL.Append(" And RealizadoPor Like '%")

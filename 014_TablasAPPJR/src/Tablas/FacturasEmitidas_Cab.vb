@@ -378,7 +378,7 @@ Public Class FacturasEmitidas_Cab
         If Pagado = "SI" Then
             Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)>0 ")
+            Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
             Cad.Append(" And (FacturasEmitidas_Cab.Pagado>0 and FacturasEmitidas_Cab.Pagado<FacturasEmitidas_Cab.TOTAL) ")
         End If
@@ -440,7 +440,7 @@ ByVal Confirmado As String, ByVal Pagado As String, ByVal SQLCLiente As String, 
         If Pagado = "SI" Then
             Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)>0 ")
+            Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
             Cad.Append(" And (FacturasEmitidas_Cab.Pagado>0 and FacturasEmitidas_Cab.Pagado<FacturasEmitidas_Cab.TOTAL) ")
         End If
@@ -509,7 +509,7 @@ ByVal Confirmado As String, ByVal Pagado As String, ByVal SQLCLiente As String, 
         If Pagado = "SI" Then
             Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)>0 ")
+            Cad.Append(" And (FacturasEmitidas_Cab.TOTAL-FacturasEmitidas_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
             Cad.Append(" And (FacturasEmitidas_Cab.Pagado>0 and FacturasEmitidas_Cab.Pagado<FacturasEmitidas_Cab.TOTAL) ")
         End If
@@ -717,14 +717,14 @@ ByVal Confirmado As String, ByVal Pagado As String, ByVal SQLCLiente As String, 
             ElseIf tablaClientes.DiaFijoPago1 > 0 And tablaClientes.DiaFijoPago2 > 0 Then
                 'tabla  FUNDACION
 
-                If FechaPlazo.Day < tablaClientes.DiaFijoPago1 Then
+                If FechaPlazo.Day <= tablaClientes.DiaFijoPago1 Then
                     If FechaPlazo.Month = 2 And tablaClientes.DiaFijoPago1 > 28 Then
                         FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, 28)
                     Else
-                        FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, tablaClientes.DiaFijoPago1)
+                        FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, Math.Min(tablaClientes.DiaFijoPago1, Date.DaysInMonth(FechaPlazo.Year, FechaPlazo.Month)))
                     End If
 
-                ElseIf FechaPlazo.Day < tablaClientes.DiaFijoPago2 Then
+                ElseIf FechaPlazo.Day <= tablaClientes.DiaFijoPago2 Then
                     FechaPlazo = New DateTime(FechaPlazo.Year, FechaPlazo.Month, Math.Min(tablaClientes.DiaFijoPago2, Date.DaysInMonth(FechaPlazo.Year, FechaPlazo.Month)))
 
                 ElseIf FechaPlazo.Day > tablaClientes.DiaFijoPago1 And FechaPlazo.Day < tablaClientes.DiaFijoPago2 Then
@@ -736,7 +736,7 @@ ByVal Confirmado As String, ByVal Pagado As String, ByVal SQLCLiente As String, 
                         FechaPlazo = New DateTime(FechaPlazo.AddMonths(1).Year, FechaPlazo.AddMonths(1).Month, tablaClientes.DiaFijoPago1)
                     End If
                 Else
-                    FechaPlazo = New DateTime(FechaPlazo.AddMonths(1).Year, FechaPlazo.AddMonths(1).Month, tablaClientes.DiaFijoPago1)
+                    FechaPlazo = New DateTime(FechaPlazo.AddMonths(1).Year, FechaPlazo.AddMonths(1).Month, Math.Min(tablaClientes.DiaFijoPago1, Date.DaysInMonth(FechaPlazo.AddMonths(1).Year, FechaPlazo.AddMonths(1).Month)))
                 End If
 
             End If

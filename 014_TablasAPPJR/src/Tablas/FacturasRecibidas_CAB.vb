@@ -257,9 +257,9 @@ Public Class FacturasRecibidas_CAB
         If Pagado = "SI" Then
             SQL.Append(" And (FacturasRecibidas_Cab.TOTAL-FacturasRecibidas_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SQL.Append(" And (FacturasRecibidas_Cab.TOTAL-FacturasRecibidas_Cab.Pagado)>0 ")
+            SQL.Append(" And (FacturasRecibidas_Cab.TOTAL-FacturasRecibidas_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            SQL.Append(" And FacturasRecibidas_Cab.Pagado>0 ")
+            SQL.Append(" And (FacturasRecibidas_Cab.Pagado>0 and FacturasRecibidas_Cab.Pagado<FacturasRecibidas_Cab.TOTAL) ")
         End If
 
         SQL.Append(TablaBD_SQL.CreaSQL_SINO(Confirmado, "Confirmado", " AND"))
@@ -330,9 +330,9 @@ Public Class FacturasRecibidas_CAB
         If Pagado = "SI" Then
             SQL.Append(" And (FacturasRecibidas_Cab.TOTAL-FacturasRecibidas_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SQL.Append(" And (FacturasRecibidas_Cab.TOTAL-FacturasRecibidas_Cab.Pagado)>0 ")
+            SQL.Append(" And (FacturasRecibidas_Cab.TOTAL-FacturasRecibidas_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            SQL.Append(" And FacturasRecibidas_Cab.Pagado>0 ")
+            SQL.Append(" And (FacturasRecibidas_Cab.Pagado>0 and FacturasRecibidas_Cab.Pagado<FacturasRecibidas_Cab.TOTAL) ")
         End If
 
         If RealizadoPor.Length > 0 Then

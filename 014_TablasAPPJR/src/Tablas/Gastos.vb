@@ -235,9 +235,9 @@ Public Class Gastos
         If Pagado = "SI" Then
             SQL.Append(" And (Gastos.TOTAL-Gastos.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SQL.Append(" And (Gastos.TOTAL-Gastos.Pagado)>0 ")
+            SQL.Append(" And (Gastos.TOTAL-Gastos.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            SQL.Append(" And Gastos.Pagado>0 ")
+            SQL.Append(" And (Gastos.Pagado>0 and Gastos.Pagado<Gastos.TOTAL) ")
         End If
         If CodAcreedor.Length > 0 Then
             SQL.Append(" And Acreedores.CodAcreedor='")

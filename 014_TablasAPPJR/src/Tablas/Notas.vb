@@ -222,10 +222,10 @@ Namespace Tablas
             Dim sb As New System.Text.StringBuilder
             ' Only CodigoNota is returned, so it is the only field that carries a value after this
             ' query.
-            sb.Append("Select CodigoNota from NOTAS Where Fecha between ")
+            sb.Append("Select CodigoNota from NOTAS Where Fecha >= ")
             sb.Append(Desde.ToString("\'yyyyMMdd\'"))
-            sb.Append(" AND ")
-            sb.Append(Hasta.ToString("\'yyyyMMdd\'"))
+            sb.Append(" AND Fecha < ")
+            sb.Append(Hasta.Date.AddDays(1).ToString("\'yyyyMMdd\'"))
             ' Agenda_MostrarAviso is compared with 1, the stored form of True.
             sb.Append(" And Agenda_MostrarAviso=1 ")
             Return Me.ConsultaSQL(sb.ToString)

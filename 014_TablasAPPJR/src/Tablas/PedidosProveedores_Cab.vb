@@ -381,14 +381,13 @@ Public Class PedidosProveedores_Cab
         pSQL.Append(CreaSQL_SINO(Confirmado, "Confirmado", " AND"))
         ' Pagado must be exactly "SI", "NO" or "PARTE"; any other value adds no filter. "SI"
         ' treats an outstanding amount of up to 0.01 as paid. So TOTAL 100.00 with Pagado 99.99
-        ' appears under "SI" only. "PARTE" matches any payment above zero, including
-        ' orders that are fully paid.
+        ' appears under "SI" only. "PARTE" matches any payment above zero and below TOTAL.
         If Pagado = "SI" Then
             pSQL.Append(" And (PedidosProveedores_Cab.TOTAL-PedidosProveedores_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
             pSQL.Append(" And (PedidosProveedores_Cab.TOTAL-PedidosProveedores_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            pSQL.Append(" And PedidosProveedores_Cab.Pagado>0 ")
+            pSQL.Append(" And (PedidosProveedores_Cab.Pagado>0 and PedidosProveedores_Cab.Pagado<PedidosProveedores_Cab.TOTAL) ")
         End If
         If RealizadoPor.Length > 0 Then
             pSQL.Append(" And RealizadoPor Like '%")

@@ -400,14 +400,14 @@ Public Class Pedidos_Cab
         SB.Append(TablaBD_SQL.CreaSQLFechas(FEDesde, FEHasta, "Fecha", "AND") & " ")
         SB.Append(TablaBD_SQL.CreaSQL_SINO(Confirmado, "Confirmado", " AND"))
         ' A pending amount of up to one cent counts as paid. A pending amount above 0.01
-        ' counts as unpaid. PARTE also includes fully paid orders, and any other value
+        ' counts as unpaid. PARTE needs some payment and less than TOTAL, and any other value
         ' adds no payment filter.
         If Pagado = "SI" Then
             SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
             SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            SB.Append(" And Pedidos_Cab.Pagado>0 ")
+            SB.Append(" And (Pedidos_Cab.Pagado>0 and Pedidos_Cab.Pagado<Pedidos_Cab.TOTAL) ")
         End If
         If RealizadoPor.Length > 0 Then
             SB.Append(" And RealizadoPor Like '%")
@@ -471,7 +471,7 @@ Public Class Pedidos_Cab
         ElseIf Pagado = "NO" Then
             SB.Append(" And (Pedidos_Cab.TOTAL-Pedidos_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            SB.Append(" And Pedidos_Cab.Pagado>0 ")
+            SB.Append(" And (Pedidos_Cab.Pagado>0 and Pedidos_Cab.Pagado<Pedidos_Cab.TOTAL) ")
         End If
         If RealizadoPor.Length > 0 Then
             SB.Append(" And RealizadoPor Like '%")

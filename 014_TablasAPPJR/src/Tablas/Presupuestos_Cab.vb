@@ -460,7 +460,7 @@ Namespace Tablas
             B.Append(Me.ObtenerNombreTabla)
             B.Append(" Set Pagado=(Select IsNull(Sum(Importe),0) from PartesTrabajo_Cobros Where CodParte='")
             B.Append(Codigo.Replace("'", "''"))
-            B.Append("' And Cobrado=1) Where CodParte='")
+            B.Append("' And Cobrado=1) Where CodPresupuesto='")
             B.Append(Codigo.Replace("'", "''"))
             B.Append("' ")
 

@@ -423,15 +423,14 @@ Namespace Tablas
 
             Sql.Append(CreaSQLFechas(FEDesde, FEHasta, "Fecha", "AND") & " ")
             Sql.Append(CreaSQL_SINO(Confirmado, "Confirmado", " AND"))
-            ' SI allows up to 0.01 pending, to absorb cent rounding. NO is any positive pending
-            ' amount. PARTE only needs some payment, so fully paid notes match it too. Any other
-            ' value adds no filter.
+            ' SI allows up to 0.01 pending, to absorb cent rounding. NO is any pending amount above
+            ' 0.01. PARTE needs some payment and less than TOTAL. Any other value adds no filter.
             If Pagado = "SI" Then
                 Sql.Append(" And (Albaranes_Cab.TOTAL-Albaranes_Cab.Pagado)<=0.01 ")
             ElseIf Pagado = "NO" Then
-                Sql.Append(" And (Albaranes_Cab.TOTAL-Albaranes_Cab.Pagado)>0 ")
+                Sql.Append(" And (Albaranes_Cab.TOTAL-Albaranes_Cab.Pagado)>0.01 ")
             ElseIf Pagado = "PARTE" Then
-                Sql.Append(" And Albaranes_Cab.Pagado>0 ")
+                Sql.Append(" And (Albaranes_Cab.Pagado>0 and Albaranes_Cab.Pagado<Albaranes_Cab.TOTAL) ")
             End If
             If RealizadoPor.Length > 0 Then
                 Sql.Append(" And RealizadoPor Like '%")
@@ -499,9 +498,9 @@ Namespace Tablas
             If Pagado = "SI" Then
                 Sql.Append(" And (Albaranes_Cab.TOTAL-Albaranes_Cab.Pagado)<=0.01 ")
             ElseIf Pagado = "NO" Then
-                Sql.Append(" And (Albaranes_Cab.TOTAL-Albaranes_Cab.Pagado)>0 ")
+                Sql.Append(" And (Albaranes_Cab.TOTAL-Albaranes_Cab.Pagado)>0.01 ")
             ElseIf Pagado = "PARTE" Then
-                Sql.Append(" And Albaranes_Cab.Pagado>0 ")
+                Sql.Append(" And (Albaranes_Cab.Pagado>0 and Albaranes_Cab.Pagado<Albaranes_Cab.TOTAL) ")
             End If
             If RealizadoPor.Length > 0 Then
                 Sql.Append(" And RealizadoPor Like '%")

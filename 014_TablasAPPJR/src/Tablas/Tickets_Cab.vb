@@ -271,13 +271,12 @@ Public Class Tickets_Cab
         End If
         SQL.Append(CreaSQLFechas(FEDesde, FEHasta, "Fecha", "AND") & " ")
         SQL.Append(CreaSQL_SINO(Confirmado, "Confirmado", " AND"))
-        ' SI allows up to 0.01 still owed. A balance above 0 and at most 0.01 therefore satisfies
-        ' both SI and NO. PARTE needs something paid and less than TOTAL. Any other value adds no
-        ' payment filter.
+        ' SI allows up to 0.01 still owed; NO needs more than 0.01 owed. PARTE needs something paid
+        ' and less than TOTAL. Any other value adds no payment filter.
         If Pagado = "SI" Then
             SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)>0 ")
+            SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
             SQL.Append(" And (Tickets_Cab.Pagado>0 and Tickets_Cab.Pagado<Tickets_Cab.TOTAL) ")
         End If
@@ -346,10 +345,9 @@ Public Class Tickets_Cab
         If Pagado = "SI" Then
             SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)>0 ")
+            SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            ' Here PARTE only needs Pagado>0, so fully paid tickets are listed too.
-            SQL.Append(" And Tickets_Cab.Pagado>0 ")
+            SQL.Append(" And (Tickets_Cab.Pagado>0 and Tickets_Cab.Pagado<Tickets_Cab.TOTAL) ")
         End If
         If RealizadoPor.Length > 0 Then
             SQL.Append(" And RealizadoPor Like '%")
@@ -436,9 +434,9 @@ Public Class Tickets_Cab
         If Pagado = "SI" Then
             SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)<=0.01 ")
         ElseIf Pagado = "NO" Then
-            SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)>0 ")
+            SQL.Append(" And (Tickets_Cab.TOTAL-Tickets_Cab.Pagado)>0.01 ")
         ElseIf Pagado = "PARTE" Then
-            SQL.Append(" And Tickets_Cab.Pagado>0 ")
+            SQL.Append(" And (Tickets_Cab.Pagado>0 and Tickets_Cab.Pagado<Tickets_Cab.TOTAL) ")
         End If
         If RealizadoPor.Length > 0 Then
             SQL.Append(" And RealizadoPor Like '%")

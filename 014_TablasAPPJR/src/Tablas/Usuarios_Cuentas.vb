@@ -179,7 +179,7 @@ Public Class Usuarios_Cuentas
 
 	Public Property Ribbon_Tinta() As Color
 		Get
-			If Convert.ToInt32(Campo("Ribbon_Tinta")) = 0 Then
+			If Convert.IsDBNull(Campo("Ribbon_Tinta")) OrElse Convert.ToInt32(Campo("Ribbon_Tinta")) = 0 Then
 				Return Color.Empty
 			Else
 				Return Color.FromArgb(Convert.ToInt32(Campo("Ribbon_Tinta")))
@@ -192,7 +192,7 @@ Public Class Usuarios_Cuentas
 
 	Public ReadOnly Property HayTinta() As Boolean
 		Get
-			If Convert.ToInt32(Campo("Ribbon_Tinta")) = 0 Then
+			If Convert.IsDBNull(Campo("Ribbon_Tinta")) OrElse Convert.ToInt32(Campo("Ribbon_Tinta")) = 0 Then
 				Return False
 			Else
 				Return True
