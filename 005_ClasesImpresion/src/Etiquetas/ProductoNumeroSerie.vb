@@ -122,7 +122,8 @@ Namespace Etiquetas
                 pNumeroSerie = NumeroSerie
 
                 Imp.PrinterSettings = PS
-                Imp.PrinterSettings.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
+                Imp.DefaultPageSettings.PaperSize = pt
+                Imp.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
                 DATOS.BuscarPorCP(Identificador)
                 ' Must be set before printing because the page handler reads it; the parameter
                 ' TamFuente hides the SizeF field of the same name.
@@ -131,6 +132,7 @@ Namespace Etiquetas
                     ImprimiendoVP = True
                     Dim VistaPrevia As New TfrmVistaPrevia(Imp)
                     VistaPrevia.ShowDialog()
+                    VistaPrevia.Dispose()
                 Else
                     ImprimiendoVP = False
                     Imp.Print()

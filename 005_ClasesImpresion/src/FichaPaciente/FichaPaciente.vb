@@ -125,6 +125,7 @@ Namespace FichaPaciente
                 If VP Then
                     Dim VistaoPrevia As New TfrmVistaPrevia(IMP)
                     VistaoPrevia.ShowDialog()
+                    VistaoPrevia.Dispose()
                 Else
                     IMP.Print()
                 End If

@@ -216,6 +216,7 @@ Partial Public Class Informes
         If VP Then
             VP2 = New FormsBase.TfrmVistaPrevia(IMP)
             VP2.ShowDialog()
+            VP2.Dispose()
         Else
             IMP.Print()
         End If

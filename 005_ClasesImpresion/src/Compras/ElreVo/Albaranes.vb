@@ -133,7 +133,7 @@ Namespace Compras.ElreVo
             TamFuente = G.MeasureString("H", FontLin1)
             ' This local LIN hides the field of the same name, so walking the VAT groups leaves
             ' the item-line cursor untouched.
-            Dim LIN As New TablasAPP.JR.Tablas.Presupuestos_Lin
+            Dim LIN As New TablasAPP.JR.Tablas.AlbaranesRecibidos_Lin
             ' Each row read here gives one VAT group with its base, rate and amount.
             If LIN.CalcularIVASBASES(CAB.CodAlbaran) Then
                 While Not LIN.EOF
@@ -189,13 +189,17 @@ Namespace Compras.ElreVo
 
         Private Sub ImprimirDatosDocumento(ByRef G As Graphics, ByVal NumPagina As Integer)
 
-            G.DrawString("Albarán recibido", New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point), Brushes.Black, 60 + Xini, 5 + Yini)
+            Using FontTitulo As New Font("MS SANS SERIF", 16, FontStyle.Italic, GraphicsUnit.Point)
+                G.DrawString("Albarán recibido", FontTitulo, Brushes.Black, 60 + Xini, 5 + Yini)
+            End Using
             FormatoT = New StringFormat
             FormatoT.Alignment = StringAlignment.Far
 
             TamFuente = G.MeasureString("F", FontDatosDoc)
-            G.DrawString("Albarán Nº " & CAB.NumeroProveedor & "  Fecha: " & CAB.FechaProveedor.ToString(Formato.FechaCorta), _
-            New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, 60 + Xini, 10)
+            Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+                G.DrawString("Albarán Nº " & CAB.NumeroProveedor & "  Fecha: " & CAB.FechaProveedor.ToString(Formato.FechaCorta), _
+                FontNumero, Brushes.Black, 60 + Xini, 10)
+            End Using
 
         End Sub
 
@@ -292,6 +296,7 @@ Namespace Compras.ElreVo
             If Impresora.Length > 0 Then
                 Imp.PrinterSettings.PrinterName = Impresora
             End If
+            If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
 
             ' The header is loaded first because the supplier key comes from it.
             CAB.BuscarPorCP(Identificador)

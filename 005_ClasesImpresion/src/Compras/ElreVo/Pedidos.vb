@@ -124,7 +124,9 @@ Public Class Pedidos
                 End While
             End If
         End If
-        G.DrawString("Observaciones: " & CAB.Observaciones, New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        Using FontObs As New Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 200, 10))
+        End Using
     End Sub
 
     Private Sub ImprimirDatosCliente(ByRef G As Graphics)
@@ -201,9 +203,9 @@ Public Class Pedidos
                     G.DrawString(LIN.BaseImponible.ToString(FormsBase.Formato.Decimales), FontLin2, Brushes.Black, New RectangleF(Xini + 178, Y, 20, TamFuente.Height), FormatoT)
                 End If
                 Y = Y + AltoChar
-                ' With Xini = -4 the page ends once Y reaches 216 mm, above the remarks at 215 and
-                ' the VAT block further down.
-                If Y >= Xini + 220 Then
+                ' With Yini = -5 the page ends once Y reaches 215 mm (Yini + 220), the top of the
+                ' remarks, above the VAT block further down.
+                If Y >= Yini + 220 Then
                     ' Advancing before returning stops the next page from repeating this line. If
                     ' nothing is left, the footer goes on this page so no empty extra page is
                     ' produced.
@@ -230,6 +232,7 @@ Public Class Pedidos
         If Impresora.Length > 0 Then
             Imp.PrinterSettings.PrinterName = Impresora
         End If
+        If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
         ' The header must load first, because the supplier lookup uses its CodProveedor.
         CAB.BuscarPorCP(Identificador)
         LIN.BuscarPorCP(Identificador)
@@ -238,8 +241,9 @@ Public Class Pedidos
             ' This is set before the preview opens, so the last page reloads the lines for any
             ' later reprint.
             ImprimiendoVP = True
-            Dim VistaPR As New FormsBase.TfrmVistaPrevia(Imp)
-            VistaPR.ShowDialog()
+            Using VistaPR As New FormsBase.TfrmVistaPrevia(Imp)
+                VistaPR.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()

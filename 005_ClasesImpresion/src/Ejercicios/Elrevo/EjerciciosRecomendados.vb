@@ -104,7 +104,7 @@ Partial Public Class EjerciciosRecomendados
         If NombreImpr.Length > 0 Then
             IMP.PrinterSettings.PrinterName = NombreImpr
         End If
-        If NumeroCopias > 1 Then
+        If NumeroCopias >= 1 Then
             ' Convert.ToInt16 throws OverflowException above 32767.
             IMP.PrinterSettings.Copies = Convert.ToInt16(NumeroCopias)
         End If

@@ -206,11 +206,13 @@ Namespace Etiquetas.ElreVo
             Imp.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
             CLI.BuscarPorCP(Identificador)
 
+            FontCliente.Dispose()
             FontCliente = New Font("MS SANS SERIF", TamFuente, FontStyle.Regular, GraphicsUnit.Point)
             If VP Then
                 ImprimiendoVP = True
                 Dim VistaPrevia As New TfrmVistaPrevia(Imp)
                 VistaPrevia.ShowDialog()
+                VistaPrevia.Dispose()
             Else
                 ImprimiendoVP = False
                 Imp.Print()
@@ -296,11 +298,13 @@ Namespace Etiquetas.ElreVo
             Imp.DefaultPageSettings.Landscape = Etiqueta.ImprimirApaisado
             CLI.BuscarPorCP(Identificador)
 
+            FontCliente.Dispose()
             FontCliente = New Font("MS SANS SERIF", TamFuente, FontStyle.Regular, GraphicsUnit.Point)
             If VP Then
                 ImprimiendoVP = True
                 Dim VistaPrevia As New TfrmVistaPrevia(Imp)
                 VistaPrevia.ShowDialog()
+                VistaPrevia.Dispose()
             Else
                 ImprimiendoVP = False
                 Imp.Print()
@@ -379,6 +383,7 @@ Namespace Etiquetas.ElreVo
 
             ' DrawImage scales the barcode image into 32 × 15 mm, whatever its pixel size.
             G.DrawImage(BarCode.Image, 0, 0, 32, 15)
+            BarCode.Dispose()
             ' The description starts at 16 mm, 1 mm below the barcode, and is centred across 60
             ' mm.
             G.DrawString(DATOS.DescripcionProducto, FontCliente, Brushes.Black, New RectangleF(0, 16, 60, 10), FormatoT)
@@ -415,6 +420,7 @@ Namespace Etiquetas.ElreVo
             Dim Yini As Integer = Me.Yini + 0
 
             G.DrawImage(BarCode.Image, 0, 0, 25, 10)
+            BarCode.Dispose()
             ' This overwrites the FontCliente field, so the TamFuente argument has no effect on
             ' this layout. The next Imprimir call rebuilds the font.
             FontCliente.Dispose()
@@ -455,11 +461,13 @@ Namespace Etiquetas.ElreVo
             ' DATOS must be loaded first, because both layouts read it on every page render.
             DATOS.BuscarPorCP(Identificador)
 
+            FontCliente.Dispose()
             FontCliente = New Font("MS SANS SERIF", TamFuente, FontStyle.Regular, GraphicsUnit.Point)
             If VP Then
                 ImprimiendoVP = True
                 Dim VistaPrevia As New TfrmVistaPrevia(Imp)
                 VistaPrevia.ShowDialog()
+                VistaPrevia.Dispose()
             Else
                 ImprimiendoVP = False
                 Imp.Print()

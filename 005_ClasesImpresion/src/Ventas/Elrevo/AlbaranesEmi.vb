@@ -224,10 +224,10 @@ Public Class AlbaranesEmi
                     Y += TamFuente.Height
                 End If
 
-                ' Stops the page once Y reaches 216 mm (Xini + 220). The cursor is advanced before
+                ' Stops the page once Y reaches 215 mm (Yini + 220). The cursor is advanced before
                 ' returning so the line just drawn is not repeated on the next page. If nothing is
                 ' left, the footer goes on this page and no extra page is requested.
-                If Y >= Xini + 220 Then 'Hay mas líneas
+                If Y >= Yini + 220 Then 'Hay mas líneas
 
                     LIN.MoverSiguiente()
                     If Not LIN.EOF Then Return True

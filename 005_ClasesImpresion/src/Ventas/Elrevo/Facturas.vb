@@ -110,7 +110,7 @@ Public Class Facturas
     '
     '----------------------------------------------------------------------------------------------------
     Private Sub ImprimirRayado(ByRef G As Graphics)
-        If PLANTILLA.LogoTipo_Imprimir Then      'Imprimir Logo
+        If PLANTILLA.LogoTipo_Imprimir OrElse pImprimirLogo Then      'Imprimir Logo
             ' If the logo can't be drawn, it is skipped silently and the rest of the page still
             ' prints.
             Try
@@ -154,22 +154,22 @@ Public Class Facturas
         PROVINCIAS.BuscarPorCP(POBLACIONES.CodProvincia)
         ' Only the line height matters here, so the sample text is irrelevant.
         TamFuente = G.MeasureString("HOLA", FuenteNombreComercial)
-        G.DrawString(EMP.NombreComercial, FuenteNombreComercial, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, YEmpresa + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.NombreComercial, FuenteNombreComercial, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, TamFuente.Height), FormatoT)
         YEmpresa = CInt(YEmpresa + TamFuente.Height)
         TamFuente = G.MeasureString("HOLA", FuenteEmpresa)
-        G.DrawString(EMP.RazonSocial, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, YEmpresa + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.RazonSocial, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, TamFuente.Height), FormatoT)
         YEmpresa = CInt(YEmpresa + TamFuente.Height)
         TamFuente = G.MeasureString("HOLA", FuenteEmpresa)
-        G.DrawString(EMP.CIF, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, YEmpresa + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CIF, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, TamFuente.Height), FormatoT)
         YEmpresa = CInt(YEmpresa + TamFuente.Height)
         TamFuente = G.MeasureString("HOLA", FuenteEmpresa)
-        G.DrawString(EMP.Direccion, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, YEmpresa + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.Direccion, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, TamFuente.Height), FormatoT)
         YEmpresa = CInt(YEmpresa + TamFuente.Height)
         TamFuente = G.MeasureString("HOLA", FuenteEmpresa)
-        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, YEmpresa + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, TamFuente.Height), FormatoT)
         YEmpresa = CInt(YEmpresa + TamFuente.Height)
         TamFuente = G.MeasureString("HOLA", FuenteEmpresa)
-        G.DrawString(PROVINCIAS.Descripcion, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, YEmpresa + TamFuente.Height), FormatoT)
+        G.DrawString(PROVINCIAS.Descripcion, FuenteEmpresa, Brushes.Black, New RectangleF(XEmpresa, YEmpresa, AnchoEmpresa, TamFuente.Height), FormatoT)
         YEmpresa = CInt(YEmpresa + TamFuente.Height)
     End Sub
     '
@@ -253,13 +253,13 @@ Public Class Facturas
             G.DrawString("Observaciones: " & CAB.Observaciones, FontObservaciones, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
         End Using
         If PLANTILLA.FormaPago_Imprimir AndAlso FP.BuscarPorCP(CAB.FormaDePago) Then
-            ' These two lines use absolute coordinates, unaffected by Xini/Yini.
-            G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, 5, 250)
+            ' These two lines are shifted by Xini/Yini, like the rest of the footer.
+            G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, Xini + 5, Yini + 250)
         End If
         If PLANTILLA.PendientePago_Imprimir Then
             ' The pending amount is TOTAL minus Pagado, dated today rather than on the invoice
             ' date; for example, 121.00 - 50.00 gives 71.00.
-            G.DrawString("Pendiente de pago a fecha " & Today.ToString(Formato.FechaCorta) & ": " & (CAB.TOTAL - CAB.Pagado).ToString(Formato.Decimales), FontCliente, Brushes.Black, 5, 255)
+            G.DrawString("Pendiente de pago a fecha " & Today.ToString(Formato.FechaCorta) & ": " & (CAB.TOTAL - CAB.Pagado).ToString(Formato.Decimales), FontCliente, Brushes.Black, Xini + 5, Yini + 255)
         End If
     End Sub
     '

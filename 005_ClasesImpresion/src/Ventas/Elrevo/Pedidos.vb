@@ -255,10 +255,10 @@ Namespace Ventas.Elrevo
                     End If
 
                     Y += Alto
-                    ' A line that ends at or past 216 mm (Xini + 220 with Xini = -4) closes the
+                    ' A line that ends at or past 215 mm (Yini + 220 with Yini = -5) closes the
                     ' page. The cursor is advanced here because the Return skips the MoveNext at
                     ' the bottom of the loop.
-                    If Y >= (Xini + 220) Then
+                    If Y >= (Yini + 220) Then
                         LIN.MoverSiguiente()
 
                         ' If that line was the last one, the tax block and totals go on this page

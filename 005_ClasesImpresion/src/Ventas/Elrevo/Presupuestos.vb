@@ -157,29 +157,29 @@ Public Class Presupuestos
 
         ' Line height comes from measuring sample text in the font, not from the field value.
         TamFuente = G.MeasureString("HOLA", FontT)
-        G.DrawString(EMP.NombreComercial, FontT, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.NombreComercial, FontT, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", Font)
-        G.DrawString(EMP.RazonSocial, Font, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.RazonSocial, Font, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", Font)
-        G.DrawString(EMP.CIF, Font, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
-        Y = Y + TamFuente.Height
-
-
-        TamFuente = G.MeasureString("HOLA", Font)
-        G.DrawString(EMP.Direccion, Font, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CIF, Font, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
 
         TamFuente = G.MeasureString("HOLA", Font)
-        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, Font, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.Direccion, Font, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
+        Y = Y + TamFuente.Height
+
+
+        TamFuente = G.MeasureString("HOLA", Font)
+        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, Font, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", Font)
-        G.DrawString(PROVINCIAS.Descripcion, Font, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+        G.DrawString(PROVINCIAS.Descripcion, Font, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
     End Sub
@@ -338,8 +338,8 @@ Public Class Presupuestos
                     yIM = yIM + TamFuente.Height
                 End If
 
-                ' Page break once the position reaches 216 mm (Xini + 220).
-                If yIM >= Xini + 220 Then
+                ' Page break once the position reaches 215 mm (Yini + 220).
+                If yIM >= Yini + 220 Then
                     ' The cursor is advanced before returning, so the next page starts at the
                     ' following line. If that was the last line, the footer goes on this page
                     ' instead.

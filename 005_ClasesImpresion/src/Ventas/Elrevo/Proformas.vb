@@ -140,27 +140,27 @@ Public Class Proformas
 
         ' The sample text is measured only to get the line height for this font.
         TamFuente = G.MeasureString("HOLA", F2)
-        G.DrawString(EMP.NombreComercial, F2, Brushes.Black, New RectangleF(X, Y, TamX, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.NombreComercial, F2, Brushes.Black, New RectangleF(X, Y, TamX, TamFuente.Height), FormatoT)
         Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", F)
-        G.DrawString(EMP.RazonSocial, F, Brushes.Black, New RectangleF(X, Y, TamX, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.RazonSocial, F, Brushes.Black, New RectangleF(X, Y, TamX, TamFuente.Height), FormatoT)
         Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", F)
-        G.DrawString(EMP.CIF, F, Brushes.Black, New RectangleF(X, Y, TamX, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CIF, F, Brushes.Black, New RectangleF(X, Y, TamX, TamFuente.Height), FormatoT)
         Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", F)
-        G.DrawString(EMP.Direccion, F, Brushes.Black, New RectangleF(X, Y, TamX, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.Direccion, F, Brushes.Black, New RectangleF(X, Y, TamX, TamFuente.Height), FormatoT)
         Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", F)
-        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, F, Brushes.Black, New RectangleF(X, Y, TamX, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, F, Brushes.Black, New RectangleF(X, Y, TamX, TamFuente.Height), FormatoT)
         Y += TamFuente.Height
 
         TamFuente = G.MeasureString("HOLA", F)
-        G.DrawString(PROVINCIAS.Descripcion, F, Brushes.Black, New RectangleF(X, Y, TamX, Y + TamFuente.Height), FormatoT)
+        G.DrawString(PROVINCIAS.Descripcion, F, Brushes.Black, New RectangleF(X, Y, TamX, TamFuente.Height), FormatoT)
         Y += TamFuente.Height
 
     End Sub
@@ -174,7 +174,7 @@ Public Class Proformas
 
     End Sub
     Private Sub ImprimirPIE(ByRef G As Graphics)
-        Dim R As TablasAPP.JR.Tablas.Presupuestos_Lin
+        Dim R As TablasAPP.JR.Tablas.FacturasProforma_Lin
         Dim Base As Decimal
         Dim Y As Integer
 
@@ -216,7 +216,7 @@ Public Class Proformas
         Base = 0
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("H", FontLin1)
-        R = New TablasAPP.JR.Tablas.Presupuestos_Lin
+        R = New TablasAPP.JR.Tablas.FacturasProforma_Lin
         ' Each record returned adds one row of base, rate and amount, stepping down from 238 mm,
         ' just below the separator drawn in ImprimirRayadoInferior.
         If R.CalcularIVASBASES(CAB.CodProforma) Then
@@ -343,6 +343,7 @@ Public Class Proformas
     Public Sub Imprimir(ByVal Identificador As String, ByVal Copias As Integer, ByVal VP As Boolean, ByVal Impresora As String)
         ' An empty printer name leaves the printer already set on the document unchanged.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
         ' All records must be loaded before printing starts, because the page handler reads them
         ' directly.
         PLANTILLA.BuscarPorCP(Globales.PlantillaSel)

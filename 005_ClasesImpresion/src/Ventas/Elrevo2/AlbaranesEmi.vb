@@ -241,8 +241,9 @@ Public Class AlbaranesEmi
 
         If VP Then
             Me.ImprimiendoVP = True
-            Dim W As New TfrmVistaPrevia(Me.Imp)
-            W.ShowDialog()
+            Using W As New TfrmVistaPrevia(Me.Imp)
+                W.ShowDialog()
+            End Using
         Else
             Me.ImprimiendoVP = False
             Me.Imp.Print()

@@ -91,7 +91,7 @@ Public Class Facturas
     Private Sub ImprimirRayado(ByRef G As Graphics)
 
         'Logo
-        If PLANTILLA.LogoTipo_Imprimir Then
+        If PLANTILLA.LogoTipo_Imprimir OrElse pImprimirLogo Then
             Try
                 ' Any failure drawing the logo is ignored, so the page still prints without it.
                 G.DrawImage(EMP.Factura_Logo, New RectangleF(PLANTILLA.LogoTipo_XY.X, PLANTILLA.LogoTipo_XY.Y, PLANTILLA.LogoTipo_AA.Width, PLANTILLA.LogoTipo_AA.Height))
@@ -258,7 +258,9 @@ Public Class Facturas
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("F", FontDatosDoc)
 
-        G.DrawString("Factura Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 48)
+        Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Factura Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontNumero, Brushes.Black, Xini + 90, 48)
+        End Using
     End Sub
 
     ''' <summary>

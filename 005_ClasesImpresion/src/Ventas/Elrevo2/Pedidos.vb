@@ -191,8 +191,8 @@ Public Class Pedidos
                     G.DrawString(LIN.BaseImponible.ToString(Formato.Decimales), FontLin2, Brushes.Black, New RectangleF(Xini + 178, Alto, 20, TamFuente.Height), FormatoT) 'importe
                 End If
                 Alto += TamaLin
-                ' The page closes once the next line would start at or below 216 mm (Xini + 220).
-                If Alto >= Xini + 220 Then
+                ' The page closes once the next line would start at or below 215 mm (Yini + 220).
+                If Alto >= Yini + 220 Then
                     ' The cursor moves past the line just drawn so the next page starts on the
                     ' following line, because the MoverSiguiente below is skipped.
                     LIN.MoverSiguiente()
@@ -217,6 +217,7 @@ Public Class Pedidos
         ' An empty name keeps the default printer, and Impresora must not be Nothing because of
         ' .Length.
         If Impresora.Length > 0 Then Imp.PrinterSettings.PrinterName = Impresora
+        If Copias > 0 Then Imp.PrinterSettings.Copies = CShort(Copias)
         ' The header must load before the customer, since CodCliente comes from it, and all three
         ' records must be loaded before any page is drawn.
         CAB.BuscarPorCP(Identificador)
@@ -227,8 +228,9 @@ Public Class Pedidos
             ' The flag must be set before the preview starts, because the last page uses it to
             ' rewind LIN.
             ImprimiendoVP = True
-            Dim V As New TfrmVistaPrevia(Imp)
-            V.ShowDialog()
+            Using V As New TfrmVistaPrevia(Imp)
+                V.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()

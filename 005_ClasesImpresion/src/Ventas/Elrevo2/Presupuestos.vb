@@ -93,14 +93,12 @@ Public Class Presupuestos
         Dim CodigoBarras As C1BarCode = CodigosB
         ' One barcode object is reused; its image is drawn after each change of Text, so each
         ' image shows the current value.
-        CodigoBarras.CodeType = C1.Win.C1BarCode.CodeTypeEnum.Code128C
+        CodigoBarras.CodeType = C1.Win.C1BarCode.CodeTypeEnum.Code128
         CodigoBarras.Text = CAB.CodPresupuesto
         CodigoBarras.ShowText = False
         G.DrawImage(CodigoBarras.Image, Xini + 15, Yini + 60, 45, 8)
-        CodigoBarras.CodeType = C1.Win.C1BarCode.CodeTypeEnum.Code128
         CodigoBarras.Text = CAB.Fecha
         G.DrawImage(CodigoBarras.Image, Xini + 15, Yini + 73, 45, 8)
-        CodigoBarras.CodeType = C1.Win.C1BarCode.CodeTypeEnum.Code128C
         CodigoBarras.Text = CAB.CodCliente
         G.DrawImage(CodigoBarras.Image, Xini + 15, Yini + 86, 45, 8)
 
@@ -336,8 +334,9 @@ Public Class Presupuestos
         If VP = True Then
             ' Set before printing starts, because PrintPage reads it on the last page.
             ImprimiendoVP = True
-            Dim FV As New FormsBase.TfrmVistaPrevia(Imp)
-            FV.ShowDialog()
+            Using FV As New FormsBase.TfrmVistaPrevia(Imp)
+                FV.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()

@@ -131,27 +131,27 @@ Namespace Ventas.Elrevo2
             ' The height of a sample string is used as the line advance, so every row steps by the
             ' font height regardless of its content.
             TamFuente = G.MeasureString("HOLA", F2)
-            G.DrawString(EMP.NombreComercial, F2, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.NombreComercial, F2, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
             Y += TamFuente.Height
 
             TamFuente = G.MeasureString("HOLA", F1)
-            G.DrawString(EMP.RazonSocial, F1, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.RazonSocial, F1, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
             Y += TamFuente.Height
 
             TamFuente = G.MeasureString("HOLA", F1)
-            G.DrawString(EMP.CIF, F1, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.CIF, F1, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
             Y += TamFuente.Height
 
             TamFuente = G.MeasureString("HOLA", F1)
-            G.DrawString(EMP.Direccion, F1, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.Direccion, F1, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
             Y += TamFuente.Height
 
             TamFuente = G.MeasureString("HOLA", F1)
-            G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, F1, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, F1, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
             Y += TamFuente.Height
 
             TamFuente = G.MeasureString("HOLA", F1)
-            G.DrawString(PROVINCIAS.Descripcion, F1, Brushes.Black, New RectangleF(X, Y, Ancho, Y + TamFuente.Height), FormatoT)
+            G.DrawString(PROVINCIAS.Descripcion, F1, Brushes.Black, New RectangleF(X, Y, Ancho, TamFuente.Height), FormatoT)
             Y += TamFuente.Height
         End Sub
 
@@ -209,7 +209,7 @@ Namespace Ventas.Elrevo2
             FormatoT.Alignment = StringAlignment.Far
             ''IDEM PARA EL CALCULO DEL IVA POR BASE IMPPONIBLE
             TamFuente = G.MeasureString("H", FontLin1)
-            Dim LIV As Presupuestos_Lin = New Presupuestos_Lin
+            Dim LIV As FacturasProforma_Lin = New FacturasProforma_Lin
             If LIV.CalcularIVASBASES(CAB.CodProforma) Then
                 While Not LIV.EOF
                     TBase = Convert.ToDecimal(LIV.CampoPorNombre("Base"))

@@ -77,7 +77,7 @@ Partial Public Class Facturas
 	Private Sub ImprimirRayado(ByRef G As Graphics)
 		'Dibujamos el rayado necesario en el documento
 		Dim Ancho As Integer
-		If PLANTILLA.LogoTipo_Imprimir Then
+		If PLANTILLA.LogoTipo_Imprimir OrElse pImprimirLogo Then
 			Try
 				' Any exception while drawing the logo is ignored so the rest of the page still
 				' prints.
@@ -196,10 +196,10 @@ Partial Public Class Facturas
 		Using FuenteObs As New System.Drawing.Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
 			G.DrawString("Observaciones: " & CAB.Observaciones, FuenteObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
 		End Using
-		If PLANTILLA.FormaPago_Imprimir AndAlso FP.BuscarPorCP(CAB.FormaDePago) Then G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, 5, 250)
+		If PLANTILLA.FormaPago_Imprimir AndAlso FP.BuscarPorCP(CAB.FormaDePago) Then G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, Xini + 5, Yini + 250)
 		' Pending is the total minus the amount paid, dated with today's date rather than the
 		' invoice date. For example, 121.00 - 50.00 prints 71.00.
-		If PLANTILLA.PendientePago_Imprimir Then G.DrawString("Pendiente de pago a fecha " & Today.ToString(FechaCorta) & ": " & (CAB.TOTAL - CAB.Pagado).ToString(Decimales), FontCliente, Brushes.Black, 5, 255)
+		If PLANTILLA.PendientePago_Imprimir Then G.DrawString("Pendiente de pago a fecha " & Today.ToString(FechaCorta) & ": " & (CAB.TOTAL - CAB.Pagado).ToString(Decimales), FontCliente, Brushes.Black, Xini + 5, Yini + 255)
 	End Sub
 	Private Sub ImprimirDatosCliente(ByRef G As Graphics)
 		Dim Xfinal As Integer
@@ -313,8 +313,9 @@ Partial Public Class Facturas
 			' Set before the preview opens so that ImprimirPagina reloads the lines at the end of
 			' the document.
 			ImprimiendoVP = True
-			Dim VI As New FormsBase.TfrmVistaPrevia(Imp)
-			VI.ShowDialog()
+			Using VI As New FormsBase.TfrmVistaPrevia(Imp)
+				VI.ShowDialog()
+			End Using
 		Else
 			ImprimiendoVP = False
 			Imp.Print()

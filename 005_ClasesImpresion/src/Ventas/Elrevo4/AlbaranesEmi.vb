@@ -316,8 +316,9 @@ Namespace Ventas.Elrevo4
             If VP Then
                 ' This flag tells the page handler to reload the lines after the last page.
                 ImprimiendoVP = True
-                Dim VistaPrevia As New TfrmVistaPrevia(Me.Imp)
-                VistaPrevia.ShowDialog()
+                Using VistaPrevia As New TfrmVistaPrevia(Me.Imp)
+                    VistaPrevia.ShowDialog()
+                End Using
             Else
                 ImprimiendoVP = False
                 Me.Imp.Print()

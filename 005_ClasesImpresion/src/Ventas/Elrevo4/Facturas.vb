@@ -112,22 +112,22 @@ Public Class Facturas
         ' "HOLA" is measured only to get the row height of the font. Each company row moves Y down
         ' by that height.
         TamFuente = G.MeasureString("HOLA", FuenteLogo)
-        G.DrawString(EMP.NombreComercial, FuenteLogo, Brushes.Black, New RectangleF(X, Y, AnchoCol, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.NombreComercial, FuenteLogo, Brushes.Black, New RectangleF(X, Y, AnchoCol, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", Fuente)
-        G.DrawString(EMP.RazonSocial, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.RazonSocial, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", Fuente)
-        G.DrawString(EMP.CIF, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CIF, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", Fuente)
-        G.DrawString(EMP.Direccion, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.Direccion, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", Fuente)
-        G.DrawString(EMP.CodigoPostal + " " + POBLACIONES.Poblacion, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, Y + TamFuente.Height), FormatoT)
+        G.DrawString(EMP.CodigoPostal + " " + POBLACIONES.Poblacion, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
         TamFuente = G.MeasureString("HOLA", Fuente)
-        G.DrawString(PROVINCIAS.Descripcion, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, Y + TamFuente.Height), FormatoT)
+        G.DrawString(PROVINCIAS.Descripcion, Fuente, Brushes.Black, New RectangleF(X, Y, AnchoCol, TamFuente.Height), FormatoT)
         Y = Y + TamFuente.Height
 
 
@@ -202,17 +202,15 @@ Public Class Facturas
 
         If PLANTILLA.FormaPago_Imprimir Then
             If FP.BuscarPorCP(CAB.FormaDePago) Then
-                ' These positions are fixed from the page origin and do not move with the template
-                ' margins.
-                G.DrawString("Forma de pago: ", FontCliente, Brushes.Black, 5, 245)
-                G.DrawString(FP.Descripcion, FontCliente, Brushes.Black, 5, 250)
+                G.DrawString("Forma de pago: ", FontCliente, Brushes.Black, Xini + 5, Yini + 245)
+                G.DrawString(FP.Descripcion, FontCliente, Brushes.Black, Xini + 5, Yini + 250)
             End If
         End If
 
         If PLANTILLA.PendientePago_Imprimir Then
             ' The unpaid amount is dated with today's date, not the invoice date. For example, a
             ' TOTAL of 121.00 with 50.00 paid prints 71.00.
-            G.DrawString("Pendiente de pago a fecha " + Date.Today.ToString(FormsBase.Formato.FechaCorta) + ": " + (CAB.TOTAL - CAB.Pagado).ToString(FormsBase.Formato.Decimales), FontCliente, Brushes.Black, 5, 255)
+            G.DrawString("Pendiente de pago a fecha " + Date.Today.ToString(FormsBase.Formato.FechaCorta) + ": " + (CAB.TOTAL - CAB.Pagado).ToString(FormsBase.Formato.Decimales), FontCliente, Brushes.Black, Xini + 5, Yini + 255)
         End If
 
     End Sub

@@ -121,7 +121,7 @@ Public Class Pedidos
         ' The height is measured again because TamFuente still holds the FontTOT height from the
         ' totals above.
         TamFuente = G.MeasureString("H", FontLin1)
-        Dim PresupLin As New TablasAPP.JR.Tablas.Presupuestos_Lin
+        Dim PresupLin As New TablasAPP.JR.Tablas.Pedidos_Lin
         If PresupLin.CalcularIVASBASES(CAB.CodPedido) Then
             Do Until PresupLin.EOF
                 B = CType(PresupLin.CampoPorNombre("Base"), Decimal)

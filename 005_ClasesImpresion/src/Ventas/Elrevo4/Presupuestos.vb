@@ -265,7 +265,9 @@ Public Class Presupuestos
 
         '** IMPRIME EL NUMERO DE PRESUPUESTO Y FECHA **
         TamFuente = G.MeasureString("F", FontDatosDoc)
-        G.DrawString("Presupuesto Nº " + CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) + "  Fecha: " + CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 48)
+        Using FontNumero As New Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Presupuesto Nº " + CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) + "  Fecha: " + CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontNumero, Brushes.Black, Xini + 90, 48)
+        End Using
     End Sub
 
     ''' <summary>
@@ -355,8 +357,9 @@ Public Class Presupuestos
         If VP = True Then
             ImprimiendoVP = True
             ' The preview renders through Imp, which raises the same PrintPage handler.
-            Dim VentanaV As New FormsBase.TfrmVistaPrevia(Imp)
-            VentanaV.ShowDialog()
+            Using VentanaV As New FormsBase.TfrmVistaPrevia(Imp)
+                VentanaV.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()

@@ -140,25 +140,25 @@ Namespace Ventas.Elrevo4
             ' Measuring "HOLA" gives one line height for the font. Each company line moves down by
             ' that height.
             TamFuente = G.MeasureString("HOLA", FontNombreComercialEmpresa)
-            G.DrawString(EMP.NombreComercial, FontNombreComercialEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, YDireccionEmpresa + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.NombreComercial, FontNombreComercialEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, TamFuente.Height), FormatoT)
 
             YDireccionEmpresa = YDireccionEmpresa + TamFuente.Height
             TamFuente = G.MeasureString("HOLA", FontNombreEmpresa)
-            G.DrawString(EMP.RazonSocial, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, YDireccionEmpresa + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.RazonSocial, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, TamFuente.Height), FormatoT)
 
 
             YDireccionEmpresa = YDireccionEmpresa + TamFuente.Height
             TamFuente = G.MeasureString("HOLA", FontNombreEmpresa)
-            G.DrawString(EMP.CIF, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, YDireccionEmpresa + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.CIF, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, TamFuente.Height), FormatoT)
             YDireccionEmpresa = YDireccionEmpresa + TamFuente.Height
             TamFuente = G.MeasureString("HOLA", FontNombreEmpresa)
-            G.DrawString(EMP.Direccion, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, YDireccionEmpresa + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.Direccion, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, TamFuente.Height), FormatoT)
             YDireccionEmpresa = YDireccionEmpresa + TamFuente.Height
             TamFuente = G.MeasureString("HOLA", FontNombreEmpresa)
-            G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, YDireccionEmpresa + TamFuente.Height), FormatoT)
+            G.DrawString(EMP.CodigoPostal & " " & POBLACIONES.Poblacion, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, TamFuente.Height), FormatoT)
             YDireccionEmpresa = YDireccionEmpresa + TamFuente.Height
             TamFuente = G.MeasureString("HOLA", FontNombreEmpresa)
-            G.DrawString(PROVINCIAS.Descripcion, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, YDireccionEmpresa + TamFuente.Height), FormatoT)
+            G.DrawString(PROVINCIAS.Descripcion, FontNombreEmpresa, Brushes.Black, New RectangleF(XDireccionEmpresa, YDireccionEmpresa, AnchoDireccionEmpresa, TamFuente.Height), FormatoT)
             YDireccionEmpresa = YDireccionEmpresa + TamFuente.Height
         End Sub
 
@@ -223,7 +223,7 @@ Namespace Ventas.Elrevo4
             TamFuente = G.MeasureString("H", FontLin1)
             ' The VAT breakdown comes from CalcularIVASBASES, one row per result record. Rows
             ' stack down from Y 233 (Yini + 238) by one FontLin1 line each.
-            Dim TmpLin As New TablasAPP.JR.Tablas.Presupuestos_Lin
+            Dim TmpLin As New TablasAPP.JR.Tablas.FacturasProforma_Lin
 
             If TmpLin.CalcularIVASBASES(CAB.CodProforma) Then
                 While Not TmpLin.EOF
@@ -344,8 +344,8 @@ Namespace Ventas.Elrevo4
                     End If
 
 
-                    ' The page is full once Posy reaches 216 mm (-4 + 220).
-                    If Posy >= Xini + 220 Then
+                    ' The page is full once Posy reaches 215 mm (-5 + 220).
+                    If Posy >= Yini + 220 Then
                         ' Advances before returning so the next page starts on the following line.
                         ' If nothing follows, the footer goes on this page instead of an empty
                         ' extra page.
@@ -392,9 +392,10 @@ Namespace Ventas.Elrevo4
             ' reload the lines so the document can render again.
             If VP Then
                 ImprimiendoVP = True
-                Dim VP1 As New FormsBase.TfrmVistaPrevia(Imp)
+                Using VP1 As New FormsBase.TfrmVistaPrevia(Imp)
 
-                VP1.ShowDialog()
+                    VP1.ShowDialog()
+                End Using
             Else
                 ImprimiendoVP = False
 

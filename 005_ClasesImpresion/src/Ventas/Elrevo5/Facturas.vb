@@ -91,7 +91,7 @@ Public Class Facturas
 
     Private Sub ImprimirRayado(ByRef G As System.Drawing.Graphics)
         Dim ancho As Integer : Dim fuente, Fuente2 As Font, Lapiz As Pen
-        If PLANTILLA.LogoTipo_Imprimir Then
+        If PLANTILLA.LogoTipo_Imprimir OrElse pImprimirLogo Then
             Try
                 ' Any error while drawing the logo is ignored, so the page still prints without
                 ' it.
@@ -204,19 +204,20 @@ Public Class Facturas
                 RS.MoverSiguiente()
             Loop
         End If
-        G.DrawString("Observaciones: " & CAB.Observaciones, New System.Drawing.Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+        Using FontObs As New System.Drawing.Font("MS SANS SERIF", 8, FontStyle.Regular, GraphicsUnit.Point)
+            G.DrawString("Observaciones: " & CAB.Observaciones, FontObs, Brushes.Black, New RectangleF(Xini + 16, Yini + 220, 190, 10))
+        End Using
         If PLANTILLA.FormaPago_Imprimir Then
             If FP.BuscarPorCP(CAB.FormaDePago) Then
                 ' Prints nothing if the payment method code is not found.
-                G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, 5, 250)
+                G.DrawString("Forma de pago: " & FP.Descripcion, FontCliente, Brushes.Black, Xini + 5, Yini + 250)
             End If
         End If
 
         If PLANTILLA.PendientePago_Imprimir Then
             ' The outstanding amount is TOTAL minus Pagado, dated today rather than with the
-            ' invoice date. For example, 121,00 total with 50,00 paid shows 71,00. It uses fixed
-            ' page coordinates that do not follow the template margins.
-            G.DrawString("Pendiente de pago a fecha " & Date.Today.ToString(FormsBase.Formato.FechaCorta) & ": " & (CAB.TOTAL - CAB.Pagado).ToString(Formato.Decimales), FontCliente, Brushes.Black, 5, 255)
+            ' invoice date. For example, 121,00 total with 50,00 paid shows 71,00.
+            G.DrawString("Pendiente de pago a fecha " & Date.Today.ToString(FormsBase.Formato.FechaCorta) & ": " & (CAB.TOTAL - CAB.Pagado).ToString(Formato.Decimales), FontCliente, Brushes.Black, Xini + 5, Yini + 255)
         End If
 
 
@@ -252,7 +253,9 @@ Public Class Facturas
         ' The number and date use the formats chosen in the template.
         FormatoT = New StringFormat : FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("F", FontDatosDoc)
-        G.DrawString("Factura Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), New System.Drawing.Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, Xini + 90, 52)
+        Using FontNumero As New System.Drawing.Font("MS SANS SERIF", 12, FontStyle.Bold, GraphicsUnit.Point)
+            G.DrawString("Factura Nº " & CAB.NumeroFormateado(PLANTILLA.NumeroFactura_Formato) & "  Fecha: " & CAB.FechaFormateada(PLANTILLA.Fecha_Factura_Formato), FontNumero, Brushes.Black, Xini + 90, 52)
+        End Using
 
     End Sub
 
@@ -362,9 +365,9 @@ Public Class Facturas
             ' This is set before the preview opens so that the last page repositions LIN for the
             ' next rendering.
             ImprimiendoVP = True
-            Dim Vista As TfrmVistaPrevia
-            Vista = New TfrmVistaPrevia(Imp)
-            Vista.ShowDialog()
+            Using Vista As New TfrmVistaPrevia(Imp)
+                Vista.ShowDialog()
+            End Using
         Else
             ImprimiendoVP = False
             Imp.Print()
