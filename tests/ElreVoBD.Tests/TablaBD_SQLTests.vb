@@ -64,8 +64,22 @@ Public Class TablaBD_SQLTests
         Assert.True(otra.BuscarPorCP("PAC0000001"))
         Assert.Equal("Ana María", otra.CampoPorNombre("Nombre"))
         Assert.Equal(13.25D, CDec(otra.CampoPorNombre("Importe")))
-        otra.Eliminar()
+        Assert.True(otra.Eliminar())
         Assert.False(t.BuscarPorCP("PAC0000001"))
+    End Sub
+
+    ' A bit column is searched as 0/1, and a decimal keeps its point under a comma culture.
+    <Fact>
+    Public Sub L1_BuscaPorBooleanoYPorDecimalEnCulturaConComa()
+        NuevoCliente("PAC0000001", "Ana", Date.Today)
+        Assert.True(New TablaPrueba("Clientes").Buscar("Bloqueado", False))
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Try
+            Assert.True(New TablaPrueba("Clientes").Buscar("Importe", 12.5D))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
     End Sub
 
     <Fact>

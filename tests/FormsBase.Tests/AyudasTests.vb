@@ -31,6 +31,7 @@ Public Class AyudasTests
         Assert.Equal(20D, Margenes.CalculaIncremento(80D, 25D))
         Assert.Equal(25D, Margenes.CalculaMargen(80D, 20D))
         Assert.Equal(25D, Porcentajes.CalculaPorcentaje(200D, 50D))
+        Assert.Equal(50D, Porcentajes.CalculaPorcentaje(100000000, 50000000))
         Assert.Equal(2.35D, Monedas.Redondear(2.345D, 2))
         Assert.Equal(100D, Monedas.Euros(16639))
         Assert.Equal(16639, Monedas.Pesetas(100D))
@@ -62,6 +63,9 @@ Public Class AyudasTests
         Assert.Equal(New Size(200, 67), FuncionesImagen.TamañoProporcional(New Size(1000, 333), New Size(200, 200)))
         Using img As Image = FuncionesImagen.ReducirProporcional(New Bitmap(400, 800), New Size(100, 100))
             Assert.Equal(New Size(50, 100), img.Size)
+        End Using
+        Using img As Image = FuncionesImagen.ReducirProporcional(New Bitmap(100, 100), New Size(200, 80), True)
+            Assert.Equal(New Size(80, 80), img.Size)
         End Using
         Assert.True(Funciones.Validar.CuentaEMail("pepe@empresa.com"))
         Assert.False(Funciones.Validar.CuentaEMail("pepe.empresa.com"))

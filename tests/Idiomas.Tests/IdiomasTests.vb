@@ -26,6 +26,10 @@ Public Class IdiomasTests
         Assert.Equal("Palabra sin traducir", t.ObtenerCadena("Palabra sin traducir"))
         Assert.Equal("", t.ObtenerCadena(""))
         Assert.Null(t.ObtenerFrase("_FraseQueNoExiste"))
+        Assert.Equal("[dd/mm]", t.ObtenerCadena("[dd/mm]"))
+        Dim ingles As New Formularios(NombresIdiomas.INGLES)
+        Assert.Equal("Ver", ingles.ObtenerCadena("Ver"))
+        Assert.Null(ingles.ObtenerFrase("_SiContinuaLasModificacionesSePerderan"))
     End Sub
 
     ' Every key a designer names has its text, in every language (a missing one would show the key

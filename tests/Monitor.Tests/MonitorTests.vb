@@ -31,9 +31,10 @@ Public Class MonitorTests
 
     ' Activates a watcher on the rules (hook only: the polling timer never ticks), opens the
     ' dialog and returns the posted message count, its wParam and the unknown-dialog reports.
-    Private Shared Function Vigilar(regla As KnownDialog, titulo As String, texto As String, ByRef wParam As Integer) As Integer
+    Private Shared Function Vigilar(regla As KnownDialog, titulo As String, texto As String, ByRef wParam As Integer, Optional otra As KnownDialog = Nothing) As Integer
         Dim w As New DialogWatcher With {.TimerDelay = -1}
         If regla IsNot Nothing Then w.KnownDialogList.Items.Add(regla)
+        If otra IsNot Nothing Then w.KnownDialogList.Items.Add(otra)
         Dim desconocidos As Integer = 0
         AddHandler w.UnknownDialogDetected, Sub(via, d) desconocidos += 1
         w.Activate()
@@ -51,6 +52,10 @@ Public Class MonitorTests
         r.RespondWithControlIdOfText = "&No"
         Dim wParam As Integer
         Assert.Equal(10, Vigilar(r, "Guardar", "¿Guardar los cambios?", wParam))
+        Assert.Equal(7, wParam)
+        ' a later rule of the same title whose text does not match leaves the answer to this one
+        wParam = 0
+        Assert.Equal(10, Vigilar(r, "Guardar", "¿Guardar los cambios?", wParam, Regla("Guardar", "Otro texto", KnownDialog.KnownDialogResponse.PostMessage)))
         Assert.Equal(7, wParam)
     End Sub
 
@@ -143,5 +148,15 @@ Public Class MonitorTests
         Assert.Equal({"Uno", "Dos"}, r.TextList.ToArray())
         Assert.Equal(KnownDialog.KnownDialogResponse.PostMessage, r.Action)
         Assert.Equal(6, r.RespondWithConsistantControlId)
+        ' Cancel leaves the rule as it was
+        Using f As New DialogRule(r)
+            f.Show()
+            Dim c = Function(nombre As String) f.Controls.Find(nombre, True)(0)
+            CType(c("chkRuleIsEnabled"), CheckBox).Checked = False
+            c("cboAction").Text = "Ignore"
+            CType(c("cmdCancel"), Button).PerformClick()
+        End Using
+        Assert.True(r.Enabled)
+        Assert.Equal(KnownDialog.KnownDialogResponse.PostMessage, r.Action)
     End Sub
 End Class

@@ -45,4 +45,22 @@ Public Class Textbox3Tests
             Thread.CurrentThread.CurrentCulture = cultura
         End Try
     End Sub
+
+    ' Where the separator is a point, a second point is refused, so the number still reads.
+    <Fact>
+    Public Sub L13_Textbox3_UnSoloPuntoDondeElSeparadorEsPunto()
+        Dim cultura = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+        Try
+            Using f As New Form
+                Dim caja As New Caja3 With {.Numeros = Textbox3.TiposEntrada.Numeros}
+                f.Controls.Add(caja)
+                f.Show()
+                caja.Teclear("1.5.2")
+                Assert.Equal("1.52", caja.Text)
+            End Using
+        Finally
+            Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+    End Sub
 End Class

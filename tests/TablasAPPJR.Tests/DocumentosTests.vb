@@ -1,5 +1,6 @@
 ' L37-L41 on a restored IFISIO through the SQL Server stand-in: sales documents, purchasing and expenses, stock,
 ' cash sessions, session vouchers. Each class gets its own copy of the databases (BaseDatos).
+Imports ElreVo.BD
 
 <Collection("BaseDatos")>
 Public Class FacturasTests
@@ -116,6 +117,13 @@ Public Class ExistenciasTests
         Dim todas As New Almacenes_Existencias()
         Assert.True(todas.SeleccionarExistencias("00001"))
         Assert.Equal(1, todas.NumRegistros())
+        ' the movements listing keeps to its date range
+        Nueva(New Almacenes(), "CodAlmacen", "00009", "DescripcionAlmacen", "Pasillo")
+        For n As Integer = 1 To 2
+            Nueva(New Almacenes_EST(), "CodAlmacen", "00009", "Linea", n, "Producto", "0000000001", "Cantidad", 1.0, "Fecha", New Date(2024, 2 * n + 1, 5), "Tipo", "E")
+        Next
+        Dim marzo As New TablaBD_SQL(FuncionesBD.ConexionSQL, Almacenes_EST.SQL_Listado("00009", New Date(2024, 3, 1), New Date(2024, 3, 31), "E", "", ""))
+        Assert.Equal(1, marzo.NumRegistros())
     End Sub
 End Class
 
@@ -153,6 +161,7 @@ Public Class BonosTests
         Nueva(New Bonos(), "CodBono", 1, "Descripcion", "10 SESIONES", "Fecha", Date.Today, "FechaCaducidad", Date.Today.AddDays(90),
               "Caduca", True, "NumeroSesiones", 10.0, "SesionesUsadas", 0.0, "Precio", 120D, "Pagado", 0D, "CodPaciente", "PAC0000001")
         Nueva(New TiposBono(), "CodTipoBono", "5", "Descripcion", "5 SESIONES", "DiasValidez", 30, "Caduca", True, "NumSesiones", 5.0, "Precio", 50D)
+        Assert.True(New TablaBD_SQL(FuncionesBD.ConexionSQL, TiposBono.SQL_Listado()).NumRegistros() > 0)
         Dim usos As New Bonos_Usos()
         Assert.Equal(1, usos.AñadirUso(1, Date.Today, "PAC0000001", 7, 1.0))
         Assert.Equal(2, New Bonos_Usos().AñadirUso(1, Date.Today, "PAC0000001", 8, 1.5))

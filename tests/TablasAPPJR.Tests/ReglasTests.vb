@@ -32,6 +32,9 @@ Public Class ReglasDocumentosTests
         ' a customer who pays on the 15th: both due dates move on to the next 15th
         Factura("012024A00002", "CON0000002", 15).CrearVencimientos("012024A00002", "3060", 0)
         Assert.Equal("60.50@0415 60.50@0515", Vencimientos("012024A00002"))
+        ' on the 31st: in a 30-day month the last day
+        Factura("012024A00004", "CON0000004", 31).CrearVencimientos("012024A00004", "3060", 0)
+        Assert.Equal("60.50@0430 60.50@0531", Vencimientos("012024A00004"))
         ' no instalments: one collection for the whole amount, collected today
         Factura("012024A00003", "CON0000003", 0).CrearVencimientos("012024A00003", "CONT", 0)
         Assert.Equal("121.00@" & Date.Today.ToString("MMdd") & "C", Vencimientos("012024A00003"))
@@ -88,6 +91,8 @@ Public Class ReglasAgendaTests
         Dim huecos = Citas.HorasParaCitas(lunes, lunes.AddHours(9), lunes.AddHours(14), 30, "001", 1)
         Assert.Equal({lunes.AddHours(13), lunes.AddHours(13.5)}, huecos.Skip(1).Select(Function(h) h.Inicio).ToArray())
         Assert.Equal(4, Citas.HorasParaCitas(lunes, lunes.AddHours(16), lunes.AddHours(18), 30, "001", 1).Length - 1)
+        ' no slot that would end after the range
+        Assert.Equal(2, Citas.HorasParaCitas(lunes, lunes.AddHours(16), lunes.AddMinutes(16 * 60 + 80), 30, "001", 1).Length - 1)
     End Sub
 End Class
 

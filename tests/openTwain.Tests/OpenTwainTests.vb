@@ -72,6 +72,13 @@ Public Class OpenTwainTests
             Assert.Equal(64, b.Width)
         End Using
         Assert.Equal(3S, tw.TwState)
+        ' a profile without a transfer mechanism (a new default one) still gets its page
+        listo = False
+        p.TransferMech = ""
+        Assert.True(tw.Acquire(p, False))
+        Bombear(Function() listo)
+        Assert.Single(tw.Images)
+        Assert.Equal(3S, tw.TwState)
     End Sub
 
     <Fact>
