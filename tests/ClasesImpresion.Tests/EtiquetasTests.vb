@@ -26,6 +26,9 @@ Public Class EtiquetasTests
                         Paginas(Sub() imp.EtiquetaProveedor("PRO001", 1, False, Impresora, Etiqueta, 10)).Single())
         Assert.Contains("Asesoria Mar Avenida del Puerto 9 46001 Valencia",
                         Paginas(Sub() imp.EtiquetaAcreedor("ACR001", 1, False, Impresora, Etiqueta, 10)).Single())
+        ' the label's own paper size, 62 x 29 mm, reaches the printer
+        Dim ultimo = New IO.DirectoryInfo(IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")).GetFiles("*.pdf").OrderBy(Function(f) f.LastWriteTime).Last()
+        Assert.Contains("175 x 82 pts", Ejecutar("pdfinfo", """" & ultimo.FullName & """"))
     End Sub
 
     <Fact>

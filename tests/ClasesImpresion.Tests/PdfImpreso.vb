@@ -24,7 +24,7 @@ Module PdfImpreso
         Throw New TimeoutException("the printer " & Impresora & " wrote no PDF")
     End Function
 
-    Private Function Ejecutar(programa As String, argumentos As String) As String
+    Function Ejecutar(programa As String, argumentos As String) As String
         Dim psi As New ProcessStartInfo(programa, argumentos) With {.RedirectStandardOutput = True, .UseShellExecute = False}
         Using p = Process.Start(psi)
             Dim salida = p.StandardOutput.ReadToEnd()
