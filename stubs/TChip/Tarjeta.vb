@@ -1,5 +1,5 @@
 ' Stand-in for the TChip chip-card reader library (not served by any registry), written from its
-' callers (011 Tarjetas/Tarjetas.vb, Tarjetas.2.vb): a 256-byte memory card with a PIN, in a reader.
+' callers (011 Tarjetas/Tarjetas.vb, TarjetasBonoAsistenciaUsuario.vb): a 256-byte memory card with a PIN, in a reader.
 ' The reader is a folder (the constructor's, else the environment variable TCHIP_DIR, else
 ' <temp>/TChip); the card in it is the text file "tarjeta.txt" there, with lines PIN=<pin>,
 ' INTENTOS=<tries left> and DATOS=<memory as hex>. A file holding only "PIN=<pin>" is a blank card.
