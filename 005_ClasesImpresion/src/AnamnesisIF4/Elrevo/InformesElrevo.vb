@@ -130,10 +130,10 @@ Partial Public Class Informes
                         End If
                 End Select
                 ' True means the section finished. It is marked done, and the page breaks once
-                ' PosY passes 280 mm.
+                ' PosY passes YFin (280 mm).
                 If Continuar Then
                     Me.Control(cont) = True
-                    If PosY > 280 Then
+                    If PosY > YFin Then
                         PosY = YIni
                         e.HasMorePages = True
                         Exit Sub

@@ -69,7 +69,7 @@ Partial Public Class Anamnesis
 
         While Not HISTA.EOF
             Me.ImprimirPregunta(e.Graphics)
-            If PosY > 280 Then
+            If PosY > YFin Then
                 PosY = YIni
                 e.HasMorePages = True
                 Exit Sub
