@@ -29,7 +29,7 @@ Public Class FuncionesBD
         Return True
     End Function
     'Estático
-    Public Shared Function ConectarBD(ByVal Servidor As String, ByVal BD As String, ByVal Usuario As String, ByVal PWD As String, ByRef Con As SqlClient.SqlConnection, Optional ByVal MultipleACRES As Boolean = False) As Boolean
+    Public Shared Function ConectarBD(ByVal Servidor As String, ByVal BD As String, ByVal Usuario As String, ByVal PWD As String, ByRef Con As SqlClient.SqlConnection, Optional ByVal MultipleActiveResultSets As Boolean = False) As Boolean
         Dim cn As New StringBuilder
         cn.Append("Server=")
         cn.Append(Servidor)
@@ -41,7 +41,7 @@ Public Class FuncionesBD
         cn.Append(PWD)
         cn.Append(";Trusted_Connection=False")
         ' MARS lets several readers stay open on the same connection.
-        If MultipleACRES Then
+        If MultipleActiveResultSets Then
             cn.Append(";MultipleActiveResultSets=True")
         End If
         Try
