@@ -396,7 +396,7 @@ Public Class ComboBoxFoco2
         If Not pEtiqueta Is Nothing Then
             ' The label's right edge sits 5 px left of the combo, top-aligned. For a combo at Left
             ' 120 and a label 60 wide, the label's Left is 55.
-            pEtiqueta.Left = CInt(Me.Left - pEtiqueta.Width - 5)
+            pEtiqueta.Left = Me.Left - pEtiqueta.Width - 5
             pEtiqueta.Top = Me.Top
         End If
     End Sub

@@ -624,7 +624,7 @@ Public Class TextBoxFoco2
         If EsNumero() Then
             Return Convert.ToDecimal(MyBase.Text)
         Else
-            Return Convert.ToDecimal(0)
+            Return 0D
         End If
     End Function
 

@@ -103,7 +103,7 @@ Public Class DialogRule
     Private Sub ResizeControls()
         ' The text column fills the list width less the id column and 22 pixels. For example, 262
         ' - 60 - 22 = 180.
-        Me.lvDialogButtons.Columns.Item(0).Width = CInt(Me.lvDialogButtons.Width - Me.lvDialogButtons.Columns.Item(1).Width - 22)
+        Me.lvDialogButtons.Columns.Item(0).Width = Me.lvDialogButtons.Width - Me.lvDialogButtons.Columns.Item(1).Width - 22
     End Sub
 
     Private Sub chkRuleIsEnabled_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRuleIsEnabled.CheckedChanged

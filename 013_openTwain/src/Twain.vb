@@ -1343,7 +1343,7 @@ Public Class Twain
         For Each xii As UInt16 In [Enum].GetValues(GetType(Enumerations.ExtImageInfo))
             Dim twi As DataStructures.twInfo = OperationTriplets.Image.ExtImageInfo.Get(xii)
             If twi.CondCode = Enumerations.ConditionCode.Success Then
-                Trace.Write(Hex$(xii).ToString.PadRight(5))
+                Trace.Write(Hex$(xii).PadRight(5))
                 Trace.Write(twi.InfoID.ToString.PadRight(5))
                 Trace.Write([Enum].Parse(GetType(Enumerations.ExtImageInfo), xii.ToString).ToString.PadRight(25))
                 Select Case twi.ItemType
@@ -1379,7 +1379,7 @@ Public Class Twain
                 Trace.Write(twi.ItemType.ToString.PadRight(10))
                 Trace.WriteLine([Enum].Parse(GetType(Enumerations.ConditionCode), twi.CondCode.ToString).ToString.PadRight(16))
             Else
-                Trace.Write(Hex$(xii).ToString.PadRight(5))
+                Trace.Write(Hex$(xii).PadRight(5))
                 Trace.Write(twi.InfoID.ToString.PadRight(5))
                 Trace.Write([Enum].Parse(GetType(Enumerations.ExtImageInfo), xii.ToString).ToString.PadRight(25))
                 Trace.Write(twi.Item.ToString.PadRight(25))
@@ -1404,7 +1404,7 @@ Public Class Twain
         For xii As UInt16 = 32768 To CUShort(32768 + NumberToTry)
             Dim twi As DataStructures.twInfo = OperationTriplets.Image.ExtImageInfo.Get(xii)
             If twi.CondCode = Enumerations.ConditionCode.Success Then
-                Trace.Write(Hex$(xii).ToString.PadRight(5))
+                Trace.Write(Hex$(xii).PadRight(5))
                 Trace.Write(twi.InfoID.ToString.PadRight(5))
                 Trace.Write([Enum].Parse(GetType(Enumerations.ExtImageInfo), xii.ToString).ToString.PadRight(25))
                 Select Case twi.ItemType
