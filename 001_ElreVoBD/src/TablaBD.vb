@@ -1090,10 +1090,8 @@ Public Class TablaBD
 #Region "Funciones varias de computo"
 
     Protected Function Computar(ByVal Expresion As String, ByVal Filtro As String) As Object
-        Dim Valor As Object
         Try
-            Valor = Tabla.Compute(Expresion, Filtro)
-            Return Valor
+            Return Tabla.Compute(Expresion, Filtro)
         Catch ex As Exception
             Throw New Exception("Se ha producido un error en la funcion compute." & vbCrLf & _
                                 "Tabla: " & Tabla.TableName & vbCrLf & "Descripción del error:" & vbCrLf & ex.Message)
@@ -1101,13 +1099,11 @@ Public Class TablaBD
     End Function
 
     Protected Function SumarColumna(ByVal Campo As String) As Decimal
-        Dim total As Decimal
         ' The filter leaves out zero and null values; null comparisons never match. When no value
         ' passes, Compute returns DBNull, which gives 0.
         Dim o As Object = Computar("Sum(" & Campo & ")", Campo & "<>0")
         If Convert.IsDBNull(o) Then Return 0D
-        total = Convert.ToDecimal(o)
-        Return total
+        Return Convert.ToDecimal(o)
     End Function
 
 #End Region

@@ -1348,10 +1348,8 @@ Public Class TablaBD_SQL
     ' Filtrados. Se utilizan las funciones de filtrados.
 
     Protected Function Computar(ByVal Expresion As String, ByVal Filtro As String) As Object
-        Dim o As Object = Nothing
         Try
-            o = Tabla.Compute(Expresion, Filtro)
-            Return o
+            Return Tabla.Compute(Expresion, Filtro)
         Catch ex As Exception
             Throw New Exception("Se ha producido un error en la funcion compute." & vbCrLf & "Tabla: " & Tabla.TableName & vbCrLf & "Descripción del error:" & vbCrLf & ex.Message)
         End Try
@@ -1360,8 +1358,7 @@ Public Class TablaBD_SQL
     Protected Function SumarColumna(ByVal Campo As String) As Decimal
         Dim o As Object = Computar("Sum(" & Campo & ")", Campo & "<>0")
         If Convert.IsDBNull(o) Then Return 0D
-        Dim resu As Decimal = Convert.ToDecimal(o)
-        Return resu
+        Return Convert.ToDecimal(o)
     End Function
 
 

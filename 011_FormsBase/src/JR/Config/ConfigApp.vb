@@ -699,8 +699,7 @@ Namespace JR.Config
         ''' </summary>
         Public Property EsServidor As Boolean
             Get
-                Dim Pepe As Boolean = Convert.ToBoolean(My.Computer.Registry.GetValue(Clave, ValorServidor, True))
-                Return Pepe
+                Return Convert.ToBoolean(My.Computer.Registry.GetValue(Clave, ValorServidor, True))
             End Get
             Set(value As Boolean)
                 My.Computer.Registry.SetValue(Clave, ValorServidor, value.ToString, Microsoft.Win32.RegistryValueKind.String)
@@ -711,8 +710,7 @@ Namespace JR.Config
             Get
                 ' Missing value reads as "". ServidorSQL, Establecimiento and Terminal follow the
                 ' same rule.
-                Dim Pepe As String = My.Computer.Registry.GetValue(Clave, ValorRutaInst, "").ToString
-                Return Pepe
+                Return My.Computer.Registry.GetValue(Clave, ValorRutaInst, "").ToString
             End Get
             Set(value As String)
                 My.Computer.Registry.SetValue(Clave, ValorRutaInst, value, Microsoft.Win32.RegistryValueKind.String)
@@ -721,8 +719,7 @@ Namespace JR.Config
 
         Public Property ServidorSQL As String
             Get
-                Dim Pepe As String = My.Computer.Registry.GetValue(Clave, ValorSQL, "").ToString
-                Return Pepe
+                Return My.Computer.Registry.GetValue(Clave, ValorSQL, "").ToString
             End Get
             Set(value As String)
                 My.Computer.Registry.SetValue(Clave, ValorSQL, value, Microsoft.Win32.RegistryValueKind.String)
@@ -731,8 +728,7 @@ Namespace JR.Config
 
         Public Property Establecimiento As String
             Get
-                Dim Pepe As String = My.Computer.Registry.GetValue(Clave, ValorEstablecimiento, "").ToString
-                Return Pepe
+                Return My.Computer.Registry.GetValue(Clave, ValorEstablecimiento, "").ToString
             End Get
             Set(value As String)
                 My.Computer.Registry.SetValue(Clave, ValorEstablecimiento, value, Microsoft.Win32.RegistryValueKind.String)
@@ -741,8 +737,7 @@ Namespace JR.Config
 
         Public Property Terminal As String
             Get
-                Dim Pepe As String = My.Computer.Registry.GetValue(Clave, ValorTerminal, "").ToString
-                Return Pepe
+                Return My.Computer.Registry.GetValue(Clave, ValorTerminal, "").ToString
             End Get
             Set(value As String)
                 My.Computer.Registry.SetValue(Clave, ValorTerminal, value, Microsoft.Win32.RegistryValueKind.String)
