@@ -297,11 +297,11 @@ Public Class DialogWatcher
                 ' means it was queued, not that the dialog closed.
                 Dim retVal As Integer = User32.PostMessage(newWindow.ParnetHandle, WM_COMMAND, ctrlText, 0)
                 Tracer.WriteLine("Posted Message(" + matchedKnownDialog.RespondWithControlIdOfText +
-                                 ") : " + CStr(IIf(retVal = 0, "Failure", "Success")), 3)
-                Tracer.WriteLine("", 3)
+                                 ") : " + CStr(IIf(retVal = 0, "Failure", "Success")), TraceLevelEnum.Information)
+                Tracer.WriteLine("", TraceLevelEnum.Information)
             Else
-                Tracer.WriteLine(" ! Dialog response not found ", 2)
-                Tracer.WriteLine("", 2)
+                Tracer.WriteLine(" ! Dialog response not found ", TraceLevelEnum.Error)
+                Tracer.WriteLine("", TraceLevelEnum.Error)
                 ' A known dialog whose button cannot be found is reported like an unknown one.
                 RaiseEvent UnknownDialogDetected(source, newWindow)
 
@@ -310,7 +310,7 @@ Public Class DialogWatcher
         Else
             ' dialog unknown 
 
-            Tracer.WriteLine("Unknown dialog detected", 2)
+            Tracer.WriteLine("Unknown dialog detected", TraceLevelEnum.Error)
             RaiseEvent UnknownDialogDetected(source, newWindow)
         End If
 
@@ -450,9 +450,9 @@ Public Class DialogWatcher
     End Function
 
     Private Sub TraceWindowInfo(ByVal InfoString As String)
-        Tracer.WriteLine("", 3)
-        Tracer.WriteLine(String.Format("    Info: {0}", InfoString), 3)
-        Tracer.WriteLine("", 3)
+        Tracer.WriteLine("", TraceLevelEnum.Information)
+        Tracer.WriteLine(String.Format("    Info: {0}", InfoString), TraceLevelEnum.Information)
+        Tracer.WriteLine("", TraceLevelEnum.Information)
     End Sub
 
     Private Sub TraceEventArgs(ByVal source As String, ByVal e As KnownDialog)
@@ -466,24 +466,24 @@ Public Class DialogWatcher
         End If
 
         Dim n As Integer
-        Tracer.WriteLine("", 3)
+        Tracer.WriteLine("", TraceLevelEnum.Information)
         ' The source name is written directly before the hex handle, for example "cbt1A2B".
-        Tracer.WriteLine(source + Hex(e.ParnetHandle.ToInt32).ToString, 3)
-        Tracer.WriteLine(String.Format(twoParamFormat, "Title:", e.DialogTitle), 3)
-        Tracer.WriteLine(String.Format(twoParamFormat, "Text line count: " + e.TextList.Count.ToString, "Text"), 3)
+        Tracer.WriteLine(source + Hex(e.ParnetHandle.ToInt32).ToString, TraceLevelEnum.Information)
+        Tracer.WriteLine(String.Format(twoParamFormat, "Title:", e.DialogTitle), TraceLevelEnum.Information)
+        Tracer.WriteLine(String.Format(twoParamFormat, "Text line count: " + e.TextList.Count.ToString, "Text"), TraceLevelEnum.Information)
         If e.TextList.Count > 0 Then
             For n = 0 To e.TextList.Count - 1
-                Tracer.WriteLine(String.Format(twoParamFormat, n.ToString, e.TextList(n)), 3)
+                Tracer.WriteLine(String.Format(twoParamFormat, n.ToString, e.TextList(n)), TraceLevelEnum.Information)
             Next
         End If
-        Tracer.WriteLine(String.Format(threeParamFormat, "Button count: " + e.ButtonList.Count.ToString, "Ctrl Id", "Text"), 3)
+        Tracer.WriteLine(String.Format(threeParamFormat, "Button count: " + e.ButtonList.Count.ToString, "Ctrl Id", "Text"), TraceLevelEnum.Information)
         If e.ButtonList.Count > 0 Then
             For n = 0 To e.ButtonList.Count - 1
-                Tracer.WriteLine(String.Format(threeParamFormat, n.ToString, Hex(e.ButtonList(n).Id), e.ButtonList(n).Text), 3)
+                Tracer.WriteLine(String.Format(threeParamFormat, n.ToString, Hex(e.ButtonList(n).Id), e.ButtonList(n).Text), TraceLevelEnum.Information)
             Next
         End If
-        Tracer.WriteLine(String.Format(twoParamFormat, "IsDialogWindow:", e.IsDialogWindow), 3)
-        Tracer.WriteLine("----", 3)
+        Tracer.WriteLine(String.Format(twoParamFormat, "IsDialogWindow:", e.IsDialogWindow), TraceLevelEnum.Information)
+        Tracer.WriteLine("----", TraceLevelEnum.Information)
     End Sub
 
 
@@ -528,7 +528,7 @@ Public Class DialogWatcher
                 End If
             Next
         Catch ex As InvalidOperationException
-            Tracer.WriteLine("CompareWindowList failed", 3)
+            Tracer.WriteLine("CompareWindowList failed", TraceLevelEnum.Information)
         End Try
 
     End Sub
@@ -537,7 +537,7 @@ Public Class DialogWatcher
     ''' Runs on a thread-pool thread, possibly while the hook thread is inside WindowHandler.
     ''' </summary>
     Private Sub OnTick(ByVal stateInfo As Object)
-        Tracer.WriteLine(Date.Now.ToString("h:mm:ss.fff") + " tick", 3)
+        Tracer.WriteLine(Date.Now.ToString("h:mm:ss.fff") + " tick", TraceLevelEnum.Information)
 
         CompareWindowList()
     End Sub
