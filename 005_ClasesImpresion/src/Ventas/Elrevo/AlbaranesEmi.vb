@@ -110,8 +110,7 @@ Public Class AlbaranesEmi
 
         'Imprimir los totales de IVA
         Dim Y As Integer = Yini + 238
-        ' This local Imp hides the PrintDocument field of the same name inside this method.
-        Dim Imp As Decimal = 0
+        Dim Valor As Decimal = 0
         FormatoT.Alignment = StringAlignment.Far
         ' TamFuente is re-measured here for the VAT rows, so the totals above must be drawn before
         ' this line.
@@ -121,14 +120,14 @@ Public Class AlbaranesEmi
         Dim LINIVA As New TablasAPP.JR.Tablas.Albaranes_Lin
         If LINIVA.CalcularIVASBASES(CAB.CodAlbaran) Then
             While Not LINIVA.EOF
-                Imp = LINIVA.CampoPorNombre("Base")
+                Valor = LINIVA.CampoPorNombre("Base")
                 ' VAT groups with a zero base print no row and take no vertical space.
-                If Imp <> 0 Then
-                    G.DrawString(Imp.ToString(Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, Y, 37, TamFuente.Height), FormatoT)
-                    Imp = LINIVA.CampoPorNombre("TipoIVA")
-                    G.DrawString(Imp.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, Y, 13, TamFuente.Height), FormatoT)
-                    Imp = LINIVA.CampoPorNombre("CuotaIVA")
-                    G.DrawString(Imp.ToString(Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, Y, 38, TamFuente.Height), FormatoT)
+                If Valor <> 0 Then
+                    G.DrawString(Valor.ToString(Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, Y, 37, TamFuente.Height), FormatoT)
+                    Valor = LINIVA.CampoPorNombre("TipoIVA")
+                    G.DrawString(Valor.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, Y, 13, TamFuente.Height), FormatoT)
+                    Valor = LINIVA.CampoPorNombre("CuotaIVA")
+                    G.DrawString(Valor.ToString(Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, Y, 38, TamFuente.Height), FormatoT)
                     ' Y is an Integer, so each row advance is rounded to whole millimetres.
                     Y += TamFuente.Height
                 End If

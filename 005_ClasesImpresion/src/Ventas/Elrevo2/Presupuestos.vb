@@ -191,10 +191,10 @@ Public Class Presupuestos
 
 
         Dim IncY As Integer
-        Dim InclY As Decimal
+        Dim Valor As Decimal
 
         IncY = Yini + 238
-        InclY = Nothing
+        Valor = Nothing
 
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("H", FontLin1)
@@ -204,13 +204,13 @@ Public Class Presupuestos
         ' One row per VAT rate, starting at y = 233 and moving down one FontLin1 line per rate.
         If CalculoBASES.CalcularIVASBASES(CAB.CodPresupuesto) Then
             While CalculoBASES.EOF = False
-                InclY = CalculoBASES.CampoPorNombre("Base")
-                G.DrawString(InclY.ToString(Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, IncY, 37, TamFuente.Height), FormatoT)
-                InclY = CalculoBASES.CampoPorNombre("TipoIVA")
+                Valor = CalculoBASES.CampoPorNombre("Base")
+                G.DrawString(Valor.ToString(Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, IncY, 37, TamFuente.Height), FormatoT)
+                Valor = CalculoBASES.CampoPorNombre("TipoIVA")
                 ' One decimal place, so 21 prints as 21.0 using the culture's decimal separator.
-                G.DrawString(InclY.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, IncY, 13, TamFuente.Height), FormatoT)
-                InclY = CalculoBASES.CampoPorNombre("CuotaIVA")
-                G.DrawString(InclY.ToString(Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, IncY, 38, TamFuente.Height), FormatoT)
+                G.DrawString(Valor.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, IncY, 13, TamFuente.Height), FormatoT)
+                Valor = CalculoBASES.CampoPorNombre("CuotaIVA")
+                G.DrawString(Valor.ToString(Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, IncY, 38, TamFuente.Height), FormatoT)
 
                 IncY = IncY + TamFuente.Height
                 CalculoBASES.MoverSiguiente()

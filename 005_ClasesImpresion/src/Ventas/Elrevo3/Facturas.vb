@@ -175,7 +175,7 @@ Partial Public Class Facturas
 		FormatoT.Alignment = StringAlignment.Near
 		G.DrawString(EMP.DatosRegistroMercantil, FontDRM, Brushes.Black, New RectangleF(Xini + 10, 280, 210 - Xini - 10, 6), FormatoT)
 		Dim YBases As Integer = Yini + 238
-		Dim Factor As Decimal = 0
+		Dim Valor As Decimal = 0
 		FormatoT.Alignment = StringAlignment.Far
 		TamFuente = G.MeasureString("H", FontLin1)
 		Dim LinBases As New TablasAPP.JR.Tablas.FacturasEmitidas_Lin
@@ -183,12 +183,12 @@ Partial Public Class Facturas
 		' under the heading line at 238 mm.
 		If LinBases.CalcularIVASBASES(CAB.CodFactura) Then
 			Do While Not LinBases.EOF
-				Factor = CType(LinBases.CampoPorNombre("Base"), Decimal)
-				G.DrawString(Factor.ToString(Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, YBases, 37, TamFuente.Height), FormatoT)
-				Factor = CType(LinBases.CampoPorNombre("TipoIVA"), Decimal)
-				G.DrawString(Factor.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, YBases, 13, TamFuente.Height), FormatoT)
-				Factor = CType(LinBases.CampoPorNombre("CuotaIVA"), Decimal)
-				G.DrawString(Factor.ToString(Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, YBases, 38, TamFuente.Height), FormatoT)
+				Valor = CType(LinBases.CampoPorNombre("Base"), Decimal)
+				G.DrawString(Valor.ToString(Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, YBases, 37, TamFuente.Height), FormatoT)
+				Valor = CType(LinBases.CampoPorNombre("TipoIVA"), Decimal)
+				G.DrawString(Valor.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, YBases, 13, TamFuente.Height), FormatoT)
+				Valor = CType(LinBases.CampoPorNombre("CuotaIVA"), Decimal)
+				G.DrawString(Valor.ToString(Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, YBases, 38, TamFuente.Height), FormatoT)
 				YBases += TamFuente.Height
 				LinBases.MoverSiguiente()
 			Loop

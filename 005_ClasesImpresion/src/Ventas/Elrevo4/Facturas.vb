@@ -178,20 +178,20 @@ Public Class Facturas
         G.DrawString(EMP.DatosRegistroMercantil, FontDRM, Brushes.Black, New RectangleF(Xini + 10, Yini + 280, 210 - Xini - 10, 6), FormatoT)
 
         Dim Y As Integer = Yini + 238
-        Dim TotalIVA As Decimal = 0
+        Dim Valor As Decimal = 0
         FormatoT.Alignment = StringAlignment.Far
         TamFuente = G.MeasureString("H", FontLin1)
         Dim Miscampos As New TablasAPP.JR.Tablas.FacturasEmitidas_Lin
         ' One row per VAT rate with base, rate and amount, starting under the rule drawn at Yini +
-        ' 238. TotalIVA is only a scratch value for each column.
+        ' 238. Valor is only a scratch value for each column.
         If Miscampos.CalcularIVASBASES(CAB.CodFactura) Then
             Do While Not Miscampos.EOF
-                TotalIVA = CType(Miscampos.CampoPorNombre("Base"), Decimal)
-                G.DrawString(TotalIVA.ToString(FormsBase.Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, Y, 37, TamFuente.Height), FormatoT)
-                TotalIVA = CType(Miscampos.CampoPorNombre("TipoIVA"), Decimal)
-                G.DrawString(TotalIVA.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, Y, 13, TamFuente.Height), FormatoT)
-                TotalIVA = CType(Miscampos.CampoPorNombre("CuotaIVA"), Decimal)
-                G.DrawString(TotalIVA.ToString(FormsBase.Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, Y, 38, TamFuente.Height), FormatoT)
+                Valor = CType(Miscampos.CampoPorNombre("Base"), Decimal)
+                G.DrawString(Valor.ToString(FormsBase.Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, Y, 37, TamFuente.Height), FormatoT)
+                Valor = CType(Miscampos.CampoPorNombre("TipoIVA"), Decimal)
+                G.DrawString(Valor.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, Y, 13, TamFuente.Height), FormatoT)
+                Valor = CType(Miscampos.CampoPorNombre("CuotaIVA"), Decimal)
+                G.DrawString(Valor.ToString(FormsBase.Formato.Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, Y, 38, TamFuente.Height), FormatoT)
                 Y = Y + TamFuente.Height
                 Miscampos.MoverSiguiente()
             Loop

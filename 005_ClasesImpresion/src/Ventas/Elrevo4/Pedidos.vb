@@ -121,21 +121,21 @@ Public Class Pedidos
         ' The height is measured again because TamFuente still holds the FontTOT height from the
         ' totals above.
         TamFuente = G.MeasureString("H", FontLin1)
-        Dim PresupLin As New TablasAPP.JR.Tablas.Pedidos_Lin
-        If PresupLin.CalcularIVASBASES(CAB.CodPedido) Then
-            Do Until PresupLin.EOF
-                B = CType(PresupLin.CampoPorNombre("Base"), Decimal)
+        Dim LINIVA As New TablasAPP.JR.Tablas.Pedidos_Lin
+        If LINIVA.CalcularIVASBASES(CAB.CodPedido) Then
+            Do Until LINIVA.EOF
+                B = CType(LINIVA.CampoPorNombre("Base"), Decimal)
 
                 G.DrawString(B.ToString(Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 34, TY, 37, TamFuente.Height), FormatoT)
 
-                B = CType(PresupLin.CampoPorNombre("TipoIVA"), Decimal)
+                B = CType(LINIVA.CampoPorNombre("TipoIVA"), Decimal)
                 G.DrawString(B.ToString("#,0.0"), FontLin1, Brushes.Black, New RectangleF(Xini + 72, TY, 13, TamFuente.Height), FormatoT)
 
-                B = CType(PresupLin.CampoPorNombre("CuotaIVA"), Decimal)
+                B = CType(LINIVA.CampoPorNombre("CuotaIVA"), Decimal)
                 G.DrawString(B.ToString(Decimales), FontLin1, Brushes.Black, New RectangleF(Xini + 86, TY, 38, TamFuente.Height), FormatoT)
                 ' TY is an Integer, so each row step is rounded to whole millimetres.
                 TY = TY + TamFuente.Height
-                PresupLin.MoverSiguiente()
+                LINIVA.MoverSiguiente()
             Loop
         End If
 
