@@ -923,11 +923,11 @@ Public Class TablaBD
         'No borra directamente el registro si no la referencia
         'del dataset, los ultimos comandos sirven para borrado
         'desde el dataset y diferido
-        Dim Conststr As New OleDbCommandBuilder(Adaptador)
+        Dim Cmd As New OleDbCommandBuilder(Adaptador)
         ' The row must be marked deleted before Update, which only sends rows whose state has
         ' changed.
         Fila.Delete()
-        Adaptador.DeleteCommand = Conststr.GetDeleteCommand
+        Adaptador.DeleteCommand = Cmd.GetDeleteCommand
         Adaptador.Update(Datos, NombreTabla)
         Datos.AcceptChanges()
         Return True
@@ -992,9 +992,9 @@ Public Class TablaBD
     Public Function GuardarNuevos() As Boolean
         'Actualiza el registro nuevo en la base de datos
         'Deshecha la operacion si hay un error al guardar devolviendo FALSO
-        Dim Conststr As New OleDbCommandBuilder(Adaptador)
+        Dim Cmd As New OleDbCommandBuilder(Adaptador)
         Try
-            Adaptador.UpdateCommand = Conststr.GetUpdateCommand
+            Adaptador.UpdateCommand = Cmd.GetUpdateCommand
             Adaptador.Update(Datos, NombreTabla)
             Datos.AcceptChanges()
             Return True
@@ -1007,9 +1007,9 @@ Public Class TablaBD
     Public Function GuardarNuevos2() As Boolean
         'Actualiza el registro nuevo en la base de datos
         'Deshecha la operacion si hay un error al guardar devolviendo FALSO
-        Dim Conststr As New OleDbCommandBuilder(Adaptador)
+        Dim Cmd As New OleDbCommandBuilder(Adaptador)
         Try
-            Adaptador.InsertCommand = Conststr.GetInsertCommand
+            Adaptador.InsertCommand = Cmd.GetInsertCommand
             Adaptador.Update(Datos, NombreTabla)
             Datos.AcceptChanges()
             Return True
@@ -1041,13 +1041,13 @@ Public Class TablaBD
         'punto central de la tabla.
         'Si se produce un error en la concurrencia actualiza el
         'registro con los datos presentes en el dataset
-        Dim Conststr As New OleDbCommandBuilder(Adaptador)
+        Dim Cmd As New OleDbCommandBuilder(Adaptador)
         Try
             ' EndEdit is needed here when ModificarRegistro began an edit without a matching
             ' AñadirModificaciones. Until EndEdit the assigned values are only proposed and the
             ' row state stays Unchanged, so Update would send nothing.
             Fila.EndEdit()
-            Adaptador.UpdateCommand = Conststr.GetUpdateCommand
+            Adaptador.UpdateCommand = Cmd.GetUpdateCommand
             Adaptador.Update(Datos, NombreTabla)
             Datos.AcceptChanges()
             Return ElreVo.Enums.Modificacion.Ok

@@ -78,13 +78,13 @@ Public Class Formularios
     End Sub
 
     Public Sub TraducirFichas(ByVal Fichas As DevComponents.DotNetBar.TabControl, Optional ByVal interior As Boolean = False)
-        Dim Picha As TabItem, Cont As Control
-        For Each Picha In Fichas.Tabs
-            Picha.Text = ObtenerCadena(Picha.Text)
+        Dim Ficha As TabItem, Cont As Control
+        For Each Ficha In Fichas.Tabs
+            Ficha.Text = ObtenerCadena(Ficha.Text)
             If interior Then
                 ' Only direct children of each tab's panel are translated, not nested
                 ' controls.
-                For Each Cont In Picha.AttachedControl.Controls
+                For Each Cont In Ficha.AttachedControl.Controls
                     Cont.Text = ObtenerCadena(Cont.Text)
                 Next
             End If

@@ -34,7 +34,7 @@ Public Class TfrmCopia
 
     End Sub
 
-    Private Sub ButtonX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSeleccionarCarpeta.Click
+    Private Sub bSeleccionarCarpeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSeleccionarCarpeta.Click
 
         If Carpeta.ShowDialog() = Windows.Forms.DialogResult.OK Then
             lCarpeta.Text = Carpeta.SelectedPath

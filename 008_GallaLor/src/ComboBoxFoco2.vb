@@ -352,7 +352,7 @@ Public Class ComboBoxFoco2
     ''' This runs on EnabledChanged and puts back the saved background, so the focus colour does not
     ''' stay when the state changes.
     ''' </summary>
-    Private Sub Combo_ReadOnlyChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
+    Private Sub Combo_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.EnabledChanged
         If Me.BackColor = pColorFoco Then Me.BackColor = pColorFondo
     End Sub
 

@@ -32,7 +32,7 @@ Public Class TfrmCopia
 
 #Region " Funciones privadas "
 
-  Private Sub ButtonX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSeleccionarCarpeta.Click
+  Private Sub bSeleccionarCarpeta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bSeleccionarCarpeta.Click
 
     Dim Dialogo As New OpenFileDialog
     Dialogo.Filter = "Archivos de copia de seguridad|*.ZIP"

@@ -281,21 +281,21 @@ Public Class DialogWatcher
             End If
 
             ' set title matched and text matched and enqusbed and postmessage:
-            Dim ctrlText As Integer
+            Dim ctrlId As Integer
             ' A fixed id of 0 or more takes precedence over the button-text lookup. An id of 0
             ' ends in the not-found branch, because only positive ids are posted.
             If matchedKnownDialog.RespondWithConsistantControlId > -1 Then
-                ctrlText = matchedKnownDialog.RespondWithConsistantControlId
+                ctrlId = matchedKnownDialog.RespondWithConsistantControlId
             Else
                 ' Returns -1 when no button's text equals the saved text.
-                ctrlText = newWindow.ButtonControlId(matchedKnownDialog.RespondWithControlIdOfText)
+                ctrlId = newWindow.ButtonControlId(matchedKnownDialog.RespondWithControlIdOfText)
             End If
 
-            If ctrlText > 0 Then
+            If ctrlId > 0 Then
                 ' WM_COMMAND with the control id in wParam and a zero high word acts like a
                 ' click on that button. PostMessage only queues the message; a nonzero return
                 ' means it was queued, not that the dialog closed.
-                Dim retVal As Integer = User32.PostMessage(newWindow.ParnetHandle, WM_COMMAND, ctrlText, 0)
+                Dim retVal As Integer = User32.PostMessage(newWindow.ParnetHandle, WM_COMMAND, ctrlId, 0)
                 Tracer.WriteLine("Posted Message(" + matchedKnownDialog.RespondWithControlIdOfText +
                                  ") : " + CStr(IIf(retVal = 0, "Failure", "Success")), TraceLevelEnum.Information)
                 Tracer.WriteLine("", TraceLevelEnum.Information)

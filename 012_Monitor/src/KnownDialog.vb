@@ -50,14 +50,14 @@ Public Class KnownDialog
     ''' </summary>
     Public Function ButtonControlId(ByVal ButtonText As String) As Integer
 
-        Dim ctrlText As Integer = -1
+        Dim ctrlId As Integer = -1
         For Each btn As ShellControl In ButtonList
             If btn.Text = ButtonText Then
-                ctrlText = btn.Id
-                Return ctrlText
+                ctrlId = btn.Id
+                Return ctrlId
             End If
         Next
-        Return ctrlText
+        Return ctrlId
 
     End Function
 

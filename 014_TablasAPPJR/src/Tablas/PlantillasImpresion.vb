@@ -127,13 +127,13 @@ Public Class PlantillasImpresion
     ''' </summary>
     Public Property NombreComercial_Fuente() As Font
         Get
-            Dim ImagSTR As String
+            Dim TextoFuente As String
             Dim p As FontConverter
 
             If Not (Convert.IsDBNull(Campo("NombreComercial_Fuente"))) Then
-                ImagSTR = Campo("NombreComercial_Fuente").ToString
+                TextoFuente = Campo("NombreComercial_Fuente").ToString
                 p = New FontConverter
-                Return CType(p.ConvertFromString(ImagSTR), Font)
+                Return CType(p.ConvertFromString(TextoFuente), Font)
             Else
                 Return New Font("MS Sans Serif", 10, FontStyle.Regular, GraphicsUnit.Point)
             End If
@@ -147,13 +147,13 @@ Public Class PlantillasImpresion
     End Property
     Public Property DatosEmpresa_Fuente() As Font
         Get
-            Dim ImagSTR As String
+            Dim TextoFuente As String
             Dim p As FontConverter
 
             If Not (Convert.IsDBNull(Campo("DatosEmpresa_Fuente"))) Then
-                ImagSTR = Campo("DatosEmpresa_Fuente").ToString
+                TextoFuente = Campo("DatosEmpresa_Fuente").ToString
                 p = New FontConverter
-                Return CType(p.ConvertFromString(ImagSTR), Font)
+                Return CType(p.ConvertFromString(TextoFuente), Font)
             Else
                 Return New Font("MS Sans Serif", 10, FontStyle.Regular, GraphicsUnit.Point)
             End If
@@ -167,13 +167,13 @@ Public Class PlantillasImpresion
     End Property
     Public Property DatosFactura_Fuente() As Font
         Get
-            Dim ImagSTR As String
+            Dim TextoFuente As String
             Dim p As FontConverter
 
             If Not (Convert.IsDBNull(Campo("DatosFactura_Fuente"))) Then
-                ImagSTR = Campo("DatosFactura_Fuente").ToString
+                TextoFuente = Campo("DatosFactura_Fuente").ToString
                 p = New FontConverter
-                Return CType(p.ConvertFromString(ImagSTR), Font)
+                Return CType(p.ConvertFromString(TextoFuente), Font)
             Else
                 Return New Font("MS Sans Serif", 10, FontStyle.Regular, GraphicsUnit.Point)
             End If
@@ -187,13 +187,13 @@ Public Class PlantillasImpresion
     End Property
     Public Property Lineas_Fuente() As Font
         Get
-            Dim ImagSTR As String
+            Dim TextoFuente As String
             Dim p As FontConverter
 
             If Not (Convert.IsDBNull(Campo("Lineas_Fuente"))) Then
-                ImagSTR = Campo("Lineas_Fuente").ToString
+                TextoFuente = Campo("Lineas_Fuente").ToString
                 p = New FontConverter
-                Return CType(p.ConvertFromString(ImagSTR), Font)
+                Return CType(p.ConvertFromString(TextoFuente), Font)
             Else
                 Return New Font("MS Sans Serif", 10, FontStyle.Regular, GraphicsUnit.Point)
             End If
@@ -207,13 +207,13 @@ Public Class PlantillasImpresion
     End Property
     Public Property DatosTextoPie_Fuente() As Font
         Get
-            Dim ImagSTR As String
+            Dim TextoFuente As String
             Dim p As FontConverter
 
             If Not (Convert.IsDBNull(Campo("DatosTextoPie_Fuente"))) Then
-                ImagSTR = Campo("DatosTextoPie_Fuente").ToString
+                TextoFuente = Campo("DatosTextoPie_Fuente").ToString
                 p = New FontConverter
-                Return CType(p.ConvertFromString(ImagSTR), Font)
+                Return CType(p.ConvertFromString(TextoFuente), Font)
             Else
                 Return New Font("MS Sans Serif", 10, FontStyle.Regular, GraphicsUnit.Point)
             End If
@@ -227,13 +227,13 @@ Public Class PlantillasImpresion
     End Property
     Public Property DatosRegistro_Fuente() As Font
         Get
-            Dim ImagSTR As String
+            Dim TextoFuente As String
             Dim p As FontConverter
 
             If Not (Convert.IsDBNull(Campo("DatosRegistro_Fuente"))) Then
-                ImagSTR = Campo("DatosRegistro_Fuente").ToString
+                TextoFuente = Campo("DatosRegistro_Fuente").ToString
                 p = New FontConverter
-                Return CType(p.ConvertFromString(ImagSTR), Font)
+                Return CType(p.ConvertFromString(TextoFuente), Font)
             Else
                 ' This fallback is 6 pt, while the other font columns fall back to 10 pt.
                 Return New Font("MS Sans Serif", 6, FontStyle.Regular, GraphicsUnit.Point)
