@@ -112,7 +112,7 @@ Public Class TfrmCopia
         Me.Cursor = Cursors.WaitCursor
 
         Dim BD As New SqlConnection
-        ElreVo.BD.FuncionesBD.ConectarBD(ServidorSQL, "Master", "sa", "<password>", BD)
+        ElreVo.BD.FuncionesBD.ConectarBD(ServidorSQL, "Master", "sa", My.Settings.ClaveSA, BD)
         BD.Open()
 
         Dim Orden As New SqlCommand

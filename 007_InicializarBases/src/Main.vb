@@ -117,7 +117,7 @@ Continuar:
 
         Dim COn As New SqlConnection
         ' Uses master so this connection does not hold the database being restored.
-        FuncionesBD.ConectarBD(ServidorSQL, "Master", "sa", "<sa-password>", COn, False)
+        FuncionesBD.ConectarBD(ServidorSQL, "Master", "sa", My.Settings.ClaveSA, COn, False)
         COn.Open()
         Dim Com As New SqlCommand
         With Com

@@ -101,7 +101,7 @@ Public Class TfrmCopia
     txtInfo.Refresh()
 
     conBD = New SqlClient.SqlConnection
-    ElreVo.BD.FuncionesBD.ConectarBD(ServidorSQL, "Master", "sa", "<contraseña>", conBD)
+    ElreVo.BD.FuncionesBD.ConectarBD(ServidorSQL, "Master", "sa", My.Settings.ClaveSA, conBD)
     conBD.Open()
     comando = New SqlClient.SqlCommand
     comando.Connection = conBD

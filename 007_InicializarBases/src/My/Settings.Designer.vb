@@ -56,6 +56,18 @@ Namespace My
                 Return CType(Me("ServidorRegistro"),String)
             End Get
         End Property
+
+        '''<summary>
+        '''  The password of the server's sa account, which the restore connects with. Set it for each site in InicializarBases.exe.config.
+        '''</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("<sa-password>")>  _
+        Public ReadOnly Property ClaveSA() As String
+            Get
+                Return CType(Me("ClaveSA"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
