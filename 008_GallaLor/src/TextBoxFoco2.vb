@@ -609,9 +609,9 @@ Public Class TextBoxFoco2
         End If
     End Function
 
-    Public Function NumeroDoble() As Integer
+    Public Function NumeroDoble() As Double
         If EsNumero() Then
-            Return Convert.ToInt32(Convert.ToDouble(MyBase.Text))
+            Return Convert.ToDouble(MyBase.Text)
         Else
             Return 0
         End If

@@ -118,6 +118,7 @@ Public Class EntradaTests
         otra.Text = "1234,5"
         f.ActiveControl = caja
         Assert.Equal("1.234,50", otra.Text)
+        Assert.Equal(1234.5, otra.NumeroDoble())
         otra.Text = "abc"
         f.ActiveControl = otra
         f.ActiveControl = caja
