@@ -51,7 +51,7 @@ Public Class TfrmBusqueda3
         pCampo = Campo
         pTexto = Texto
     End Sub
-    Public Sub New(ByVal NombreTabla As String, ByVal MaxReg As Integer, Optional ByVal Titulo As String = "", Optional ByRef NombreConex As OleDb.OleDbConnection = Nothing, Optional ByVal Campo As String = "", Optional ByVal Texto As String = "")
+    Public Sub New(ByVal NombreTabla As String, ByVal MaxReg As Integer, Optional ByVal Titulo As String = "", Optional ByRef NombreConex As SqlClient.SqlConnection = Nothing, Optional ByVal Campo As String = "", Optional ByVal Texto As String = "")
         MyBase.New()
         'Llamada necesaria para el Diseñador de Windows Forms.
         InitializeComponent()
@@ -68,6 +68,8 @@ Public Class TfrmBusqueda3
         CONFIG = New JR.Config.Formularios(Application.LocalUserAppDataPath & "\Busqueda" & NombreTabla)
         If NombreConex Is Nothing Then
             Datos = New TablaBD_SQL(NombreTabla, FuncionesBD.ConexionSQL)
+        Else
+            Datos = New TablaBD_SQL(NombreTabla, NombreConex)
         End If
 
         pCampo = Campo
@@ -287,9 +289,9 @@ Public Class TfrmBusqueda3
                     Sql.Append(Campo.Nombre & "=" & txtTexto.Text)
                 End If
             Case GetType(Date).ToString.ToUpper
-                ' Fields whose name starts with "Hora" compare only the time part, as 'HH:mm:ss',
-                ' and the text is not checked with EsFecha first.
-                If Campo.Nombre.StartsWith("Hora") Then
+                ' Fields whose name starts with "Hora" compare only the time part, as 'HH:mm:ss'.
+                ' Text that is no valid time adds no condition, as for dates.
+                If Campo.Nombre.StartsWith("Hora") AndAlso txtTexto.EsFecha Then
                     Sql.Append(Campo.Nombre & "=" & Me.txtTexto.Fecha.ToString("\'HH:mm:ss\'"))
                 Else
                     If txtTexto.EsFecha Then
@@ -314,7 +316,7 @@ Public Class TfrmBusqueda3
                     Sql.Append(Campo2.Nombre & "=" & txtTexto2.Text)
                 End If
             Case GetType(Date).ToString.ToUpper
-                If Campo2.Nombre.StartsWith("Hora") Then
+                If Campo2.Nombre.StartsWith("Hora") AndAlso txtTexto2.EsFecha Then
                     If Sql.ToString.Length > 0 Then Sql.Append(" And ")
                     Sql.Append(Campo2.Nombre & "=" & Me.txtTexto2.Fecha.ToString("\'HH:mm:ss\'"))
                 Else
@@ -337,7 +339,7 @@ Public Class TfrmBusqueda3
                     Sql.Append(Campo3.Nombre & "=" & txtTexto3.Text)
                 End If
             Case GetType(Date).ToString.ToUpper
-                If Campo3.Nombre.StartsWith("Hora") Then
+                If Campo3.Nombre.StartsWith("Hora") AndAlso txtTexto3.EsFecha Then
                     If Sql.ToString.Length > 0 Then Sql.Append(" And ")
                     Sql.Append(Campo3.Nombre & "=" & Me.txtTexto3.Fecha.ToString("\'HH:mm:ss\'"))
                 Else

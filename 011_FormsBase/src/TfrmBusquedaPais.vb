@@ -208,6 +208,7 @@ Public Class TfrmBusquedaPais
 
     Private Sub Rejilla_KeyDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Rejilla.KeyDown
         If e.KeyCode = Keys.Enter Then
+            e.Handled = True
             Rejilla_DoubleClick(Rejilla, New System.EventArgs())
         End If
     End Sub

@@ -66,7 +66,7 @@ Public Class TfrmBusquedaProd
     ''' <param name="MaxReg">Numero máximo de registros a obtener</param>
     ''' <param name="Titulo">Titulo opcional que se mostrara en la barra de titulo de la ventana, si no se inicializa se adoptara el NombreTabla.</param>
     ''' <param name="NombreConex">Conexión a utilizar. Si no se indica se usa la conexión general.</param>
-    Public Sub New(ByVal NombreTabla As String, ByVal MaxReg As Integer, Optional ByVal Titulo As String = "", Optional ByRef NombreConex As OleDbConnection = Nothing, Optional ByVal Campo As String = "", Optional ByVal Texto As String = "")
+    Public Sub New(ByVal NombreTabla As String, ByVal MaxReg As Integer, Optional ByVal Titulo As String = "", Optional ByRef NombreConex As SqlConnection = Nothing, Optional ByVal Campo As String = "", Optional ByVal Texto As String = "")
 
         ' Llamada necesaria para el diseñador.
         InitializeComponent()
@@ -81,6 +81,8 @@ Public Class TfrmBusquedaProd
         CONFIG = New Formularios(Application.LocalUserAppDataPath & "\Busqueda" & NombreTabla)
         If NombreConex Is Nothing Then
             Datos = New TablaBD_SQL(NombreTabla, ConexionSQL)
+        Else
+            Datos = New TablaBD_SQL(NombreTabla, NombreConex)
         End If
         pCampo = Campo
         pTexto = Texto
@@ -346,14 +348,14 @@ Public Class TfrmBusquedaProd
                 ' Single quotes are doubled to stay inside the SQL literal, so O'Neil becomes
                 ' 'O''Neil'. Empty text gives Like '%%', so a text field always adds a condition.
                 Sql.Append(Campo1.Nombre & " Like '%" & txtTexto.Text.Replace("'", "''") & "%'")
-            Case GetType(Integer).ToString, GetType(Double).ToString, GetType(Decimal).ToString
+            Case GetType(Integer).ToString.ToUpper, GetType(Double).ToString.ToUpper, GetType(Decimal).ToString.ToUpper
                 If txtTexto.EsNumero Then
                     ' The number goes in unquoted. Empty or non-numeric text adds no condition for
                     ' this field.
                     Sql.Append(Campo1.Nombre & "=" & txtTexto.Text)
                 End If
-            Case GetType(DateTime).ToString
-                If Campo1.Nombre.StartsWith("Hora") Then
+            Case GetType(DateTime).ToString.ToUpper
+                If Campo1.Nombre.StartsWith("Hora") AndAlso txtTexto.EsFecha Then
                     ' The escaped quotes come out literally, so a time of 14:05:00 becomes
                     ' '14:05:00'.
                     Sql.Append(Campo1.Nombre & "=" & txtTexto.Fecha.ToString("\'HH:mm:ss\'"))
@@ -373,7 +375,7 @@ Public Class TfrmBusquedaProd
                     Sql.Append(" And ")
                 End If
                 Sql.Append(Campo2.Nombre & " Like '%" & txtTexto2.Text.Replace("'", "''") & "%'")
-            Case GetType(Integer).ToString, GetType(Double).ToString, GetType(Decimal).ToString
+            Case GetType(Integer).ToString.ToUpper, GetType(Double).ToString.ToUpper, GetType(Decimal).ToString.ToUpper
                 If txtTexto2.EsNumero Then
                     If Sql.ToString.Length > 0 Then
                         Sql.Append(" And ")
@@ -381,8 +383,8 @@ Public Class TfrmBusquedaProd
                     Sql.Append(Campo2.Nombre & "=" & txtTexto2.Text)
 
                 End If
-            Case GetType(DateTime).ToString
-                If Campo2.Nombre.StartsWith("Hora") Then
+            Case GetType(DateTime).ToString.ToUpper
+                If Campo2.Nombre.StartsWith("Hora") AndAlso txtTexto2.EsFecha Then
                     If Sql.ToString.Length > 0 Then
                         Sql.Append(" And ")
                     End If
@@ -403,7 +405,7 @@ Public Class TfrmBusquedaProd
                     Sql.Append(" And ")
                 End If
                 Sql.Append(Campo3.Nombre & " Like '%" & txtTexto3.Text.Replace("'", "''") & "%'")
-            Case GetType(Integer).ToString, GetType(Double).ToString, GetType(Decimal).ToString
+            Case GetType(Integer).ToString.ToUpper, GetType(Double).ToString.ToUpper, GetType(Decimal).ToString.ToUpper
                 If txtTexto3.EsNumero Then
 
                     If Sql.ToString.Length > 0 Then
@@ -411,8 +413,8 @@ Public Class TfrmBusquedaProd
                     End If
                     Sql.Append(Campo3.Nombre & "=" & txtTexto3.Text)
                 End If
-            Case GetType(DateTime).ToString
-                If Campo3.Nombre.StartsWith("Hora") Then
+            Case GetType(DateTime).ToString.ToUpper
+                If Campo3.Nombre.StartsWith("Hora") AndAlso txtTexto3.EsFecha Then
                     If Sql.ToString.Length > 0 Then
                         Sql.Append(" And ")
                     End If

@@ -21,6 +21,7 @@ Public Class frmServidoresSQLServer
 
         Else
             Dialogo.Aviso("Operación no válida", "Seleccione un servidor de la lista")
+            Cancelar = True
         End If
     End Sub
 
@@ -83,8 +84,8 @@ Public Class frmServidoresSQLServer
             If rowServer.Item("InstanceName").ToString.Length > 0 Then
                 strServer = strServer & "\" & rowServer.Item("InstanceName").ToString
             End If
-            ' The name doubles as the key, and Collection.Add throws on a duplicate key.
-            ColResult.Add(strServer, strServer)
+            ' The name doubles as the key, so a server reported twice is listed once.
+            If Not ColResult.Contains(strServer) Then ColResult.Add(strServer, strServer)
         Next
 
         e.Result = ColResult

@@ -27,6 +27,9 @@ Public Class AyudasTests
         Dim total As New Impuestos(21D)
         total.CalculaSobreTotal(121D)
         Assert.Equal({100D, 21D}, {total.Base, total.CuotaIVA})
+        Dim conRecargo As New Impuestos(21D, 5.2D)
+        conRecargo.CalculaSobreTotal(126.2D)
+        Assert.Equal({100D, 21D, 5.2D}, {conRecargo.Base, conRecargo.CuotaIVA, conRecargo.CuotaRE})
         Assert.Equal(20D, Descuentos.ImporteDescuento(200D, 10D))
         Assert.Equal(20D, Margenes.CalculaIncremento(80D, 25D))
         Assert.Equal(25D, Margenes.CalculaMargen(80D, 20D))
@@ -38,6 +41,7 @@ Public Class AyudasTests
         Assert.Equal(12.5D, Conversion.NumeroDecimal("12.5"))
         Assert.Equal("doce euros con cincuenta centimos", New NumLetra().NumeroEnLetra(12.5))
         Assert.Equal("treinta y cinco", New NumLetra().NumeroEnLetra(35.0))
+        Assert.Equal("setecientos", New NumLetra().NumeroEnLetra(700.0))
         Assert.Equal("45", CuentasBancarias.CalcularDC("21000418", "0200051332"))
         Assert.True(CuentasBancarias.CalcularDC("21000418", "0200051332", "45"))
     End Sub

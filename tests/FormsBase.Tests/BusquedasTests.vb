@@ -90,4 +90,50 @@ Public Class BusquedasTests
         Assert.Equal({2, 1}, filas)
         Assert.Equal("0000001", pob.Identificador)
     End Sub
+
+    ' Chooses the field named campo in the first field box.
+    Private Shared Sub Campo(f As Form, campo As String)
+        Dim orden = Ctl(Of ComboBox)(f, "comOrden")
+        orden.SelectedItem = orden.Items.Cast(Of TCAMPO)().First(Function(c) c.Nombre = campo)
+    End Sub
+
+    <Fact>
+    Public Sub L18_SearchDialogs_WithAFieldCountAndOwnConnection_FilterByNumberAndTime_EnterIsKept()
+        ' Its first four fields and a connection of its own: a number field filters by its value (no province has
+        ' CA 10); back on the code, all are listed.
+        For Each busqueda As Form In {New TfrmBusqueda3("Provincias", 4, "", New SqlConnection(FuncionesBD.ConexionSQL.ConnectionString)),
+                                      New TfrmBusquedaProd("Provincias", 4, "", New SqlConnection(FuncionesBD.ConexionSQL.ConnectionString))}
+            Dim filas As New List(Of Integer)
+            AlAbrir(Sub(f)
+                        Campo(f, "CA")
+                        Ctl(Of TextBox)(f, "txtTexto").Text = "10"
+                        filas.Add(Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "Rejilla").Rows.Count - 1)
+                        Campo(f, "CodProvincia")
+                        Elegir("txtTexto", "", 1, filas)(f)
+                    End Sub)
+            Assert.Equal(DialogResult.OK, busqueda.ShowDialog())
+            Assert.Equal({0, 3}, filas)
+        Next
+
+        ' A time field with its box still empty filters nothing.
+        Nueva(New Citas(), "CodCita", 900, "Fecha", New Date(2024, 3, 4), "HoraInicio", New Date(2024, 3, 4, 10, 0, 0))
+        Dim citas As New List(Of Integer)
+        AlAbrir(Sub(f)
+                    Campo(f, "HoraInicio")
+                    Elegir("txtTexto", "", 1, citas)(f)
+                End Sub)
+        Dim cita As New TfrmBusqueda3("Citas")
+        Assert.Equal(DialogResult.OK, cita.ShowDialog())
+        Assert.NotEqual(0, citas(0))
+
+        ' Enter in the country grid is taken by the dialog, so the grid does not move on to the next cell.
+        Dim enter As New KeyEventArgs(Keys.Enter)
+        AlAbrir(Sub(f)
+                    GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(Of Control)(f, "Rejilla"), {enter})
+                    Tecla(f, Keys.F5)
+                End Sub)
+        Dim pais As New TfrmBusquedaPais
+        Assert.Equal(DialogResult.OK, pais.ShowDialog())
+        Assert.True(enter.Handled)
+    End Sub
 End Class

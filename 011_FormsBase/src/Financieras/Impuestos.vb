@@ -165,17 +165,17 @@ Public Class Impuestos
         ' Stored first because the surcharge line reads pTotal.
         Me.TOTAL = TOTAL
 
-        ' Each quota is total × rate / (100 + rate): 121 at 21% VAT with no surcharge gives 21.00
-        ' VAT and a base of 100.
+        ' Each quota is total × rate / (100 + VAT rate + surcharge rate): 121 at 21% VAT with no
+        ' surcharge gives 21.00 VAT and a base of 100.
         If mI > 0 Then
-            CuotaIVA = Me.TOTAL * TipoIVA / mI
+            CuotaIVA = Me.TOTAL * TipoIVA / (mI + TipoRE)
             CuotaIVA = Monedas.Redondear(CuotaIVA, Decimales)
         Else
             CuotaIVA = 0
         End If
 
         If mR > 0 Then
-            CuotaRE = pTotal * TipoRE / mR
+            CuotaRE = pTotal * TipoRE / (mR + TipoIVA)
             CuotaRE = Monedas.Redondear(CuotaRE, Decimales)
         Else
             CuotaRE = 0
@@ -188,14 +188,14 @@ Public Class Impuestos
 
     Public Function CalculaSobreTotal() As Decimal
         If mI > 0 Then
-            CuotaIVA = TOTAL * TipoIVA / mI
+            CuotaIVA = TOTAL * TipoIVA / (mI + TipoRE)
             CuotaIVA = Monedas.Redondear(CuotaIVA, Decimales)
         Else
             CuotaIVA = 0
         End If
 
         If mR > 0 Then
-            CuotaRE = pTotal * TipoRE / mR
+            CuotaRE = pTotal * TipoRE / (mR + TipoIVA)
             CuotaRE = Monedas.Redondear(CuotaRE, Decimales)
         Else
             CuotaRE = 0

@@ -261,7 +261,7 @@ Public Class NumLetra
         End Select
     End Function
     ''' <summary>
-    ''' 1 gives "cien", and 5 and 9 have their own words; the other digits join their unit word with
+    ''' 1 gives "cien", and 5, 7 and 9 have their own words; the other digits join their unit word with
     ''' "cientos".
     ''' </summary>
     Private Function Centenas(ByVal Valor As Integer) As String
@@ -272,8 +272,10 @@ Public Class NumLetra
                 Return Unidades(Valor) & "cientos"
             Case 5
                 Return "quinientos"
-            Case 6 To 8
+            Case 6, 8
                 Return Unidades(Valor) + "cientos"
+            Case 7
+                Return "setecientos"
             Case 9
                 Return "novecientos"
             Case Else
