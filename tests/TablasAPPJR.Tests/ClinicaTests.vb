@@ -99,6 +99,16 @@ Public Class VisitasTests
         Assert.True(v.VisitasHistorial("0000000001", False))
         Assert.Equal(1, v.NumRegistros())
         Assert.Equal(otra.CodVisita, v.CodVisita)
+
+        ' the visit before is the latest earlier one of the same case file
+        Dim antigua As New Visitas()
+        antigua.AñadirVisita(New Date(2024, 3, 1), 0, "0000000001", "001", 1, 0, "01", "00001")
+        Dim ajena As New Visitas()
+        ajena.AñadirVisita(New Date(2024, 3, 6), 0, "0000000002", "001", 1, 0, "01", "00001")
+        Dim ultima As New Visitas()
+        ultima.AñadirVisita(New Date(2024, 3, 7), 0, "0000000001", "001", 1, 0, "01", "00001")
+        Assert.Equal(otra.CodVisita, v.VisitaAnteriorA("0000000001", New Date(2024, 3, 7)))
+        Assert.Equal(antigua.CodVisita, v.VisitaAnterior("0000000001", ultima.CodVisita))
     End Sub
 End Class
 

@@ -60,7 +60,7 @@ Public Class UsuariosTests
         Assert.False(Usuarios_Cuentas.ComprobarPermiso(cod, 12))
         Assert.True(Usuarios_Cuentas.ComprobarPermiso("00001_000000000", 12))
 
-        Dim acc As New TablasAPP.JR.Registros.Acceso With {.IdUsuario = cod, .NombreUsuario = "ANA", .FicheroAccedido = "PACIENTES",
+        Dim acc As New TablasAPP.JR.Registros.Acceso With {.IdUsuario = cod, .NombreUsuario = "ANA", .Fecha = Now, .FicheroAccedido = "PACIENTES",
             .DescripcionFichero = "", .Observaciones = "", .Codigo = "PAC0000001", .TipoAcceso = TipoAcceso.Visualizacion, .Autorizado = True}
         Call New BDS_EXTRA.Accesos().AñadirAcceso(acc)
         acc.TipoAcceso = TipoAcceso.Modificacion : acc.Autorizado = False
@@ -71,6 +71,10 @@ Public Class UsuariosTests
         log.MoverUltimo()
         Assert.Equal(2, log.Linea)
         Assert.Equal(TipoAcceso.Modificacion, log.TipoAcceso)
+        Assert.False(log.Autorizado)
+        ' today's refused accesses, listed up to today
+        log.ListadoAccesos(Date.Today, Date.Today, "", "", "0", "")
+        Assert.Equal(1, log.NumRegistros())
         Assert.False(log.Autorizado)
     End Sub
 End Class

@@ -22,6 +22,13 @@ Public Class ImpuestosTests
     End Sub
 
     <Fact>
+    Public Sub FromTotal_WithSurcharge_SplitsOverBothRates()
+        Dim imp As New TablasAPP.Impuestos(21D, 5.2D)
+        imp.CalculaSobreTotal(126.2D)
+        Assert.Equal({100D, 21D, 5.2D}, {imp.Base, imp.CuotaIVA, imp.CuotaRE})
+    End Sub
+
+    <Fact>
     Public Sub CreditNote_NegativeBase_GivesNegativeVatAndTotal()
         Dim imp As New TablasAPP.Impuestos(21D, 0D)
         imp.CalculaSobreBase(-100D)

@@ -615,9 +615,10 @@ Inherits ElreVo.BD.TablaBD_SQL
         ' Compares against the start of the given day, so visits on that same day are not counted
         ' as earlier.
         SQL.Append(" Where CodHistorial='" & TextoSQL(CodHistorial) & "' And Fecha<" & FechaVisita.ToString("\'yyyyMMdd\'"))
+        SQL.Append(" Order by Fecha")
 
-        ' Returns the CodVisita of the last row the query returns, and 0 when ConsultaSQL reports
-        ' false.
+        ' Returns the CodVisita of the last row, the latest earlier visit, and 0 when ConsultaSQL
+        ' reports false.
         If ConsultaSQL(SQL.ToString) Then
             MoverUltimo()
             Return CodVisita
@@ -799,9 +800,10 @@ Inherits ElreVo.BD.TablaBD_SQL
     Public Function VisitaAnterior(ByVal Historial As String, ByVal CodVisita As Integer) As Integer
         Dim SQL As New StringBuilder
 
-        ' The descending order puts the highest code below CodVisita first. The method returns
-        ' that code, or -1 when ConsultaSQL reports false.
+        ' The descending order puts the highest code of the same history below CodVisita first. The
+        ' method returns that code, or -1 when ConsultaSQL reports false.
         SQL.Append(" Select CodVisita,Fecha from Visitas Where Codvisita<" & CodVisita)
+        SQL.Append(" And CodHistorial='" & TextoSQL(Historial) & "'")
         SQL.Append(" Order by codVisita DESC")
 
         If Me.ConsultaSQL(SQL.ToString) Then

@@ -136,13 +136,13 @@ Public Class Impuestos
         Me.TOTAL = TOTAL
         ' With no rate set, mI is 0, so the quota becomes 0 instead of dividing by zero.
         If mI > 0 Then
-            Me.CuotaIVA = CDec(Me.TOTAL * TipoIVA) / mI
+            Me.CuotaIVA = CDec(Me.TOTAL * TipoIVA) / (mI + TipoRE)
             Me.CuotaIVA = Monedas.Redondear(Me.CuotaIVA, Me.Decimales)
         Else
             Me.CuotaIVA = 0
         End If
         If mR > 0 Then
-            Me.CuotaRE = CDec(pTotal * TipoRE) / mR
+            Me.CuotaRE = CDec(pTotal * TipoRE) / (mR + TipoIVA)
             Me.CuotaRE = Monedas.Redondear(Me.CuotaRE, Me.Decimales)
         Else
             Me.CuotaRE = 0
@@ -158,13 +158,13 @@ Public Class Impuestos
     Public Function CalculaSobreTotal() As Decimal
 
         If mI > 0 Then
-            Me.CuotaIVA = CDec(Me.TOTAL * TipoIVA) / mI
+            Me.CuotaIVA = CDec(Me.TOTAL * TipoIVA) / (mI + TipoRE)
             Me.CuotaIVA = Monedas.Redondear(Me.CuotaIVA, Me.Decimales)
         Else
             Me.CuotaIVA = 0
         End If
         If mR > 0 Then
-            Me.CuotaRE = CDec(pTotal * TipoRE) / mR
+            Me.CuotaRE = CDec(pTotal * TipoRE) / (mR + TipoIVA)
             Me.CuotaRE = Monedas.Redondear(Me.CuotaRE, Me.Decimales)
         Else
             Me.CuotaRE = 0

@@ -121,13 +121,14 @@ Public Class Accesos
         Dim SQL As New StringBuilder
 
         SQL.Append(SQL_Listado)
-        SQL.Append(" where Fecha between ")
+        SQL.Append(" where Fecha >= ")
         ' The backslash-escaped quotes produce a quoted literal of year, month and day with no
         ' separators. SQL Server reads that form the same under any date setting. The literal
-        ' carries no time, so it stands for midnight at the start of that day.
+        ' carries no time, so it stands for midnight at the start of that day: the range ends before
+        ' midnight of the day after Hasta, so accesses at any time on the Hasta day are kept.
         SQL.Append(Desde.ToString("\'yyyyMMdd\'"))
-        SQL.Append(" and ")
-        SQL.Append(Hasta.ToString("\'yyyyMMdd\'"))
+        SQL.Append(" and Fecha < ")
+        SQL.Append(Hasta.Date.AddDays(1).ToString("\'yyyyMMdd\'"))
 
         If (Fichero.Length > 0) Then
             SQL.Append(" And FicheroAccedido='")
@@ -141,6 +142,10 @@ Public Class Accesos
             SQL.Append(" And TipoAcceso='")
             SQL.Append(Replace(TipoAcceso, "'", "''"))
             SQL.Append("' ")
+        End If
+
+        If (Autorizado.Length > 0) Then
+            SQL.Append(" And Autorizado=" & If(CBool(Autorizado), 1, 0))
         End If
 
         If (Usuario.Length > 0) Then
@@ -159,10 +164,10 @@ Public Class Accesos
         Dim SQL As New StringBuilder
 
         SQL.Append(SQL_Listado)
-        SQL.Append(" where Fecha between ")
+        SQL.Append(" where Fecha >= ")
         SQL.Append(Desde.ToString("\'yyyyMMdd\'"))
-        SQL.Append(" and ")
-        SQL.Append(Hasta.ToString("\'yyyyMMdd\'"))
+        SQL.Append(" and Fecha < ")
+        SQL.Append(Hasta.Date.AddDays(1).ToString("\'yyyyMMdd\'"))
 
         If (Fichero.Length > 0) Then
             SQL.Append(" And FicheroAccedido='")
@@ -174,6 +179,10 @@ Public Class Accesos
             SQL.Append(" And TipoAcceso='")
             SQL.Append(Replace(TipoAcceso, "'", "''"))
             SQL.Append("' ")
+        End If
+
+        If (Autorizado.Length > 0) Then
+            SQL.Append(" And Autorizado=" & If(CBool(Autorizado), 1, 0))
         End If
 
         If (Usuario.Length > 0) Then
