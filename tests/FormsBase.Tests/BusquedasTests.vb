@@ -23,10 +23,13 @@ Public Class BusquedasTests
         Next
     End Sub
 
-    ' Raises a key on the window as the keyboard would (KeyPreview hands it to the form first).
-    Private Shared Sub Tecla(f As Control, k As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(k)})
-    End Sub
+    ' Raises a key on the window as the keyboard would (KeyPreview hands it to the form first); gives the event's
+    ' arguments, to see whether it was handled.
+    Private Shared Function Tecla(f As Control, k As Keys) As KeyEventArgs
+        Dim e As New KeyEventArgs(k)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {e})
+        Return e
+    End Function
 
     ' Types filtro into the box, notes the rows listed, moves to row fila and accepts with F5. (Enter and
     ' double-click in the grid send F5 through SendKeys, which reaches only the active window: under Xvfb with
@@ -127,9 +130,9 @@ Public Class BusquedasTests
         Assert.NotEqual(0, citas(0))
 
         ' Enter in the country grid is taken by the dialog, so the grid does not move on to the next cell.
-        Dim enter As New KeyEventArgs(Keys.Enter)
+        Dim enter As KeyEventArgs = Nothing
         AlAbrir(Sub(f)
-                    GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(Of Control)(f, "Rejilla"), {enter})
+                    enter = Tecla(Ctl(Of Control)(f, "Rejilla"), Keys.Enter)
                     Tecla(f, Keys.F5)
                 End Sub)
         Dim pais As New TfrmBusquedaPais
