@@ -50,6 +50,14 @@ Public Class HistorialesTests
         Assert.Equal(Path.Combine(dir, "informe.doc"), escrito)
         Assert.Equal(File.ReadAllBytes(origen), File.ReadAllBytes(escrito))
 
+        ' a stored picture leaves no temporary file behind
+        Dim temporales = Directory.GetFiles(Path.GetTempPath(), "tmp*.tmp")
+        Dim grafico As New BDS_EXTRA.ArchivosGraficos()
+        grafico.NuevoRegistro()
+        grafico.Archivo = "dibujo.png" : grafico.Imagen = New Drawing.Bitmap(4, 3)
+        Assert.Equal(4, grafico.Imagen.Width)
+        Assert.Empty(Directory.GetFiles(Path.GetTempPath(), "tmp*.tmp").Except(temporales))
+
         ' a personalised anamnesis copied into the case file keeps its long questions whole
         Dim pregunta = New String("x"c, 60) & " ¿Dolor?"
         Nueva(New AnamnesisPersonalizadas_Pregunas(), "CodAnamnesis", 1, "Linea", 1, "TextoPregunta", pregunta, "Altura", 1, "Orden", 1, "Anotaciones", "")
@@ -109,6 +117,19 @@ Public Class VisitasTests
         ultima.AñadirVisita(New Date(2024, 3, 7), 0, "0000000001", "001", 1, 0, "01", "00001")
         Assert.Equal(otra.CodVisita, v.VisitaAnteriorA("0000000001", New Date(2024, 3, 7)))
         Assert.Equal(antigua.CodVisita, v.VisitaAnterior("0000000001", ultima.CodVisita))
+
+        ' a fractional percentage filters the unbilled visits under a comma culture
+        Dim hist As New Historiales()
+        hist.BuscarPorCP(hist.NuevoHistorialVacio("PAC0000001", "001"))
+        hist.ModificarRegistro() : hist.Porcentaje = 12.5 : hist.GuardarModificaciones()
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Try
+            Assert.True(v.RelacionDeVisitas(New Date(2024, 3, 1), New Date(2024, 3, 31), 12.5, 0, "PRIVADO", ""))
+            Assert.Equal(3, v.NumRegistros())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
     End Sub
 End Class
 

@@ -359,7 +359,7 @@ Inherits ElreVo.BD.TablaBD_SQL
         ' The default of -100 turns this filter off, while 0 is a real filter for histories at 0
         ' percent. CodClasifPac uses -1 the same way.
         If Porcentaje > -1 Then
-            SQL.Append(" And Historiales.Porcentaje=" & Porcentaje.ToString & " ")
+            SQL.Append(" And Historiales.Porcentaje=" & Porcentaje.ToString(CultureInfo.InvariantCulture) & " ")
         End If
 
         If Mutua.Length > 0 Then
@@ -402,7 +402,7 @@ Inherits ElreVo.BD.TablaBD_SQL
         End If
 
         If Porcentaje > -1 Then
-            SQL.Append(" And Historiales.Porcentaje=" & Porcentaje.ToString & " ")
+            SQL.Append(" And Historiales.Porcentaje=" & Porcentaje.ToString(CultureInfo.InvariantCulture) & " ")
         End If
 
         If Mutua.Length > 0 Then
@@ -460,7 +460,7 @@ Inherits ElreVo.BD.TablaBD_SQL
         End If
 
         If Porcentaje > -1 Then
-            SQL.Append(" And Historiales.Porcentaje=" & Porcentaje.ToString & " ")
+            SQL.Append(" And Historiales.Porcentaje=" & Porcentaje.ToString(CultureInfo.InvariantCulture) & " ")
         End If
 
         If Mutua.Length > 0 Then
@@ -959,7 +959,7 @@ Inherits ElreVo.BD.TablaBD_SQL
         SQL.Append("select Visitas.* from Visitas,Historiales Where Visitas.CodHistorial=Historiales.CodHistorial and Visitas.Facturada=0 ")
         ' Porcentaje, Tipo and Clasificacion are always filtered here, with no value that switches
         ' them off.
-        SQL.Append(" And Historiales.Porcentaje=" & Porcentaje.ToString)
+        SQL.Append(" And Historiales.Porcentaje=" & Porcentaje.ToString(CultureInfo.InvariantCulture))
         SQL.Append(" And Historiales.Tipo='" & TextoSQL(Tipo) & "'")
         SQL.Append(" And Historiales.ClasificacionPaciente=" & Clasificacion.ToString)
         SQL.Append(" And Dbo.DateOnly(Visitas.Fecha) between " & Desde.ToString("\'yyyyMMdd\'") & " AND " & Hasta.ToString("\'yyyyMMdd\'") & " ")

@@ -357,24 +357,28 @@ Public Class ImagenesER
 
     ''' <summary>
     ''' Encodes any Image as PNG bytes by saving it to a new temporary file and reading that file
-    ''' back.
+    ''' back. The file is closed and deleted afterwards, also when saving throws.
     ''' </summary>
     Public Shared Function Image2Bytes(ByVal img As Image) As Byte()
         Dim NombreArchivoWMF As String = IO.Path.GetTempFileName
         Dim FSWriter As New System.IO.FileStream(NombreArchivoWMF, IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite)
         Dim striLength As Int32
-        img.Save(FSWriter, System.Drawing.Imaging.ImageFormat.Png)
+        Try
+            img.Save(FSWriter, System.Drawing.Imaging.ImageFormat.Png)
 
-        ' Saving leaves the stream at its end, so it must be rewound before the read.
-        FSWriter.Position = 0
-        ' CInt throws OverflowException for a stream longer than Int32.MaxValue bytes.
-        striLength = CInt(FSWriter.Length)
-        ' VB array bounds are upper indices, so length minus 1 gives exactly Length bytes.
-        Dim buffer(striLength - 1) As Byte
-        FSWriter.Read(buffer, 0, striLength)
-        FSWriter.Close()
+            ' Saving leaves the stream at its end, so it must be rewound before the read.
+            FSWriter.Position = 0
+            ' CInt throws OverflowException for a stream longer than Int32.MaxValue bytes.
+            striLength = CInt(FSWriter.Length)
+            ' VB array bounds are upper indices, so length minus 1 gives exactly Length bytes.
+            Dim buffer(striLength - 1) As Byte
+            FSWriter.Read(buffer, 0, striLength)
 
-        Return buffer
+            Return buffer
+        Finally
+            FSWriter.Close()
+            IO.File.Delete(NombreArchivoWMF)
+        End Try
     End Function
 
     ''' <summary>
